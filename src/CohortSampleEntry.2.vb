@@ -1,0 +1,4 @@
+Partial Public Class CohortSampleEntry
+    Inherits System.Windows.Forms.Form
+
+End Class

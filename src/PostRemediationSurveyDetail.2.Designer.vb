@@ -1,0 +1,62 @@
+Partial Class PostRemediationSurveyDetail
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents FunctionalSpace As System.Windows.Forms.ComboBox
+    Friend WithEvents Floor As System.Windows.Forms.ComboBox
+    Friend WithEvents iTag As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents BUILDINGNAME As System.Windows.Forms.TextBox
+    Friend WithEvents CurrentBLDG As System.Windows.Forms.TextBox
+    Friend WithEvents Address As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents AssetTag As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents LogOffButton As System.Windows.Forms.Button
+    Friend WithEvents SaveCloseButton As System.Windows.Forms.Button
+    Friend WithEvents Version As System.Windows.Forms.Label
+    Friend WithEvents ClosetRoom As System.Windows.Forms.TextBox
+    Friend WithEvents DeviceLeadWaterDataSet As RennoLor.DeviceLeadWaterDataSet
+    Friend WithEvents SpaceUseLookupBindingSource As System.Windows.Forms.BindingSource
+
+    Friend WithEvents FixtureType As System.Windows.Forms.ComboBox
+    Friend WithEvents DeviceLeadWaterDataSet1 As RennoLor.DeviceLeadWaterDataSet
+    Friend WithEvents OutletLookupBindingSource As System.Windows.Forms.BindingSource
+    Friend WithEvents OutletLookupTableAdapter As RennoLor.DeviceLeadWaterDataSetTableAdapters.OutletLookupTableAdapter
+    Friend WithEvents UserName As System.Windows.Forms.TextBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents OldCatID As System.Windows.Forms.TextBox
+    Friend WithEvents l1 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents NewCatID As System.Windows.Forms.TextBox
+    Friend WithEvents fixtureRef As System.Windows.Forms.TextBox
+    Friend WithEvents FixtureNumber As System.Windows.Forms.ComboBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents InputPanel As Microsoft.WindowsCE.Forms.InputPanel
+    Friend WithEvents Barcode_Login As Barcode.Barcode
+    Friend WithEvents spaceCode As System.Windows.Forms.TextBox
+    Friend WithEvents NewRecord As System.Windows.Forms.TextBox
+    Friend WithEvents DoesNotExist As System.Windows.Forms.CheckBox
+    Friend WithEvents Decommissioned As System.Windows.Forms.CheckBox
+    Friend WithEvents OutofOrder As System.Windows.Forms.CheckBox
+    Friend WithEvents SamplesButton As System.Windows.Forms.Button
+    Friend WithEvents IssueToggleButton As System.Windows.Forms.Button
+    Friend WithEvents Issue As System.Windows.Forms.Label
+    Friend WithEvents ExecuteManualButton As System.Windows.Forms.Button
+    Friend WithEvents orgTag As System.Windows.Forms.TextBox
+    Friend WithEvents SaveButton As System.Windows.Forms.Button
+    Friend WithEvents OOOReason As System.Windows.Forms.ComboBox
+    Friend WithEvents InaccessibleReason As System.Windows.Forms.ComboBox
+    Friend WithEvents Inaccessible As System.Windows.Forms.CheckBox
+    Friend WithEvents InspectionType As System.Windows.Forms.TextBox
+    Friend WithEvents Replaced As System.Windows.Forms.CheckBox
+    Friend WithEvents ReplacedBy As System.Windows.Forms.TextBox
+    Friend WithEvents ReplacedFrom As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,4 @@
+Partial Class PostRemediationSurveyEntry
+    Inherits System.Windows.Forms.Form
+
+End Class
