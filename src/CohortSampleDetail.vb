@@ -772,12 +772,12 @@ Public Class CohortSampleDetail
         Dim outFileName As String
         Dim datastream As StreamWriter
 
-        Dim periodID As Object = Year(Now()) & Microsoft.VisualBasic.Right("0" & Month(Now), 2) & Microsoft.VisualBasic.Right("0" & Day(Now), 2) & Microsoft.VisualBasic.Right("0" & Hour(Now), 2)
+        Dim periodID As Object = Year(Now()) & Microsoft.VisualBasic.Right("0" & Month(Now), 2) & Microsoft.VisualBasic.Right("0" & DateAndTime.Day(Now), 2) & Microsoft.VisualBasic.Right("0" & Hour(Now), 2)
         If Not System.IO.Directory.Exists("\my documents\" & periodID) Then
             System.IO.Directory.CreateDirectory("\my documents\" & periodID)
         End If
 
-        outFileName = Year(Now) & Microsoft.VisualBasic.Right("0" & Month(Now), 2) & Microsoft.VisualBasic.Right("0" & Day(Now), 2) & Microsoft.VisualBasic.Right("0" & Hour(Now), 2) & Microsoft.VisualBasic.Right("0" & Minute(Now), 2) & Microsoft.VisualBasic.Right("0" & Second(Now), 2)
+        outFileName = Year(Now) & Microsoft.VisualBasic.Right("0" & Month(Now), 2) & Microsoft.VisualBasic.Right("0" & DateAndTime.Day(Now), 2) & Microsoft.VisualBasic.Right("0" & Hour(Now), 2) & Microsoft.VisualBasic.Right("0" & Minute(Now), 2) & Microsoft.VisualBasic.Right("0" & Second(Now), 2)
         workfile = "\my documents\" & periodID & "\" & "UploadQueue" & outFileName & "-0.csv"
 
         Dim fileInc As Integer = 1

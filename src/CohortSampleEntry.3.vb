@@ -185,7 +185,7 @@ Partial Public Class CohortSampleEntry
             Exit Sub
         End If
 
-        Me.CurrentBLDG.Text = Global.Settings.GetString("CurrentBLDG")
+        Me.CurrentBLDG.Text = [Global].Settings.GetString("CurrentBLDG")
 
         Dim strSql As String = "select BNAME from ActiveBuildings where BLDG = @BLDG;"
         Using myDB As New SQLCEDatabase

@@ -99,12 +99,12 @@ Partial Public Class CohortSampleEntry
         'Step 2a:
         'To uniquely identify the data, I decided to put the date and time together
         'in a string in such a manner that it actually sorts uniquely.
-        Dim DirName = Year(Now()) & Microsoft.VisualBasic.Right("0" & Month(Now()), 2) & Microsoft.VisualBasic.Right("0" & Day(Now()), 2) & Microsoft.VisualBasic.Right("0" & Hour(Now()), 2)
+        Dim DirName = Year(Now()) & Microsoft.VisualBasic.Right("0" & Month(Now()), 2) & Microsoft.VisualBasic.Right("0" & DateAndTime.Day(Now()), 2) & Microsoft.VisualBasic.Right("0" & Hour(Now()), 2)
         If Not System.IO.Directory.Exists("\my documents\" & DirName) Then
             System.IO.Directory.CreateDirectory("\my documents\" & DirName)
         End If
         Dim fileName As String
-        Dim DataAndTime = Year(Now()) & Microsoft.VisualBasic.Right("0" & Month(Now()), 2) & Microsoft.VisualBasic.Right("0" & Day(Now()), 2) & Microsoft.VisualBasic.Right("0" & Hour(Now()), 2) & Microsoft.VisualBasic.Right("0" & Minute(Now()), 2) & Microsoft.VisualBasic.Right("0" & Second(Now()), 2)
+        Dim DataAndTime = Year(Now()) & Microsoft.VisualBasic.Right("0" & Month(Now()), 2) & Microsoft.VisualBasic.Right("0" & DateAndTime.Day(Now()), 2) & Microsoft.VisualBasic.Right("0" & Hour(Now()), 2) & Microsoft.VisualBasic.Right("0" & Minute(Now()), 2) & Microsoft.VisualBasic.Right("0" & Second(Now()), 2)
         fileName = "\my documents\" & DirName & "\" & "UploadQueue" & (DataAndTime) & "-0.csv"
         'Step 2b: 
         'Check to see if the named file exists. If it does not exist, create it, 

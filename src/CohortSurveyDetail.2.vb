@@ -321,7 +321,7 @@ Partial Public Class CohortSurveyDetail
 
     End Sub
 
-    Private Sub myBarcode2_ScanNotify()
+    Private Sub myBarcode2_ScanNotify() Handles Barcode_Login.OnRead
         Dim BarcodeData As String = Barcode_Login.ReaderData.Text
         Dim BarcodeType As String = Barcode_Login.ReaderData.Type
         executeTagScan(BarcodeData)

@@ -48,7 +48,7 @@ Partial Public Class CohortSurveyDetail
                     "(buildingID, FixtureRef, Floor, ClosetRoom, " & _
                     "FixtureType, CatalogID, FunctionSpace, SpaceUseCode, " & _
                     "AssetTag, ModifiedBy, NewRecord, decommissioned, outoforder, doesnotexist, Inaccessible, InaccessibleReason, OOOReason, fixtureNumber)" & _
-                    "VALUES('" & EscapeQuotes(Left(fixtureRef.Text, 4)) & _
+                    "VALUES('" & EscapeQuotes(Strings.Left(fixtureRef.Text, 4)) & _
                     "', '" & EscapeQuotes(fixtureRef.Text) & _
                     "', '" & EscapeQuotes(Floor.Text) & _
                     "', '" & Replace(ClosetRoom.Text, "'", "") & _
@@ -74,7 +74,7 @@ Partial Public Class CohortSurveyDetail
                                    "(buildingID, FixtureRef, Floor, ClosetRoom, " & _
                                    "FixtureType, CatalogID, FunctionSpace, SpaceUseCode, " & _
                                    "AssetTag, ModifiedBy, NewRecord, fixtureNumber)" & _
-                                   "VALUES('" & EscapeQuotes(Left(fixtureRef.Text, 4)) & _
+                                   "VALUES('" & EscapeQuotes(Strings.Left(fixtureRef.Text, 4)) & _
                                    "', '" & EscapeQuotes(fixtureRef.Text) & _
                                    "', '" & EscapeQuotes(Floor.Text) & _
                                    "', '" & Replace(ClosetRoom.Text, "'", "") & _
@@ -185,7 +185,7 @@ Partial Public Class CohortSurveyDetail
                         End If
                         sqlInsert = "insert into " & iProgramType & _
                                        " (buildingID, FixtureRef, CatalogID, IssueType, Decommissioned, EnteredBy)" & _
-                                       "VALUES('" & EscapeQuotes(Left(fixtureRef.Text, 4)) & _
+                                       "VALUES('" & EscapeQuotes(Strings.Left(fixtureRef.Text, 4)) & _
                                        "', '" & EscapeQuotes(fixtureRef.Text) & _
                                        "', '" & EscapeQuotes(NewCatID.Text) & _
                                        "', '" & iIssueType & _
@@ -247,7 +247,7 @@ Partial Public Class CohortSurveyDetail
                         EscapeQuotes(OOOReason.Text) & _
                         "', issue = '' " & _
                         "WHERE buildingID = '" & _
-                        EscapeQuotes(Left(fixtureRef.Text, 4)) & _
+                        EscapeQuotes(Strings.Left(fixtureRef.Text, 4)) & _
                         "' AND FixtureRef = '" & _
                         EscapeQuotes(fixtureRef.Text) & _
                         "';"
@@ -260,7 +260,7 @@ Partial Public Class CohortSurveyDetail
                         "', ModifiedBy = '" & _
                         EscapeQuotes(UserName.Text) & _
                         "' WHERE buildingID = '" & _
-                        EscapeQuotes(Left(fixtureRef.Text, 4)) & _
+                        EscapeQuotes(Strings.Left(fixtureRef.Text, 4)) & _
                         "' AND FixtureRef = '" & _
                         EscapeQuotes(fixtureRef.Text) & _
                         "';"
@@ -292,7 +292,7 @@ Partial Public Class CohortSurveyDetail
                         EscapeQuotes(OOOReason.Text) & _
                         "', issue = '' " & _
                         "WHERE buildingID = '" & _
-                        EscapeQuotes(Left(fixtureRef.Text, 4)) & _
+                        EscapeQuotes(Strings.Left(fixtureRef.Text, 4)) & _
                         "' AND FixtureRef = '" & _
                         EscapeQuotes(fixtureRef.Text) & _
                         "';"
@@ -311,7 +311,7 @@ Partial Public Class CohortSurveyDetail
                           "', ModifiedBy = '" & _
                         EscapeQuotes(UserName.Text) & _
                         "' WHERE buildingID = '" & _
-                        EscapeQuotes(Left(fixtureRef.Text, 4)) & _
+                        EscapeQuotes(Strings.Left(fixtureRef.Text, 4)) & _
                         "' AND FixtureRef = '" & _
                         EscapeQuotes(fixtureRef.Text) & _
                         "';"
@@ -346,7 +346,7 @@ Partial Public Class CohortSurveyDetail
                         EscapeQuotes(OOOReason.Text) & _
                         "', issue = '' " & _
                         "WHERE buildingID = '" & _
-                        EscapeQuotes(Left(fixtureRef.Text, 4)) & _
+                        EscapeQuotes(Strings.Left(fixtureRef.Text, 4)) & _
                         "' AND FixtureRef = '" & _
                         EscapeQuotes(fixtureRef.Text) & _
                         "';"
@@ -364,7 +364,7 @@ Partial Public Class CohortSurveyDetail
                                    "', ModifiedBy = '" & _
                                    EscapeQuotes(UserName.Text) & _
                                    "' WHERE buildingID = '" & _
-                                   EscapeQuotes(Left(fixtureRef.Text, 4)) & _
+                                   EscapeQuotes(Strings.Left(fixtureRef.Text, 4)) & _
                                    "' AND FixtureRef = '" & _
                                    EscapeQuotes(fixtureRef.Text) & _
                                    "';"
@@ -394,7 +394,7 @@ Partial Public Class CohortSurveyDetail
                                   "CatalogID = '" & EscapeQuotes(NewCatID.Text) & "', " & _
                                    "ModifiedBy = '" & EscapeQuotes(UserName.Text) & "' " & _
                                    "WHERE buildingID = '" & _
-                                   EscapeQuotes(Left(fixtureRef.Text, 4)) & _
+                                   EscapeQuotes(Strings.Left(fixtureRef.Text, 4)) & _
                                    "' AND FixtureRef = '" & _
                                    EscapeQuotes(fixtureRef.Text) & _
                                    "';"
@@ -419,7 +419,7 @@ Partial Public Class CohortSurveyDetail
         ' the stored flags rather than the checkboxes. If no row matches buildingID and
         ' FixtureRef, nothing below is queued, and iTag and OldCatID are not reloaded.
         sSql = "SELECT * FROM FixtureList " & _
-            " WHERE buildingID = '" & EscapeQuotes(Left(fixtureRef.Text, 4)) & _
+            " WHERE buildingID = '" & EscapeQuotes(Strings.Left(fixtureRef.Text, 4)) & _
             "' AND FixtureRef = '" & EscapeQuotes(fixtureRef.Text) & "';"
 
         'Check to see if we are REALLY an active fixture.. or if it is REALLY an inactive fixture
@@ -548,7 +548,7 @@ Partial Public Class CohortSurveyDetail
                             "', IssueType = '" & iIssueType & _
                             "', dateCompletion = '" & Now() & _
                            "', ModifiedBy = '" & EscapeQuotes(UserName.Text) & _
-                            "' WHERE buildingID = '" & EscapeQuotes(Left(fixtureRef.Text, 4)) & _
+                            "' WHERE buildingID = '" & EscapeQuotes(Strings.Left(fixtureRef.Text, 4)) & _
                             "' AND FixtureRef = '" & EscapeQuotes(fixtureRef.Text) & _
                             "';"
                         lineOUT = "SQL," & sSql
@@ -623,9 +623,9 @@ Partial Public Class CohortSurveyDetail
                 newRef = ""
                 'need to update the thing on the other one...
                 If Len(ReplacedBy.Text) > 6 Then
-                    newRef = Left(ReplacedBy.Text, 4) & Right(ReplacedBy.Text, 3)
+                    newRef = Strings.Left(ReplacedBy.Text, 4) & Strings.Right(ReplacedBy.Text, 3)
                 ElseIf Len(OrgReplacedBy) > 6 Then
-                    newRef = Left(OrgReplacedBy, 4) & Right(OrgReplacedBy, 3)
+                    newRef = Strings.Left(OrgReplacedBy, 4) & Strings.Right(OrgReplacedBy, 3)
                 End If
                 If newRef <> "" Then
                     If ReplacedBy.Text = "" Then
@@ -668,9 +668,9 @@ Partial Public Class CohortSurveyDetail
                 Dim newRef As String
                 newRef = ""
                 If Len(ReplacedFrom.Text) > 6 Then
-                    newRef = Left(ReplacedFrom.Text, 4) & Right(ReplacedFrom.Text, 3)
+                    newRef = Strings.Left(ReplacedFrom.Text, 4) & Strings.Right(ReplacedFrom.Text, 3)
                 ElseIf Len(OrgReplacedFrom) > 6 Then
-                    newRef = Left(OrgReplacedFrom, 4) & Right(OrgReplacedFrom, 3)
+                    newRef = Strings.Left(OrgReplacedFrom, 4) & Strings.Right(OrgReplacedFrom, 3)
                 End If
                 If newRef <> "" Then
                     If ReplacedFrom.Text = "" Then
@@ -730,7 +730,7 @@ Partial Public Class CohortSurveyDetail
                 Dim rep
                 ' This uses the same 4 + 3 derivation as above, but with no length check. An empty
                 ' ReplacedFrom gives an empty reference.
-                rep = Left(ReplacedFrom.Text, 4) & Right(ReplacedFrom.Text, 3)
+                rep = Strings.Left(ReplacedFrom.Text, 4) & Strings.Right(ReplacedFrom.Text, 3)
                 ' This records the replaced fixture as gone. It sets OnOriginalInventory 'Yes',
                 ' Issue 'Does Not Exist', IssueType and CLASSIFCATION 'REPLACED', and takes
                 ' Decommissioned from this form's checkbox.

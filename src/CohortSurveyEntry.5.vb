@@ -207,14 +207,14 @@ Partial Public Class CohortSurveyEntry
         Dim stamp As String
         Dim datstr
 
-        datstr = CType(Year(Now), String) + Microsoft.VisualBasic.Right("0" + CType(Month(Now), String), 2) + Microsoft.VisualBasic.Right("0" + CType(Day(Now), String), 2) + Microsoft.VisualBasic.Right("0" + CType(Hour(Now), String), 2)
+        datstr = CType(Year(Now), String) + Microsoft.VisualBasic.Right("0" + CType(Month(Now), String), 2) + Microsoft.VisualBasic.Right("0" + CType(DateAndTime.Day(Now), String), 2) + Microsoft.VisualBasic.Right("0" + CType(Hour(Now), String), 2)
         If System.IO.Directory.Exists("\my documents\" & datstr) = False Then
             System.IO.Directory.CreateDirectory("\my documents\" & datstr)
         End If
 
         stamp = CType(Year(Now), String)
         stamp = stamp + Microsoft.VisualBasic.Right("0" + CType(Month(Now), String), 2)
-        stamp = stamp + Microsoft.VisualBasic.Right("0" + CType(Day(Now), String), 2)
+        stamp = stamp + Microsoft.VisualBasic.Right("0" + CType(DateAndTime.Day(Now), String), 2)
         stamp = stamp + Microsoft.VisualBasic.Right("0" + CType(Hour(Now), String), 2)
         stamp = stamp + Microsoft.VisualBasic.Right("0" + CType(Minute(Now), String), 2)
         stamp = stamp + Microsoft.VisualBasic.Right("0" + CType(Second(Now), String), 2)

@@ -77,7 +77,7 @@ Public Class ExitPassword
             pswd.Focus()
             ' Whichever message-box button is pressed, the prompt stays open with the entry
             ' cleared.
-            resp = CInt(MsgBox("Password Incorrect. Please Re-enter", MsgBoxStyle.OkCancel + MsgBoxStyle.Exclamation, "PasswordCheck"))
+            resp = CInt(MsgBox("Password Incorrect. Please Re-enter", MsgBoxStyle.OkCancel Or MsgBoxStyle.Exclamation, "PasswordCheck"))
             pswd.Text = ""   'clear last entry
             pswd.Focus()
         End If

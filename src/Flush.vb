@@ -542,7 +542,7 @@ Partial Public Class Flush
         ' Builds a 14-digit local timestamp: four-digit year, then two-digit month, day, 24-hour
         ' hour, minute and second.
         Dim signatureTime As String = Year(Now()) & Microsoft.VisualBasic.Right("0" & Month(Now()), 2) & _
-                Microsoft.VisualBasic.Right("0" & Day(Now()), 2) & Microsoft.VisualBasic.Right("0" & Hour(Now()), 2) & _
+                Microsoft.VisualBasic.Right("0" & DateAndTime.Day(Now()), 2) & Microsoft.VisualBasic.Right("0" & Hour(Now()), 2) & _
                 Microsoft.VisualBasic.Right("0" & Minute(Now()), 2) & Microsoft.VisualBasic.Right("0" & Second(Now()), 2)
         ' When the signature is invalid, the panel and its buttons stay up so the consultant can
         ' sign again.

@@ -39,7 +39,7 @@ Partial Class FlushSurveyDetail
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents Label14 As System.Windows.Forms.Label
     Friend WithEvents InputPanel As Microsoft.WindowsCE.Forms.InputPanel
-    Friend WithEvents Barcode_Login As Symbol.Barcode.Barcode
+    Friend WithEvents Barcode_Login As Barcode.Barcode
     Friend WithEvents spaceCode As System.Windows.Forms.TextBox
     Friend WithEvents NewRecord As System.Windows.Forms.TextBox
     Friend WithEvents DoesNotExist As System.Windows.Forms.CheckBox

@@ -258,7 +258,7 @@ Partial Public Class FlushSurveyDetail
         ' straight into the SQL.
         sYear = Year(Now())
         sMonth = Microsoft.VisualBasic.Right("0" & CStr(Month(Now)), 2)
-        sDay = Microsoft.VisualBasic.Right("0" & CStr(Day(Now)), 2)
+        sDay = Microsoft.VisualBasic.Right("0" & CStr(DateAndTime.Day(Now)), 2)
         sHour = Microsoft.VisualBasic.Right("0" & CStr(Hour(Now)), 2)
         sMin = Microsoft.VisualBasic.Right("0" & CStr(Minute(Now)), 2)
         sSec = Microsoft.VisualBasic.Right("0" & CStr(Second(Now)), 2)
@@ -424,14 +424,14 @@ Partial Public Class FlushSurveyDetail
         Dim tempFolder
 
 
-        tempFolder = CStr(Year(Now())) + Microsoft.VisualBasic.Right("0" & CStr(Month(Now)), 2) + Microsoft.VisualBasic.Right("0" & CStr(Day(Now)), 2) + Microsoft.VisualBasic.Right("0" & CStr(Microsoft.VisualBasic.Hour(Now)), 2)
+        tempFolder = CStr(Year(Now())) + Microsoft.VisualBasic.Right("0" & CStr(Month(Now)), 2) + Microsoft.VisualBasic.Right("0" & CStr(DateAndTime.Day(Now)), 2) + Microsoft.VisualBasic.Right("0" & CStr(Microsoft.VisualBasic.Hour(Now)), 2)
         If Not System.IO.Directory.Exists("\my documents\" & tempFolder) Then
             System.IO.Directory.CreateDirectory("\my documents\" & tempFolder)
         End If
 
         sTimeStamp = CStr(Year(Now())) + _
             Microsoft.VisualBasic.Right("0" & CStr(Month(Now)), 2) + _
-            Microsoft.VisualBasic.Right("0" & CStr(Day(Now)), 2) + _
+            Microsoft.VisualBasic.Right("0" & CStr(DateAndTime.Day(Now)), 2) + _
             Microsoft.VisualBasic.Right("0" & CStr(Microsoft.VisualBasic.Hour(Now)), 2) + _
             Microsoft.VisualBasic.Right("0" & CStr(Microsoft.VisualBasic.Minute(Now)), 2) + _
             Microsoft.VisualBasic.Right("0" & CStr(Microsoft.VisualBasic.Second(Now)), 2)

@@ -22,7 +22,7 @@ Partial Public Class FlushSurveyDetail
         ' stays "12". wDTG reads yyyy-MM-dd HH:mm:ss on a 24-hour clock.
         Dim wYear As String = CStr(Year(Now()))
         Dim wMonth As String = Strings.Right("0" & CStr(Month(Now())), 2)
-        Dim wDay As String = Strings.Right("0" & CStr(Day(Now())), 2)
+        Dim wDay As String = Strings.Right("0" & CStr(DateAndTime.Day(Now())), 2)
         Dim wHour As String = Strings.Right("0" & CStr(Hour(Now())), 2)
         Dim wMinute As String = Strings.Right("0" & CStr(Minute(Now())), 2)
         Dim wSecond As String = Strings.Right("0" & CStr(Second(Now())), 2)

@@ -145,7 +145,7 @@ Partial Public Class FlushSurveyEntry
                 ' The reference is the first 4 and last 3 characters, e.g. "ABCD-0001-012" gives
                 ' "ABCD012". Left and Right return the whole string when it is shorter, so "AB"
                 ' gives "ABAB".
-                bSQL.Parameters.AddWithValue("@Ref", Left(Me.iTag.Text, 4) & Right(Me.iTag.Text, 3))
+                bSQL.Parameters.AddWithValue("@Ref", Strings.Left(Me.iTag.Text, 4) & Strings.Right(Me.iTag.Text, 3))
                 dtrSQL = dbNotFound.ExecuteReader(bSQL)
 
                 Using dtrSQL

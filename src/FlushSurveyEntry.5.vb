@@ -86,9 +86,9 @@ Partial Public Class FlushSurveyEntry
                         ' Skip200 adds 200 once and is reset before the dialog opens, so it is
                         ' used up even if the user cancels. For example, 41 becomes 241, and the
                         ' new ref ends in "242".
-                        If Global.Settings.GetString("Skip200") = "Y" Then
+                        If [Global].Settings.GetString("Skip200") = "Y" Then
                             intLastRecord = intLastRecord + 200
-                            Global.Settings.SetValue("Skip200", "N")
+                            [Global].Settings.SetValue("Skip200", "N")
                         End If
                         ' Right(…, 3) keeps only three digits, so 999 + 1 gives "000".
                         lastRecord = LTrim(RTrim(CurrentBLDG.Text)) + Microsoft.VisualBasic.Right("000" + CStr(intLastRecord + 1), 3)
@@ -175,7 +175,7 @@ Partial Public Class FlushSurveyEntry
         ' This local InspectionType shadows the form's InspectionType text box inside this method.
         ' It holds a folder name of a four-digit year plus two-digit month, day and hour, so queue
         ' files are grouped per hour.
-        InspectionType = Year(Now) & Microsoft.VisualBasic.Right("0" & Month(Now), 2) & Microsoft.VisualBasic.Right("0" & Day(Now), 2) & Microsoft.VisualBasic.Right("0" & Hour(Now), 2)
+        InspectionType = Year(Now) & Microsoft.VisualBasic.Right("0" & Month(Now), 2) & Microsoft.VisualBasic.Right("0" & DateAndTime.Day(Now), 2) & Microsoft.VisualBasic.Right("0" & Hour(Now), 2)
         If Not System.IO.Directory.Exists("\my documents\" & InspectionType) Then
 
             System.IO.Directory.CreateDirectory("\my documents\" & InspectionType)
@@ -185,7 +185,7 @@ Partial Public Class FlushSurveyEntry
         ' The Right("0" & n, 2) pads each part to two digits, so 7 becomes "07".
         csa = Year(Now) _
             & Microsoft.VisualBasic.Right("0" & Month(Now), 2) _
-            & Microsoft.VisualBasic.Right("0" & Day(Now), 2) _
+            & Microsoft.VisualBasic.Right("0" & DateAndTime.Day(Now), 2) _
             & Microsoft.VisualBasic.Right("0" & Hour(Now), 2) _
             & Microsoft.VisualBasic.Right("0" & Minute(Now), 2) _
             & Microsoft.VisualBasic.Right("0" & Second(Now), 2)

@@ -41,13 +41,13 @@ Public Class GetBuildingTag
     Private Sub saveline(ByVal StringData As Object)
         Dim filename As String
         ' Initialise and audit trail
-        Dim fTS As String = Year(Now) & Right("0" & Month(Now), 2) & Right("0" & Day(Now), 2) & Right("0" & Hour(Now), 2)
+        Dim fTS As String = Year(Now) & Strings.Right("0" & Month(Now), 2) & Strings.Right("0" & DateAndTime.Day(Now), 2) & Strings.Right("0" & Hour(Now), 2)
 
         If Not System.IO.Directory.Exists("\my documents\" & fTS) Then
             System.IO.Directory.CreateDirectory("\my documents\" & fTS)
         End If
 
-        Dim fTG As String = Year(Now) & Right("0" & Month(Now), 2) & Right("0" & Day(Now), 2) & Right("0" & Hour(Now), 2) & Right("0" & Minute(Now), 2) & Right("0" & Second(Now), 2)
+        Dim fTG As String = Year(Now) & Strings.Right("0" & Month(Now), 2) & Strings.Right("0" & DateAndTime.Day(Now), 2) & Strings.Right("0" & Hour(Now), 2) & Strings.Right("0" & Minute(Now), 2) & Strings.Right("0" & Second(Now), 2)
 
         filename = "\my documents\" & fTS & "\" & "UploadQueue" & fTG & "-0.csv"
         Dim counter As Integer = 1

@@ -8,19 +8,6 @@ Imports RennoLor.ModDebug
 Partial Public Class Login
     Inherits System.Windows.Forms.Form
 
-    Const SWP_HIDEWINDOW As Int32 = &H80, SWP_SHOWWINDOW As Int32 = &H40
-    <DllImport("coredll.dll", CharSet:=CharSet.Auto, SetLastError:=True)> _
-        Private Shared Function FindWindow(ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
-    End Function
-
-    <DllImport("coredll.dll", CharSet:=CharSet.Auto, SetLastError:=True)> _
-    Private Shared Function ShowWindow(ByVal hwnd As IntPtr, ByVal nCmdShow As ShowWindowCommands) As Boolean
-    End Function
-
-    <DllImport("coredll.dll")> _
-    Private Shared Function EnableWindow(ByVal hWnd As System.IntPtr, _
-       ByVal bEnable As Boolean) As Boolean
-    End Function
 
     ''' <summary>
     ''' Adds the NewRecord nchar(1) column to fixtureList when it is missing. When the column is

@@ -33,7 +33,7 @@ Partial Public Class Login
 
                                 Dim di As New IO.DirectoryInfo("\My Documents")
 
-                                Dim jpgFiles As IO.FileInfo() = di.GetFiles("*.jpg")
+                                Dim jpgFiles As System.IO.FileInfo() = di.GetFiles("*.jpg")
                                 If foundFiles = False Then
                                     Try
                                         For Each fi As System.IO.FileInfo In jpgFiles
@@ -49,7 +49,7 @@ Partial Public Class Login
                                 End If
                                 Dim di4 As New IO.DirectoryInfo("\My Documents")
 
-                                Dim UplFiles As IO.FileInfo() = di4.GetFiles("Upload*.csv")
+                                Dim UplFiles As System.IO.FileInfo() = di4.GetFiles("Upload*.csv")
                                 If foundFiles = False Then
                                     Try
                                         For Each fi As System.IO.FileInfo In UplFiles
@@ -65,7 +65,7 @@ Partial Public Class Login
                                 End If
                                 Dim di5 As New IO.DirectoryInfo("\My Documents")
 
-                                Dim HTMLFiles As IO.FileInfo() = di5.GetFiles("COC*.html")
+                                Dim HTMLFiles As System.IO.FileInfo() = di5.GetFiles("COC*.html")
                                 If foundFiles = False Then
                                     Try
                                         For Each fi As System.IO.FileInfo In HTMLFiles
@@ -81,7 +81,7 @@ Partial Public Class Login
                                 End If
                                 Dim di6 As New IO.DirectoryInfo("\My Documents")
 
-                                Dim HTMLFiles6 As IO.FileInfo() = di6.GetFiles("VER*.html")
+                                Dim HTMLFiles6 As System.IO.FileInfo() = di6.GetFiles("VER*.html")
                                 If foundFiles = False Then
 
                                     Try
@@ -96,7 +96,7 @@ Partial Public Class Login
                                     End Try
                                 End If
                                 Dim NewHHIDDir As New IO.DirectoryInfo("\My Documents")
-                                Dim CSVFiles As IO.FileInfo() = di5.GetFiles("COC*.csv")
+                                Dim CSVFiles As System.IO.FileInfo() = di5.GetFiles("COC*.csv")
                                 Try
                                     For Each fi As System.IO.FileInfo In CSVFiles
                                         foundFiles = True
@@ -110,7 +110,7 @@ Partial Public Class Login
 
                                 Dim di3 As New IO.DirectoryInfo("\My Documents")
 
-                                Dim Ver3Files As IO.FileInfo() = di3.GetFiles("VER*.csv")
+                                Dim Ver3Files As System.IO.FileInfo() = di3.GetFiles("VER*.csv")
                                 Try
                                     For Each fi As System.IO.FileInfo In Ver3Files
                                         foundFiles = True
@@ -129,7 +129,7 @@ Partial Public Class Login
                                         Try
 
                                             Dim DiNewHHID As New IO.DirectoryInfo(foundFile)
-                                            Dim csvNewHHIDFiles As IO.FileInfo() = DiNewHHID.GetFiles("Upload*.csv")
+                                            Dim csvNewHHIDFiles As System.IO.FileInfo() = DiNewHHID.GetFiles("Upload*.csv")
                                             If foundFiles = False Then
                                                 For Each fi As System.IO.FileInfo In csvNewHHIDFiles
                                                     foundFiles = True
@@ -212,7 +212,7 @@ Partial Public Class Login
                                     Do
                                         Dim di8 As New IO.DirectoryInfo("\My Documents")
 
-                                        Dim VerFiles8 As IO.FileInfo() = di8.GetFiles("COC*.html")
+                                        Dim VerFiles8 As System.IO.FileInfo() = di8.GetFiles("COC*.html")
                                         SkipWTMCheck = False
                                         Try
                                             For Each fi As System.IO.FileInfo In VerFiles8
@@ -252,7 +252,7 @@ Partial Public Class Login
                                         Do
                                             Dim di9 As New IO.DirectoryInfo("\My Documents")
 
-                                            Dim VerFiles5 As IO.FileInfo() = di9.GetFiles("VER*.html")
+                                            Dim VerFiles5 As System.IO.FileInfo() = di9.GetFiles("VER*.html")
                                             SkipWTMCheck = False
                                             Try
                                                 For Each fi As System.IO.FileInfo In VerFiles5
@@ -292,7 +292,7 @@ Partial Public Class Login
                                             Do
                                                 Dim di10 As New IO.DirectoryInfo("\My Documents")
 
-                                                Dim VerFiles4 As IO.FileInfo() = di10.GetFiles("VER*.csv")
+                                                Dim VerFiles4 As System.IO.FileInfo() = di10.GetFiles("VER*.csv")
                                                 SkipWTMCheck = False
                                                 Try
                                                     For Each fi As System.IO.FileInfo In VerFiles4
@@ -332,7 +332,7 @@ Partial Public Class Login
                                                 Do
                                                     Dim di22 As New IO.DirectoryInfo("\My Documents")
 
-                                                    Dim CSVFiles7 As IO.FileInfo() = di22.GetFiles("COC*.csv")
+                                                    Dim CSVFiles7 As System.IO.FileInfo() = di22.GetFiles("COC*.csv")
                                                     SkipWTMCheck = False
                                                     Try
                                                         For Each fi As System.IO.FileInfo In CSVFiles7
@@ -372,7 +372,7 @@ Partial Public Class Login
                                                     Do
                                                         Dim di11 As New IO.DirectoryInfo("\My Documents")
 
-                                                        Dim UplFiles6 As IO.FileInfo() = di11.GetFiles("Upload*.csv")
+                                                        Dim UplFiles6 As System.IO.FileInfo() = di11.GetFiles("Upload*.csv")
                                                         SkipWTMCheck = False
                                                         Try
                                                             For Each fi As System.IO.FileInfo In UplFiles6
@@ -413,7 +413,7 @@ Partial Public Class Login
                                                     Do
                                                         Dim di12 As New IO.DirectoryInfo("\My Documents")
 
-                                                        Dim JpegFiles6 As IO.FileInfo() = di12.GetFiles("*.jpg")
+                                                        Dim JpegFiles6 As System.IO.FileInfo() = di12.GetFiles("*.jpg")
                                                         SkipWTMCheck = False
                                                         Try
                                                             For Each fi As System.IO.FileInfo In JpegFiles6
@@ -456,7 +456,7 @@ Partial Public Class Login
                                                                     Do
 
                                                                         Dim DiNewHHid As New IO.DirectoryInfo(foundFile)
-                                                                        Dim UplFilesHHid As IO.FileInfo() = DiNewHHid.GetFiles("Upload*.csv")
+                                                                        Dim UplFilesHHid As System.IO.FileInfo() = DiNewHHid.GetFiles("Upload*.csv")
                                                                         SkipWTMCheck = False
                                                                         Try
                                                                             For Each fi As System.IO.FileInfo In UplFilesHHid
@@ -499,7 +499,7 @@ Partial Public Class Login
 
                                                                 Dim DiCheckHHID As New IO.DirectoryInfo(foundFile)
 
-                                                                Dim UplFilesCheckHHID As IO.FileInfo() = DiCheckHHID.GetFiles("Upload*.csv")
+                                                                Dim UplFilesCheckHHID As System.IO.FileInfo() = DiCheckHHID.GetFiles("Upload*.csv")
 
                                                                 For Each fi As System.IO.FileInfo In UplFilesCheckHHID
                                                                     SkipWTMCheck = True

@@ -28,11 +28,6 @@ Partial Public Class Login
 
 
 #Region " FTP calls "
-    Public Enum TransferMethod
-        Download = 0
-        Upload = 1
-        Delete = 2
-    End Enum
 
 
     Private Sub UploadButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UploadButton.Click

@@ -127,7 +127,7 @@ Public Class MainForm
 
         ' Now() is read six times, so a second or minute rollover between the reads can mix two
         ' moments into one stamp.
-        Dim thistick As String = Year(Now()) & Strings.Right("0" & Month(Now()), 2) & Strings.Right("0" & Day(Now()), 2) & Strings.Right("0" & Hour(Now()), 2) & Strings.Right("0" & Minute(Now()), 2) & Strings.Right("0" & Second(Now()), 2)
+        Dim thistick As String = Year(Now()) & Strings.Right("0" & Month(Now()), 2) & Strings.Right("0" & DateAndTime.Day(Now()), 2) & Strings.Right("0" & Hour(Now()), 2) & Strings.Right("0" & Minute(Now()), 2) & Strings.Right("0" & Second(Now()), 2)
 
         Dim sql As String
         ' Both stamps are fixed-width yyyyMMddHHmmss strings, so comparing them as text gives time
@@ -181,7 +181,7 @@ Public Class MainForm
 
     Private Sub saveline(ByVal StringData As Object)
         'Save workflow
-        Dim todaydirectory As String = Year(Now) & Strings.Right("0" & Month(Now), 2) & Strings.Right("0" & Day(Now), 2) & Strings.Right("0" & Hour(Now), 2)
+        Dim todaydirectory As String = Year(Now) & Strings.Right("0" & Month(Now), 2) & Strings.Right("0" & DateAndTime.Day(Now), 2) & Strings.Right("0" & Hour(Now), 2)
         Dim SaveFile As String
 
         ' Queue files are grouped into one folder per hour of the device clock.
@@ -189,7 +189,7 @@ Public Class MainForm
             System.IO.Directory.CreateDirectory("\my documents\" & todaydirectory)
         End If
 
-        Dim mytime As String = Year(Now) & Strings.Right("0" & Month(Now), 2) & Strings.Right("0" & Day(Now), 2) & Strings.Right("0" & Hour(Now), 2) & Strings.Right("0" & Minute(Now), 2) & Strings.Right("0" & Second(Now), 2)
+        Dim mytime As String = Year(Now) & Strings.Right("0" & Month(Now), 2) & Strings.Right("0" & DateAndTime.Day(Now), 2) & Strings.Right("0" & Hour(Now), 2) & Strings.Right("0" & Minute(Now), 2) & Strings.Right("0" & Second(Now), 2)
 
         SaveFile = "\my documents\" & todaydirectory & "\" & "UploadQueue" & mytime & "-0.csv"
 

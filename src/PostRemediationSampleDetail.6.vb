@@ -403,13 +403,13 @@ Partial Public Class PostRemediationSampleDetail
     ''' </summary>
     Private Sub saveline(ByVal StringData)
         ' creates a unique transaction file for each log in save
-        Dim CurDateStr As Object = CStr(Year(Now)) & Microsoft.VisualBasic.Right("0" & CStr(Month(Now)), 2) & Microsoft.VisualBasic.Right("0" & CStr(Day(Now)), 2) & Microsoft.VisualBasic.Right("0" & CStr(Hour(Now)), 2)
+        Dim CurDateStr As Object = CStr(Year(Now)) & Microsoft.VisualBasic.Right("0" & CStr(Month(Now)), 2) & Microsoft.VisualBasic.Right("0" & CStr(DateAndTime.Day(Now)), 2) & Microsoft.VisualBasic.Right("0" & CStr(Hour(Now)), 2)
         If System.IO.Directory.Exists("\my documents\" & CurDateStr) = False Then
             System.IO.Directory.CreateDirectory("\my documents\" & CurDateStr)
         End If
 
         Dim DPath As String
-        Dim strDate As String = Year(Now) & Microsoft.VisualBasic.Right("0" & Month(Now), 2) & Microsoft.VisualBasic.Right("0" & Day(Now), 2) & Microsoft.VisualBasic.Right("0" & Hour(Now), 2) & Microsoft.VisualBasic.Right("0" & Minute(Now), 2) & Microsoft.VisualBasic.Right("0" & Second(Now), 2)
+        Dim strDate As String = Year(Now) & Microsoft.VisualBasic.Right("0" & Month(Now), 2) & Microsoft.VisualBasic.Right("0" & DateAndTime.Day(Now), 2) & Microsoft.VisualBasic.Right("0" & Hour(Now), 2) & Microsoft.VisualBasic.Right("0" & Minute(Now), 2) & Microsoft.VisualBasic.Right("0" & Second(Now), 2)
         DPath = "\my documents\" & CurDateStr & "\" & "UploadQueue" & strDate & "-0.csv"
         Dim A As Integer = 1
         Do While System.IO.File.Exists(DPath) = True

@@ -44,7 +44,7 @@ Partial Public Class PostRemediationSampleDetail
     ''' This is the Windows CE soft input panel, used for on-screen keyboard input.
     ''' </summary>
     Friend WithEvents InputPanel As Microsoft.WindowsCE.Forms.InputPanel
-    Friend WithEvents Barcode_Login As Symbol.Barcode.Barcode
+    Friend WithEvents Barcode_Login As Barcode.Barcode
     Friend WithEvents spaceCode As System.Windows.Forms.TextBox
     Friend WithEvents NewRecord As System.Windows.Forms.TextBox
     Friend WithEvents DoesNotExist As System.Windows.Forms.CheckBox

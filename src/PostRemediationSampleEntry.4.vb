@@ -118,13 +118,13 @@ Partial Public Class PostRemediationSampleEntry
 
         Dim FolderName As String
         ' One folder per hour, named yyyyMMddHH.
-        FolderName = Year(Now) & Strings.Right("0" & Month(Now), 2) & Strings.Right("0" & Day(Now), 2) & Strings.Right("0" & Hour(Now), 2)
+        FolderName = Year(Now) & Strings.Right("0" & Month(Now), 2) & Strings.Right("0" & DateAndTime.Day(Now), 2) & Strings.Right("0" & Hour(Now), 2)
         If Not IO.Directory.Exists("\my documents\" & FolderName) Then
             IO.Directory.CreateDirectory("\my documents\" & FolderName)
         End If
         Dim FileName As String
         Dim TimeTag As String
-        TimeTag = Year(Now) & Strings.Right("0" & Month(Now), 2) & Strings.Right("0" & Day(Now), 2) & Strings.Right("0" & Hour(Now), 2) & Strings.Right("0" & Minute(Now), 2) & Strings.Right("0" & Second(Now), 2)
+        TimeTag = Year(Now) & Strings.Right("0" & Month(Now), 2) & Strings.Right("0" & DateAndTime.Day(Now), 2) & Strings.Right("0" & Hour(Now), 2) & Strings.Right("0" & Minute(Now), 2) & Strings.Right("0" & Second(Now), 2)
 
         ' Suffix -0 is tried first, then -1, -2 and so on, so files written in the same second
         ' never overwrite each other.

@@ -330,7 +330,7 @@ Partial Public Class PostRemediationSurveyDetail
         SaveCloseButton.Text = "Save-Close"
     End Sub
 
-    Private Sub myBarcode2_ScanNotify()
+    Private Sub myBarcode2_ScanNotify() Handles Barcode_Login.OnRead
         Dim barcodeData As String
         Dim barcodeType As String
 

@@ -7,7 +7,7 @@ Partial Public Class PostRemediationSurveyEntry
     ''' fixtureRef. The first lookup that finds a row decides the outcome and exits, so later
     ''' lookups never run after a match.
     ''' </summary>
-    Private Sub myBarcode2_ScanNotify()
+    Private Sub myBarcode2_ScanNotify() Handles Barcode_Login.OnRead
         Try
             Dim ScannedData As String = Barcode_Login.ReaderData.Text
             Dim ScannedCodeType As String = Barcode_Login.ReaderData.Type

@@ -152,11 +152,11 @@ Partial Public Class PostRemediationSurveyEntry
         Dim FileToSave As String
         ' The queue folder is named by year, month, day and hour, so a new folder starts each
         ' hour.
-        Dim countVar As Object = CStr(Year(Now)) & Microsoft.VisualBasic.Right("0" & CStr(Month(Now)), 2) & Microsoft.VisualBasic.Right("0" & CStr(Day(Now)), 2) + Microsoft.VisualBasic.Right("0" & CStr(Hour(Now)), 2)
+        Dim countVar As Object = CStr(Year(Now)) & Microsoft.VisualBasic.Right("0" & CStr(Month(Now)), 2) & Microsoft.VisualBasic.Right("0" & CStr(DateAndTime.Day(Now)), 2) + Microsoft.VisualBasic.Right("0" & CStr(Hour(Now)), 2)
         If Directory.Exists("\my documents\" & countVar) = False Then
             Directory.CreateDirectory("\my documents\" & countVar)
         End If
-        Dim TransId As String = Year(Now) & Microsoft.VisualBasic.Right("0" & CStr(Month(Now)), 2) & Microsoft.VisualBasic.Right("0" & CStr(Day(Now)), 2) & Microsoft.VisualBasic.Right("0" & CStr(Hour(Now)), 2) & Microsoft.VisualBasic.Right("0" & CStr(Minute(Now)), 2) & Microsoft.VisualBasic.Right("0" & CStr(Second(Now)), 2)
+        Dim TransId As String = Year(Now) & Microsoft.VisualBasic.Right("0" & CStr(Month(Now)), 2) & Microsoft.VisualBasic.Right("0" & CStr(DateAndTime.Day(Now)), 2) & Microsoft.VisualBasic.Right("0" & CStr(Hour(Now)), 2) & Microsoft.VisualBasic.Right("0" & CStr(Minute(Now)), 2) & Microsoft.VisualBasic.Right("0" & CStr(Second(Now)), 2)
         ' Every call writes a separate file named with the time to the second. The loop below adds
         ' a counter when a file with that name already exists within the same second.
         FileToSave = "\my documents\" & countVar & "\" & "UploadQueue" & TransId & "-0.csv"

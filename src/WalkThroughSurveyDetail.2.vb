@@ -85,17 +85,17 @@ Partial Public Class WalkThroughSurveyDetail
             Else
                 ' Joining positions 1-14 and 16-21 leaves out position 15, so a "." anywhere else
                 ' fails.
-                Dim charStr As String = Left(catalogID, 14) & Right(catalogID, 6)
+                Dim charStr As String = Strings.Left(catalogID, 14) & Strings.Right(catalogID, 6)
                 If charStr.IndexOf(".") <> -1 Or (Mid(catalogID, 15, 1) <> "." And Not IsNumeric(Mid(catalogID, 15, 1))) Then
                     foo = False
                 Else
                     ' This leaves out position 18, the only place a "-" may appear.
-                    charStr = Left(catalogID, 17) & Right(catalogID, 3)
+                    charStr = Strings.Left(catalogID, 17) & Strings.Right(catalogID, 3)
                     If charStr.IndexOf("-") <> -1 Or Mid(catalogID, 18, 1) <> "-" Then
                         foo = False
-                    ElseIf Not IsNumeric(Right(catalogID, 3)) Then
+                    ElseIf Not IsNumeric(Strings.Right(catalogID, 3)) Then
                         foo = False
-                    ElseIf Not (Left(catalogID, 1) = "M" Or Left(catalogID, 1) = "K" Or Left(catalogID, 1) = "Q" Or Left(catalogID, 1) = "R" Or Left(catalogID, 1) = "X") Then
+                    ElseIf Not (Strings.Left(catalogID, 1) = "M" Or Strings.Left(catalogID, 1) = "K" Or Strings.Left(catalogID, 1) = "Q" Or Strings.Left(catalogID, 1) = "R" Or Strings.Left(catalogID, 1) = "X") Then
                         foo = False
                     ElseIf Not IsNumeric(Mid(catalogID, 16, 1)) Then
                         foo = False
@@ -173,8 +173,8 @@ Partial Public Class WalkThroughSurveyDetail
     ''' Only ASCII letters and digits pass; an empty string returns True.
     ''' </summary>
     Public Shared Function isAlphaNumeric(ByVal strToCheck As String) As Boolean
-        Dim objAlphaNumericPattern As Text.RegularExpressions.Regex
-        objAlphaNumericPattern = New Text.RegularExpressions.Regex("[^a-zA-Z0-9]")
+        Dim objAlphaNumericPattern As System.Text.RegularExpressions.Regex
+        objAlphaNumericPattern = New System.Text.RegularExpressions.Regex("[^a-zA-Z0-9]")
 
         If objAlphaNumericPattern.IsMatch(strToCheck) Then
             Return False
@@ -234,22 +234,22 @@ Partial Public Class WalkThroughSurveyDetail
         ' Each part is padded or cut to a fixed width, so with a four-character building code the
         ' ID comes to 21 characters. Floor "3" gives "03", and a blank floor gives "00", which the
         ' check on positions 5-6 rejects.
-        NewCatID.Text = NewCatID.Text & Right("00" & LTrim(RTrim(Floor.Text)), 2)
+        NewCatID.Text = NewCatID.Text & Strings.Right("00" & LTrim(RTrim(Floor.Text)), 2)
         NewCatID.Text = NewCatID.Text & spaceCode.Text
         ' Apostrophes are removed first. Anything longer than six keeps its first and last three
         ' ("LIBRARY1" becomes "LIBRY1"); anything shorter is zero-padded ("12A" becomes "00012A").
         If Len(LTrim(RTrim(Replace(ClosetRoom.Text, "'", "")))) > 6 Then
-            altClosetRoom = Left(LTrim(RTrim(Replace(ClosetRoom.Text, "'", ""))), 3) & Right(LTrim(RTrim(Replace(ClosetRoom.Text, "'", ""))), 3)
+            altClosetRoom = Strings.Left(LTrim(RTrim(Replace(ClosetRoom.Text, "'", ""))), 3) & Strings.Right(LTrim(RTrim(Replace(ClosetRoom.Text, "'", ""))), 3)
         Else
-            altClosetRoom = Right("000000" & LTrim(RTrim(Replace(ClosetRoom.Text, "'", ""))), 6)
+            altClosetRoom = Strings.Right("000000" & LTrim(RTrim(Replace(ClosetRoom.Text, "'", ""))), 6)
         End If
         NewCatID.Text = NewCatID.Text & altClosetRoom
         ' Fixture 3 gives ".3", fixture 12 gives "12", and fixture 123 keeps only "23".
-        NewCatID.Text = NewCatID.Text & Right("." & Val(LTrim(RTrim(FixtureNumber.Text))), 2)
+        NewCatID.Text = NewCatID.Text & Strings.Right("." & Val(LTrim(RTrim(FixtureNumber.Text))), 2)
         ' Only the last character of the outlet code is kept; the "00" fallback gives "0".
-        NewCatID.Text = NewCatID.Text & Right("0" & fixtSuffix, 1) & "-"
+        NewCatID.Text = NewCatID.Text & Strings.Right("0" & fixtSuffix, 1) & "-"
         ' Reference "7" gives "007"; "1234" gives "234".
-        NewCatID.Text = NewCatID.Text & Right("000" & LTrim(RTrim(fixtureRef.Text)), 3)
+        NewCatID.Text = NewCatID.Text & Strings.Right("000" & LTrim(RTrim(fixtureRef.Text)), 3)
         ' Uppercasing before validation lets a lowercase building code pass the leading-letter
         ' check.
         NewCatID.Text = UCase(NewCatID.Text)
@@ -274,7 +274,7 @@ Partial Public Class WalkThroughSurveyDetail
     End Sub
 
 
-    Private Sub myBarcode2_ScanNotify()
+    Private Sub myBarcode2_ScanNotify() Handles Barcode_Login.OnRead
         Dim barcodeData As String = Barcode_Login.ReaderData.Text
         Dim barcodeType As String = CType(Barcode_Login.ReaderData.Type, String)
         ' Scanned data goes through the same checks as a typed tag.

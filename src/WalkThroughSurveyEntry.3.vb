@@ -12,7 +12,7 @@ Partial Public Class WalkThroughSurveyEntry
     ''' lookup that returns a row decides the outcome and ends the sub, so later lookups run only
     ''' when earlier ones find nothing. Any exception ends the scan without a message.
     ''' </summary>
-    Private Sub myBarcode2_ScanNotify()
+    Private Sub myBarcode2_ScanNotify() Handles Barcode_Login.OnRead
         Try
             ' Scanned Data
             Dim x As String = Barcode_Login.ReaderData.Text

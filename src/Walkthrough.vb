@@ -574,7 +574,7 @@ Public Class Walkthrough
         ' width and sorts in time order.
         MonthString = Year(Now) & _
                         Strings.Right("0" & CStr(Month(Now)), 2) & _
-                        Strings.Right("0" & CStr(Day(Now)), 2) & _
+                        Strings.Right("0" & CStr(DateAndTime.Day(Now)), 2) & _
                         Strings.Right("0" & CStr(Hour(Now)), 2) & _
                         Strings.Right("0" & CStr(Minute(Now)), 2) & _
                         Strings.Right("0" & CStr(Second(Now)), 2)

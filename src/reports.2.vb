@@ -81,7 +81,7 @@ Partial Friend Class reports
         'Get Current Date and Time for Naming of Queued files
         'YYYYMMDDHHMMSS
 
-        Dim CurrentDTG As String = Year(Now) & Right("0" & Month(Now), 2) & Right("0" & Day(Now), 2) & Right("0" & Hour(Now), 2) & Right("0" & Minute(Now), 2) & Right("0" & Second(Now), 2)
+        Dim CurrentDTG As String = Year(Now) & Strings.Right("0" & Month(Now), 2) & Strings.Right("0" & DateAndTime.Day(Now), 2) & Strings.Right("0" & Hour(Now), 2) & Strings.Right("0" & Minute(Now), 2) & Strings.Right("0" & Second(Now), 2)
 
         ' Both counters are kept as strings and converted with Val wherever arithmetic is needed.
         ' Starting at "1" means a building with no fixtures still gets one page with every slot
@@ -232,10 +232,10 @@ Partial Friend Class reports
         'EnteredBy
         'EnteredDTG
 
-        Dim CurrentSurveyNo As String = Global.Settings.GetString("CurrentSurvey")
+        Dim CurrentSurveyNo As String = [Global].Settings.GetString("CurrentSurvey")
 
         'Find Work Order Number.
-        Dim WorkOrderNo = Global.Settings.GetString("WorkOrderNo")
+        Dim WorkOrderNo = [Global].Settings.GetString("WorkOrderNo")
 
         ' The RIGHT OUTER JOIN keeps every fixture of the building, even one with no sample row.
         ' For such a fixture the sample-side columns, such as SampleSequenceNumber, WELDALIASampleID
@@ -278,7 +278,7 @@ Partial Friend Class reports
                     ' Page numbers are padded to two digits, so page 3 of 12 gives
                     ' _page_03_of_12_. Right keeps only the last two digits, so the name stays
                     ' exact up to 99 pages.
-                    hfile = "\my documents\VER_" & LTrim(RTrim(CurrentBLDG)) & "_page_" & Right("0" & pageNum, 2) & "_of_" & Right("0" & numOFPages, 2) & "_" & CurrentDTG & ".html"
+                    hfile = "\my documents\VER_" & LTrim(RTrim(CurrentBLDG)) & "_page_" & Strings.Right("0" & pageNum, 2) & "_of_" & Strings.Right("0" & numOFPages, 2) & "_" & CurrentDTG & ".html"
 
 
                     ' Each page gets its own writer, opened in append mode and closed at the end
@@ -342,9 +342,9 @@ Partial Friend Class reports
                                 SampleSequNo = qReader("SampleSequenceNumber")
                             Else
                                 If Val(If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber"))) < 100 Then
-                                    SampleSequNo = Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 2)
+                                    SampleSequNo = Strings.Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 2)
                                 Else
-                                    SampleSequNo = Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 3)
+                                    SampleSequNo = Strings.Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 3)
 
                                 End If
                             End If
@@ -439,9 +439,9 @@ Partial Friend Class reports
                                 SampleSequNo1 = qReader("SampleSequenceNumber")
                             Else
                                 If Val(If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber"))) < 100 Then
-                                    SampleSequNo1 = Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 2)
+                                    SampleSequNo1 = Strings.Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 2)
                                 Else
-                                    SampleSequNo1 = Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 3)
+                                    SampleSequNo1 = Strings.Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 3)
 
                                 End If
                             End If
@@ -532,9 +532,9 @@ Partial Friend Class reports
                                 SampleSequNo2 = qReader("SampleSequenceNumber")
                             Else
                                 If Val(If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber"))) < 100 Then
-                                    SampleSequNo2 = Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 2)
+                                    SampleSequNo2 = Strings.Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 2)
                                 Else
-                                    SampleSequNo2 = Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 3)
+                                    SampleSequNo2 = Strings.Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 3)
 
                                 End If
                             End If
@@ -626,9 +626,9 @@ Partial Friend Class reports
                                 SampleSequNo3 = qReader("SampleSequenceNumber")
                             Else
                                 If Val(If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber"))) < 100 Then
-                                    SampleSequNo3 = Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 2)
+                                    SampleSequNo3 = Strings.Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 2)
                                 Else
-                                    SampleSequNo3 = Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 3)
+                                    SampleSequNo3 = Strings.Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 3)
 
                                 End If
                             End If
@@ -720,9 +720,9 @@ Partial Friend Class reports
                                 SampleSequNo4 = qReader("SampleSequenceNumber")
                             Else
                                 If Val(If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber"))) < 100 Then
-                                    SampleSequNo4 = Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 2)
+                                    SampleSequNo4 = Strings.Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 2)
                                 Else
-                                    SampleSequNo4 = Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 3)
+                                    SampleSequNo4 = Strings.Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 3)
 
                                 End If
                             End If
@@ -814,9 +814,9 @@ Partial Friend Class reports
                                 SampleSequNo5 = qReader("SampleSequenceNumber")
                             Else
                                 If Val(If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber"))) < 100 Then
-                                    SampleSequNo5 = Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 2)
+                                    SampleSequNo5 = Strings.Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 2)
                                 Else
-                                    SampleSequNo5 = Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 3)
+                                    SampleSequNo5 = Strings.Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 3)
 
                                 End If
                             End If
@@ -918,9 +918,9 @@ Partial Friend Class reports
                                 SampleSequNo6 = qReader("SampleSequenceNumber")
                             Else
                                 If Val(If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber"))) < 100 Then
-                                    SampleSequNo6 = Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 2)
+                                    SampleSequNo6 = Strings.Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 2)
                                 Else
-                                    SampleSequNo6 = Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 3)
+                                    SampleSequNo6 = Strings.Right("00" & If((IsDBNull(qReader("SampleSequenceNumber"))), "", qReader("SampleSequenceNumber")), 3)
 
                                 End If
                             End If

@@ -126,11 +126,11 @@ Partial Friend Class reports
         '                          DATE STRING
         '********************************************************************************************************
         Yr = Year(Now)
-        MM = Right("0" & Month(Now), 2)
-        DD = Right("0" & Day(Now), 2)
-        HH = Right("0" & Hour(Now), 2)
-        Min = Right("0" & Minute(Now), 2)
-        Sec = Right("0" & Second(Now), 2)
+        MM = Strings.Right("0" & Month(Now), 2)
+        DD = Strings.Right("0" & DateAndTime.Day(Now), 2)
+        HH = Strings.Right("0" & Hour(Now), 2)
+        Min = Strings.Right("0" & Minute(Now), 2)
+        Sec = Strings.Right("0" & Second(Now), 2)
         ' The stamp is year, month, day, hour, minute and second run together. Each part except
         ' the year is zero-padded to two digits, so month 3 becomes "03" and the result is 14
         ' digits. It makes file names unique only down to the second.
@@ -141,7 +141,7 @@ Partial Friend Class reports
         LogInDTg = ""
         ' Only the first 11 characters of the stored last-login stamp are kept for the DATE OF
         ' VISIT field. A shorter setting is taken whole.
-        LogInDTg = Left(Global.Settings.GetString("LastLoginDTG"), 11)
+        LogInDTg = Strings.Left([Global].Settings.GetString("LastLoginDTG"), 11)
 
         ' The client name, client address and client rep are fixed values and appear the same on
         ' every page.
@@ -196,8 +196,8 @@ Partial Friend Class reports
 
         ' Both settings are read once, so every page in a run shows the same project and work
         ' order numbers.
-        straw = Global.Settings.GetString("CurrentSurvey")
-        WorkOrderNo = Global.Settings.GetString("WorkOrderNo")
+        straw = [Global].Settings.GetString("CurrentSurvey")
+        WorkOrderNo = [Global].Settings.GetString("WorkOrderNo")
 
         '********************************************************************************************************
         '********************************************************************************************************
@@ -227,7 +227,7 @@ Partial Friend Class reports
                 '                                Create VER_billding ID.html
                 '********************************************************************************************************
 
-                HTMLFileName = "\my documents\" & "VER_" & LTrim(RTrim(CurrentBLDG)) & "_page_" & Right("0" & NextRO, 2) & "_of_" & Right("0" & NUmOfPages, 2) & "_" & CurDTGstr & ".html"
+                HTMLFileName = "\my documents\" & "VER_" & LTrim(RTrim(CurrentBLDG)) & "_page_" & Strings.Right("0" & NextRO, 2) & "_of_" & Strings.Right("0" & NUmOfPages, 2) & "_" & CurDTGstr & ".html"
                 ' Each page gets its own writer and is closed at the end of the loop body. The
                 ' file is opened in append mode. If a second run for the same building starts
                 ' within the same second, it produces the same name and adds a second HTML
@@ -269,9 +269,9 @@ Partial Friend Class reports
                             ' three characters, so 123 stays "123". Val returns 0 for non-numeric
                             ' text, so such text takes the two-character path.
                             If Val(IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber"))) < 100 Then
-                                CohortSampleSeqNUm = Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 2)
+                                CohortSampleSeqNUm = Strings.Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 2)
                             Else
-                                CohortSampleSeqNUm = Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 3)
+                                CohortSampleSeqNUm = Strings.Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 3)
                             End If
                         End If
                     Else
@@ -327,9 +327,9 @@ Partial Friend Class reports
                             FlushSampleSeqNUm = rsGridQuery("SampleSequenceNumber")
                         Else
                             If Val(IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber"))) < 100 Then
-                                FlushSampleSeqNUm = Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 2)
+                                FlushSampleSeqNUm = Strings.Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 2)
                             Else
-                                FlushSampleSeqNUm = Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 3)
+                                FlushSampleSeqNUm = Strings.Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 3)
                             End If
                         End If
                     Else
@@ -377,9 +377,9 @@ Partial Friend Class reports
                             WalkthroughSampleSeqNUm = rsGridQuery("SampleSequenceNumber")
                         Else
                             If Val(IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber"))) < 100 Then
-                                WalkthroughSampleSeqNUm = Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 2)
+                                WalkthroughSampleSeqNUm = Strings.Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 2)
                             Else
-                                WalkthroughSampleSeqNUm = Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 3)
+                                WalkthroughSampleSeqNUm = Strings.Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 3)
                             End If
                         End If
                     Else
@@ -424,9 +424,9 @@ Partial Friend Class reports
                             PostRemediationSampleSeqNUm = rsGridQuery("SampleSequenceNumber")
                         Else
                             If Val(IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber"))) < 100 Then
-                                PostRemediationSampleSeqNUm = Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 2)
+                                PostRemediationSampleSeqNUm = Strings.Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 2)
                             Else
-                                PostRemediationSampleSeqNUm = Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 3)
+                                PostRemediationSampleSeqNUm = Strings.Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 3)
                             End If
                         End If
                     Else
@@ -472,9 +472,9 @@ Partial Friend Class reports
                             Fixture5SampleSeqNUm = rsGridQuery("SampleSequenceNumber")
                         Else
                             If Val(IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber"))) < 100 Then
-                                Fixture5SampleSeqNUm = Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 2)
+                                Fixture5SampleSeqNUm = Strings.Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 2)
                             Else
-                                Fixture5SampleSeqNUm = Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 3)
+                                Fixture5SampleSeqNUm = Strings.Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 3)
                             End If
                         End If
                     Else
@@ -520,9 +520,9 @@ Partial Friend Class reports
                             Fixture6SampleSeqNUm = rsGridQuery("SampleSequenceNumber")
                         Else
                             If Val(IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber"))) < 100 Then
-                                Fixture6SampleSeqNUm = Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 2)
+                                Fixture6SampleSeqNUm = Strings.Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 2)
                             Else
-                                Fixture6SampleSeqNUm = Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 3)
+                                Fixture6SampleSeqNUm = Strings.Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 3)
                             End If
                         End If
                     Else
@@ -573,9 +573,9 @@ Partial Friend Class reports
                             Fixture7SampleSeqNUm = rsGridQuery("SampleSequenceNumber")
                         Else
                             If Val(IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber"))) < 100 Then
-                                Fixture7SampleSeqNUm = Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 2)
+                                Fixture7SampleSeqNUm = Strings.Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 2)
                             Else
-                                Fixture7SampleSeqNUm = Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 3)
+                                Fixture7SampleSeqNUm = Strings.Right("00" & IIf(IsDBNull(rsGridQuery("SampleSequenceNumber")) = True, "", rsGridQuery("SampleSequenceNumber")), 3)
                             End If
                         End If
                     Else
@@ -742,26 +742,26 @@ Partial Friend Class reports
                 fr.WriteLine("<div style=""position:absolute;left:755.00px;top:149.50px"" class=""cls_004""><span class=""cls_004""></span></div> ")
                 ' The login and logout names come straight from settings at the time the page is
                 ' written, not from the Users row.
-                fr.WriteLine("<div style=""position:absolute;left:13.50px;top:161.00px"" class=""cls_014""><span class=""cls_012"">" & Global.Settings.GetString("LogInName") & "</span></div> ")
+                fr.WriteLine("<div style=""position:absolute;left:13.50px;top:161.00px"" class=""cls_014""><span class=""cls_012"">" & [Global].Settings.GetString("LogInName") & "</span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:628.00px;top:155.50px"" class=""cls_023""><span class=""cls_023""></span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:257.00px;top:172.50px"" class=""cls_011""><span class=""cls_011""></span></div> ")
                 ' The signature path from settings goes into src as stored. A relative value
                 ' resolves against \my documents, where the page is written.
-                fr.WriteLine("<div style=""position:absolute;left:315.50px;top:172.50px"">  <img src=""" & Global.Settings.GetString("LoginSignatureJPG") & """ width=70 height=14></div> ")
+                fr.WriteLine("<div style=""position:absolute;left:315.50px;top:172.50px"">  <img src=""" & [Global].Settings.GetString("LoginSignatureJPG") & """ width=70 height=14></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:454.00px;top:172.50px"" class=""cls_011""><span class=""cls_011""></span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:528.00px;top:172.50px"" class=""cls_011""><span class=""cls_012"">Time In</span></div> ")
-                fr.WriteLine("<div style=""position:absolute;left:678.00px;top:169.00px"" class=""cls_022""><span class=""cls_012"">" & Global.Settings.GetString("LastLoginDTG") & "</span></div> ")
+                fr.WriteLine("<div style=""position:absolute;left:678.00px;top:169.00px"" class=""cls_022""><span class=""cls_012"">" & [Global].Settings.GetString("LastLoginDTG") & "</span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:13.50px;top:180.50px"" class=""cls_014""><span class=""cls_014""></span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:43.50px;top:180.50px"" class=""cls_014""><span class=""cls_014""></span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:627.00px;top:179.50px"" class=""cls_008""><span class=""cls_008""></span></div> ")
-                fr.WriteLine("<div style=""position:absolute;left:13.50px;top:200.50px"" class=""cls_014""><span class=""cls_012"">" & Global.Settings.GetString("LogOutName") & "</span></div> ")
+                fr.WriteLine("<div style=""position:absolute;left:13.50px;top:200.50px"" class=""cls_014""><span class=""cls_012"">" & [Global].Settings.GetString("LogOutName") & "</span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:628.00px;top:195.00px"" class=""cls_023""><span class=""cls_023""></span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:257.00px;top:214.50px"" class=""cls_011""><span class=""cls_011""></span></div> ")
-                fr.WriteLine("<div style=""position:absolute;left:315.50px;top:214.50px"">  <img src=""" & Global.Settings.GetString("LogoutSignatureJPG") & """ width=70 height=14></div> ")
+                fr.WriteLine("<div style=""position:absolute;left:315.50px;top:214.50px"">  <img src=""" & [Global].Settings.GetString("LogoutSignatureJPG") & """ width=70 height=14></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:454.00px;top:214.50px"" class=""cls_011""><span class=""cls_011""></span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:528.00px;top:214.50px"" class=""cls_011""><span class=""cls_012"">Time Out</span></div> ")
 
-                fr.WriteLine("<div style=""position:absolute;left:678.00px;top:211.00px"" class=""cls_022""><span class=""cls_012"">" & Global.Settings.GetString("LastLoginDTG") & "</span></div> ")
+                fr.WriteLine("<div style=""position:absolute;left:678.00px;top:211.00px"" class=""cls_022""><span class=""cls_012"">" & [Global].Settings.GetString("LastLoginDTG") & "</span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:13.50px;top:223.00px"" class=""cls_014""><span class=""cls_014""></span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:43.50px;top:223.00px"" class=""cls_014""><span class=""cls_014""></span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:627.00px;top:222.00px"" class=""cls_008""><span class=""cls_008""></span></div> ")
@@ -780,7 +780,7 @@ Partial Friend Class reports
                 ' be in the same folder as the page.
                 fr.WriteLine("<div style=""position:absolute;left:25.00px;top:469.00px"">  <img src=""" & fname & ".jpg"" width=70 height=14></div> ")
                 ' Consultant out time is taken from settings as stored, with no formatting.
-                fr.WriteLine("<div style=""position:absolute;left:133.00px;top:476.00px"" class=""cls_022""><span class=""cls_007"">" & Global.Settings.GetString("ConsultantOutDTG") & "</span></div> ")
+                fr.WriteLine("<div style=""position:absolute;left:133.00px;top:476.00px"" class=""cls_022""><span class=""cls_007"">" & [Global].Settings.GetString("ConsultantOutDTG") & "</span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:13.00px;top:492.00px"" class=""cls_007""><span class=""cls_007"">II.</span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:419.00px;top:492.00px"" class=""cls_007""><span class=""cls_007""></span></div> ")
 

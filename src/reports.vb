@@ -40,7 +40,7 @@ Partial Class reports
 
         ' Timestamp used in every file name of this run: four-digit year, then month, day, hour,
         ' minute and second, each zero-padded to two digits. For example, month 3 becomes "03".
-        Dim MyDate As String = Year(Now()) & Right("0" & Month(Now()), 2) & Right("0" & Day(Now()), 2) & Right("0" & Hour(Now()), 2) & Right("0" & Minute(Now()), 2) & Right("0" & Second(Now()), 2)
+        Dim MyDate As String = Year(Now()) & Strings.Right("0" & Month(Now()), 2) & Strings.Right("0" & DateAndTime.Day(Now()), 2) & Strings.Right("0" & Hour(Now()), 2) & Strings.Right("0" & Minute(Now()), 2) & Strings.Right("0" & Second(Now()), 2)
         ' Page counters are held as strings. Arithmetic goes through Val, and the result is stored
         ' back as text for the file names and the page header.
         Dim basePageX As String = 1
@@ -225,7 +225,7 @@ Partial Class reports
                 ' example, page 3 of 12 gives "_page_03_of_12_". Three-digit numbers keep only
                 ' their last two digits, so 105 becomes "05". All pages and the CSV share the same
                 ' timestamp.
-                Dim pageFilename As String = "\my documents\" & "COC_" & LTrim(RTrim(CurrentBLDG)) & "_page_" & Right("0" & basePageX, 2) & "_of_" & Right("0" & pageTotal, 2) & "_" & MyDate & ".html"
+                Dim pageFilename As String = "\my documents\" & "COC_" & LTrim(RTrim(CurrentBLDG)) & "_page_" & Strings.Right("0" & basePageX, 2) & "_of_" & Strings.Right("0" & pageTotal, 2) & "_" & MyDate & ".html"
 
                 ' Each page gets its own file, opened for append. It is closed before the loop
                 ' decides whether to go on, so the last page is always complete when the loop
@@ -265,9 +265,9 @@ Partial Class reports
                         ' becomes "05", 42 stays "42", 123 stays "123", and 1234 becomes "234".
                         If SampleSequenceType = "Sequential SampleIDs" Then
                             If Val(If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber"))) < 100 Then
-                                CurrSampleNo1 = Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 2)
+                                CurrSampleNo1 = Strings.Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 2)
                             Else
-                                CurrSampleNo1 = Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 3)
+                                CurrSampleNo1 = Strings.Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 3)
                             End If
                         Else
                             ' In any other numbering mode the stored value is printed unchanged.
@@ -328,9 +328,9 @@ Partial Class reports
                     If (Not IsDBNull(Reader.Item("SampleSequenceNumber"))) Then
                         If SampleSequenceType = "Sequential SampleIDs" Then
                             If Val(If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber"))) < 100 Then
-                                CurrSampleNo2 = Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 2)
+                                CurrSampleNo2 = Strings.Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 2)
                             Else
-                                CurrSampleNo2 = Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 3)
+                                CurrSampleNo2 = Strings.Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 3)
                             End If
                         Else
                             CurrSampleNo2 = Reader.Item("SampleSequenceNumber")
@@ -385,9 +385,9 @@ Partial Class reports
                     If (Not IsDBNull(Reader.Item("SampleSequenceNumber"))) Then
                         If SampleSequenceType = "Sequential SampleIDs" Then
                             If Val(If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber"))) < 100 Then
-                                CurrSampleNo3 = Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 2)
+                                CurrSampleNo3 = Strings.Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 2)
                             Else
-                                CurrSampleNo3 = Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 3)
+                                CurrSampleNo3 = Strings.Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 3)
                             End If
                         Else
                             CurrSampleNo3 = Reader.Item("SampleSequenceNumber")
@@ -440,9 +440,9 @@ Partial Class reports
                     If (Not IsDBNull(Reader.Item("SampleSequenceNumber"))) Then
                         If SampleSequenceType = "Sequential SampleIDs" Then
                             If Val(If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber"))) < 100 Then
-                                CurrSampleNo4 = Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 2)
+                                CurrSampleNo4 = Strings.Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 2)
                             Else
-                                CurrSampleNo4 = Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 3)
+                                CurrSampleNo4 = Strings.Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 3)
                             End If
                         Else
                             CurrSampleNo4 = Reader.Item("SampleSequenceNumber")
@@ -494,9 +494,9 @@ Partial Class reports
                     If (Not IsDBNull(Reader.Item("SampleSequenceNumber"))) Then
                         If SampleSequenceType = "Sequential SampleIDs" Then
                             If Val(If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber"))) < 100 Then
-                                CurrSampleNo5 = Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 2)
+                                CurrSampleNo5 = Strings.Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 2)
                             Else
-                                CurrSampleNo5 = Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 3)
+                                CurrSampleNo5 = Strings.Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 3)
                             End If
                         Else
                             CurrSampleNo5 = Reader.Item("SampleSequenceNumber")
@@ -552,9 +552,9 @@ Partial Class reports
                     If (Not IsDBNull(Reader.Item("SampleSequenceNumber"))) Then
                         If SampleSequenceType = "Sequential SampleIDs" Then
                             If Val(If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber"))) < 100 Then
-                                CurrSampleNo6 = Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 2)
+                                CurrSampleNo6 = Strings.Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 2)
                             Else
-                                CurrSampleNo6 = Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 3)
+                                CurrSampleNo6 = Strings.Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 3)
                             End If
                         Else
                             CurrSampleNo6 = Reader.Item("SampleSequenceNumber")
@@ -611,9 +611,9 @@ Partial Class reports
                     If (Not IsDBNull(Reader.Item("SampleSequenceNumber"))) Then
                         If SampleSequenceType = "Sequential SampleIDs" Then
                             If Val(If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber"))) < 100 Then
-                                CurrSampleNo7 = Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 2)
+                                CurrSampleNo7 = Strings.Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 2)
                             Else
-                                CurrSampleNo7 = Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 3)
+                                CurrSampleNo7 = Strings.Right("00" & If(IsDBNull(Reader.Item("SampleSequenceNumber")), "", Reader.Item("SampleSequenceNumber")), 3)
                             End If
                         Else
                             CurrSampleNo7 = Reader.Item("SampleSequenceNumber")
