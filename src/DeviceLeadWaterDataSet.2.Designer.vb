@@ -1,8 +1,160 @@
 Partial Public Class DeviceLeadWaterDataSet
     Inherits Global.System.Data.DataSet
     
+    '''<summary>
+    '''Represents the strongly named DataTable class.
+    '''</summary>
+    <Global.System.Xml.Serialization.XmlSchemaProviderAttribute("GetTypedTableSchema")>  _
     Partial Public Class FSpaceLookupDataTable
         Inherits Global.System.Data.TypedTableBase(Of FSpaceLookupRow)
+        
+        Private columnFspace As Global.System.Data.DataColumn
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public Sub New()
+            MyBase.New
+            Me.TableName = "FSpaceLookup"
+            Me.BeginInit
+            Me.InitClass
+            Me.EndInit
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Friend Sub New(ByVal table As Global.System.Data.DataTable)
+            MyBase.New
+            Me.TableName = table.TableName
+            If (table.CaseSensitive <> table.DataSet.CaseSensitive) Then
+                Me.CaseSensitive = table.CaseSensitive
+            End If
+            If (table.Locale.ToString <> table.DataSet.Locale.ToString) Then
+                Me.Locale = table.Locale
+            End If
+            If (table.Namespace <> table.DataSet.Namespace) Then
+                Me.Namespace = table.Namespace
+            End If
+            Me.Prefix = table.Prefix
+            Me.MinimumCapacity = table.MinimumCapacity
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property FspaceColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnFspace
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Me.Rows.Count
+            End Get
+        End Property
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public Default ReadOnly Property Item(ByVal index As Integer) As FSpaceLookupRow
+            Get
+                Return CType(Me.Rows(index),FSpaceLookupRow)
+            End Get
+        End Property
+        
+        Public Event FSpaceLookupRowChanging As FSpaceLookupRowChangeEventHandler
+        
+        Public Event FSpaceLookupRowChanged As FSpaceLookupRowChangeEventHandler
+        
+        Public Event FSpaceLookupRowDeleting As FSpaceLookupRowChangeEventHandler
+        
+        Public Event FSpaceLookupRowDeleted As FSpaceLookupRowChangeEventHandler
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public Overloads Sub AddFSpaceLookupRow(ByVal row As FSpaceLookupRow)
+            Me.Rows.Add(row)
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public Overloads Function AddFSpaceLookupRow(ByVal Fspace As String) As FSpaceLookupRow
+            Dim rowFSpaceLookupRow As FSpaceLookupRow = CType(Me.NewRow,FSpaceLookupRow)
+            Dim columnValuesArray() As Object = New Object() {Fspace}
+            rowFSpaceLookupRow.ItemArray = columnValuesArray
+            Me.Rows.Add(rowFSpaceLookupRow)
+            Return rowFSpaceLookupRow
+        End Function
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public Overrides Function Clone() As Global.System.Data.DataTable
+            Dim cln As FSpaceLookupDataTable = CType(MyBase.Clone,FSpaceLookupDataTable)
+            cln.InitVars
+            Return cln
+        End Function
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Function CreateInstance() As Global.System.Data.DataTable
+            Return New FSpaceLookupDataTable()
+        End Function
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Friend Sub InitVars()
+            Me.columnFspace = MyBase.Columns("Fspace")
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Private Sub InitClass()
+            Me.columnFspace = New Global.System.Data.DataColumn("Fspace", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+            MyBase.Columns.Add(Me.columnFspace)
+            Me.columnFspace.ReadOnly = true
+            Me.columnFspace.MaxLength = 4027
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public Function NewFSpaceLookupRow() As FSpaceLookupRow
+            Return CType(Me.NewRow,FSpaceLookupRow)
+        End Function
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
+            Return New FSpaceLookupRow(builder)
+        End Function
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Function GetRowType() As Global.System.Type
+            Return GetType(FSpaceLookupRow)
+        End Function
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Sub OnRowChanged(ByVal e As Global.System.Data.DataRowChangeEventArgs)
+            MyBase.OnRowChanged(e)
+            If (Not (Me.FSpaceLookupRowChangedEvent) Is Nothing) Then
+                RaiseEvent FSpaceLookupRowChanged(Me, New FSpaceLookupRowChangeEvent(CType(e.Row,FSpaceLookupRow), e.Action))
+            End If
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Sub OnRowChanging(ByVal e As Global.System.Data.DataRowChangeEventArgs)
+            MyBase.OnRowChanging(e)
+            If (Not (Me.FSpaceLookupRowChangingEvent) Is Nothing) Then
+                RaiseEvent FSpaceLookupRowChanging(Me, New FSpaceLookupRowChangeEvent(CType(e.Row,FSpaceLookupRow), e.Action))
+            End If
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Sub OnRowDeleted(ByVal e As Global.System.Data.DataRowChangeEventArgs)
+            MyBase.OnRowDeleted(e)
+            If (Not (Me.FSpaceLookupRowDeletedEvent) Is Nothing) Then
+                RaiseEvent FSpaceLookupRowDeleted(Me, New FSpaceLookupRowChangeEvent(CType(e.Row,FSpaceLookupRow), e.Action))
+            End If
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Sub OnRowDeleting(ByVal e As Global.System.Data.DataRowChangeEventArgs)
+            MyBase.OnRowDeleting(e)
+            If (Not (Me.FSpaceLookupRowDeletingEvent) Is Nothing) Then
+                RaiseEvent FSpaceLookupRowDeleting(Me, New FSpaceLookupRowChangeEvent(CType(e.Row,FSpaceLookupRow), e.Action))
+            End If
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Public Sub RemoveFSpaceLookupRow(ByVal row As FSpaceLookupRow)
+            Me.Rows.Remove(row)
+        End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Public Shared Function GetTypedTableSchema(ByVal xs As Global.System.Xml.Schema.XmlSchemaSet) As Global.System.Xml.Schema.XmlSchemaComplexType

@@ -332,7 +332,7 @@ Partial Public Class DeviceLeadWaterDataSet
         
         Private columnAssetTag As Global.System.Data.DataColumn
         
-        Private columnFenreLor As Global.System.Data.DataColumn
+        Private columnWELDALIASampleID As Global.System.Data.DataColumn
         
         Private columnSampleDate As Global.System.Data.DataColumn
         
@@ -428,9 +428,9 @@ Partial Public Class DeviceLeadWaterDataSet
         End Property
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
-        Public ReadOnly Property FenreLorColumn() As Global.System.Data.DataColumn
+        Public ReadOnly Property WELDALIASampleIDColumn() As Global.System.Data.DataColumn
             Get
-                Return Me.columnFenreLor
+                Return Me.columnWELDALIASampleID
             End Get
         End Property
         
@@ -482,9 +482,9 @@ Partial Public Class DeviceLeadWaterDataSet
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
-        Public Overloads Function AddSampleListGridRow(ByVal BuildingID As String, ByVal Floor As String, ByVal FunctionSpace As String, ByVal ClosetRoom As String, ByVal FixtureType As String, ByVal CatalogID As String, ByVal SpaceUseCode As String, ByVal FixtureRef As String, ByVal AssetTag As String, ByVal FenreLor As String, ByVal SampleDate As String, ByVal SampleSequenceNumber As String) As SampleListGridRow
+        Public Overloads Function AddSampleListGridRow(ByVal BuildingID As String, ByVal Floor As String, ByVal FunctionSpace As String, ByVal ClosetRoom As String, ByVal FixtureType As String, ByVal CatalogID As String, ByVal SpaceUseCode As String, ByVal FixtureRef As String, ByVal AssetTag As String, ByVal WELDALIASampleID As String, ByVal SampleDate As String, ByVal SampleSequenceNumber As String) As SampleListGridRow
             Dim rowSampleListGridRow As SampleListGridRow = CType(Me.NewRow,SampleListGridRow)
-            Dim columnValuesArray() As Object = New Object() {BuildingID, Floor, FunctionSpace, ClosetRoom, FixtureType, CatalogID, SpaceUseCode, FixtureRef, AssetTag, FenreLor, SampleDate, SampleSequenceNumber}
+            Dim columnValuesArray() As Object = New Object() {BuildingID, Floor, FunctionSpace, ClosetRoom, FixtureType, CatalogID, SpaceUseCode, FixtureRef, AssetTag, WELDALIASampleID, SampleDate, SampleSequenceNumber}
             rowSampleListGridRow.ItemArray = columnValuesArray
             Me.Rows.Add(rowSampleListGridRow)
             Return rowSampleListGridRow
@@ -513,7 +513,7 @@ Partial Public Class DeviceLeadWaterDataSet
             Me.columnSpaceUseCode = MyBase.Columns("SpaceUseCode")
             Me.columnFixtureRef = MyBase.Columns("FixtureRef")
             Me.columnAssetTag = MyBase.Columns("AssetTag")
-            Me.columnFenreLor = MyBase.Columns("FenreLor")
+            Me.columnWELDALIASampleID = MyBase.Columns("WELDALIASampleID")
             Me.columnSampleDate = MyBase.Columns("SampleDate")
             Me.columnSampleSequenceNumber = MyBase.Columns("SampleSequenceNumber")
         End Sub

@@ -4,8 +4,6 @@ Partial Public Class DeviceLeadWaterDataSet
     Partial Public Class SampleListGridDataTable
         Inherits Global.System.Data.TypedTableBase(Of SampleListGridRow)
         
-        Private columnWELDALIASampleID As Global.System.Data.DataColumn
-        
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Private Sub InitClass()
             Me.columnBuildingID = New Global.System.Data.DataColumn("BuildingID", GetType(System.String), Nothing, Global.System.Data.MappingType.Element)

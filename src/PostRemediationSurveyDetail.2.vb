@@ -416,7 +416,7 @@ Partial Public Class PostRemediationSurveyDetail
     End Function
     ''' <summary>
     ''' Returns True only when the tag is non-blank, is not held by another fixtureRef in
-    ''' FixtureList, and is not a FenreLor in SampleInventoryFromField. A blank tag returns False
+    ''' FixtureList, and is not a WELDALIASampleID in SampleInventoryFromField. A blank tag returns False
     ''' with no message.
     ''' </summary>
     Private Function testAssetTag(ByVal fixtureRef As Object, ByVal AssetTag As Object) As Boolean
@@ -442,7 +442,7 @@ Partial Public Class PostRemediationSurveyDetail
         End Using
 
         'test for tag in use as a sample id
-        query = "SELECT fixtureRef FROM SampleInventoryFromField WHERE FenreLor = @AssetTag;"
+        query = "SELECT fixtureRef FROM SampleInventoryFromField WHERE WELDALIASampleID = @AssetTag;"
         Dim db2 As New SQLCEDatabase()
         Using db2
             Dim cmd As SqlServerCe.SqlCeCommand = db2.GetSqlCommand(query)

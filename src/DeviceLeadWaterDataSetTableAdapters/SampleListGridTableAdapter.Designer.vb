@@ -108,7 +108,7 @@ Namespace DeviceLeadWaterDataSetTableAdapters
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Private Sub InitConnection()
             Me._connection = New Global.System.Data.SqlServerCe.SqlCeConnection()
-            Me._connection.ConnectionString = "Data Source =" & Global.System.IO.Path.GetDirectoryName(Global.System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase) & "\DeviceLeadWater.sdf;Password =""YOUR_DB_PASSWORD"";"
+            Me._connection.ConnectionString = "Data Source =" & Global.System.IO.Path.GetDirectoryName(Global.System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase) & "\DeviceLeadWater.sdf;Password =""YOUR_DATABASE_PASSWORD"";"
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
