@@ -18,8 +18,13 @@ Public Module Support
     ''' </summary>
     Public Sub Fresh(Optional ByVal withSample As Boolean = True)
         For Each d As String In {"/My Documents", "/Application Data", "/temp"}
-            If Directory.Exists(d) Then Directory.Delete(d, True)
             Directory.CreateDirectory(d)
+            For Each sub_ As String In Directory.GetDirectories(d)
+                Directory.Delete(sub_, True)
+            Next
+            For Each f As String In Directory.GetFiles(d)
+                File.Delete(f)
+            Next
         Next
         For Each f As String In {"DeviceLeadWater.sdf", "DeviceLeadWaterBackup.sdf", "Settings.txt", "SettingsFTP.txt"}
             File.Delete("/RennoLor/" & f)
