@@ -250,8 +250,7 @@ Public Class HomeTests
                                           m.LogOffButton.PerformClick()
                                       End Sub
         For Each inspection As String In {"Cohort2024 Initial Survey", "Cohort2024 Post Remediation"}
-            LogIn(inspection, Scripts(GetType(MainForm), main, GetType(Cohort), survey, GetType(Walkthrough), survey, GetType(Flush), survey, GetType(PostRemediation), survey),
-                  Function(text, f) text.StartsWith("Fix") OrElse text.Contains("Unspecified"))
+            LogIn(inspection, Scripts(GetType(MainForm), main, GetType(Cohort), survey, GetType(Walkthrough), survey, GetType(Flush), survey, GetType(PostRemediation), survey))
         Next
         Assert.Equal({GetType(CohortSurveyEntry), GetType(CohortSurveyEntry), GetType(CohortSampleEntry),
                       GetType(WalkThroughSurveyEntry), GetType(WalkThroughSurveyEntry),
