@@ -530,7 +530,7 @@ Public Class CohortSampleDetail
             Try
                 If testSampleID Then
 
-                    sql = "SELECT fixtureRef FROM SampleInventoryFromField WHERE DOEsampleID = '" & SqlText(sampleID) & "' AND substring(fixtureRef,1,4) = '" & SqlText(Microsoft.VisualBasic.Left(fixtureRef.Text, 4)) & "';"
+                    sql = "SELECT fixtureRef FROM SampleInventoryFromField WHERE WELDALIASampleID = '" & SqlText(sampleID) & "' AND substring(fixtureRef,1,4) = '" & SqlText(Microsoft.VisualBasic.Left(fixtureRef.Text, 4)) & "';"
 
                     Using db As New SQLCEDatabase
                         Dim cmd As SqlCeCommand = db.GetSqlCommand(sql)

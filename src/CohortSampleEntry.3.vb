@@ -55,10 +55,11 @@ Partial Public Class CohortSampleEntry
     End Sub
     Private Sub AddDataGridTableStyle1()
         Dim ts1 As New DataGridTableStyle
-        ' This must equal the name of the DataTable the grid shows, and each column MappingName
-        ' must equal a SampleListGrid column. A name that does not match is not applied to the
-        ' grid.
-        ts1.MappingName = "SampleListGrid"
+        ' This must equal the name of the list the grid shows (the DataTable's, SampleListGrid, on
+        ' .NET, while Mono names a BindingSource's list after its item type), and each column
+        ' MappingName must equal a SampleListGrid column. A name that does not match is not applied
+        ' to the grid.
+        ts1.MappingName = SampleListGridBindingSource.GetListName(Nothing)
         Dim guidCol As New DataGridTextBoxColumn
 
         Dim catalogIDCOL As New DataGridTextBoxColumn

@@ -316,7 +316,7 @@ Partial Public Class PostRemediationSampleDetail
                     ' The duplicate check only covers sample rows whose fixtureRef begins with the
                     ' same four characters as the current fixture. The same ID under another
                     ' prefix is allowed.
-                    sqlStr = "SELECT fixtureRef FROM SampleInventoryFromField WHERE DOEsampleID = @sampleID AND substring(fixtureRef,1,4) = @prefix;"
+                    sqlStr = "SELECT fixtureRef FROM SampleInventoryFromField WHERE WELDALIASampleID = @sampleID AND substring(fixtureRef,1,4) = @prefix;"
                     Using objSQL As New SQLCEDatabase
                         Dim sqlCmd As SqlCeCommand = objSQL.GetSqlCommand(sqlStr)
                         sqlCmd.Parameters.AddWithValue("@sampleID", sampleID)

@@ -111,7 +111,7 @@ Partial Public Class PostRemediationSampleDetail
         End If
 
 
-        If OutofOrder.Checked <> oldDecommissioned Or DoesNotExist.Checked <> oldDoesNotExist Then
+        If OutofOrder.Checked <> oldOutOfOrder Or DoesNotExist.Checked <> oldDoesNotExist Then
 
             'convert sample inventory tags to work order detail
 

@@ -68,9 +68,10 @@ Partial Public Class PostRemediationSampleEntry
     ''' </summary>
     Private Sub AddDataGridTableStyle1()
         Dim TableStyle As New DataGridTableStyle
-        ' This must match the bound table's name exactly, or the grid ignores the style and shows
-        ' its default columns.
-        TableStyle.MappingName = "SampleListGrid"
+        ' This must match the name of the bound list exactly (the table's, SampleListGrid, on .NET,
+        ' while Mono names a BindingSource's list after its item type), or the grid ignores the
+        ' style and shows its default columns.
+        TableStyle.MappingName = SampleListGridBindingSource.GetListName(Nothing)
 
         Dim StatusColumn As New DataGridTextBoxColumn
         Dim CatalogIDColumn As New DataGridTextBoxColumn
