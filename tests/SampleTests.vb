@@ -351,4 +351,59 @@ Public Class SampleTests
         Assert.False(samplesShown)
         Assert.Equal(DialogResult.OK, back)
     End Sub
+
+    <Fact>
+    Public Sub SampleIdsOfWrongLengthAlreadyUsedInTheBuildingOrNamingASampledFixtureAreRefused()
+        Installed()
+        AddSample("K001002", "initial", "S0000001", "001")
+        FromStart(True, Sub(f) Barcode.Barcode.Scan("TAG0001"),
+                  Sub(d)
+                      Dim detail As PostRemediationSampleDetail = CType(d, PostRemediationSampleDetail)
+                      For Each id As String In {"S12", New String("9"c, 25), "S0000001", "K001002"}
+                          detail.SampleInitial.Text = id
+                          detail.ManualInitialButton.PerformClick()
+                      Next
+                  End Sub)
+        Assert.Equal({"S12 is n a valid sample format. Not Saving.",
+                      New String("9"c, 25) & " is n a valid sample format. Not Saving.",
+                      "Sample  S0000001 is a already assigned to K001002" & vbCrLf & "Not Saving.",
+                      "Fixture  K001002 is a fixture already assigned to K001002" & vbCrLf & "Not Saving."}, Messages)
+        Assert.Equal({"K001002 initial S0000001 001"}, Samples())
+    End Sub
+
+    <Fact>
+    Public Sub OutsideSequentialModeTheSampleNumberIsTheFixturesOwn()
+        Installed("SampleIDs fm FixtureRef")
+        AddSample("K001001", "initial", "S0000001", "001")
+        Dim shown As String = Nothing
+        FromStart(False, Sub(f)
+                             Dim e As CohortSampleEntry = CType(f, CohortSampleEntry)
+                             e.AllScope.Checked = True
+                             e.SampleDataGrid.CurrentRowIndex = 3
+                             e.SelectButton.PerformClick()
+                         End Sub,
+                  Sub(d)
+                      Dim detail As CohortSampleDetail = CType(d, CohortSampleDetail)
+                      shown = detail.nextSampleNumber.Text
+                      detail.SampleInitial.Text = "S0000004"
+                      detail.ManualInitialButton.PerformClick()
+                  End Sub)
+        Assert.Equal("004", shown)
+        Assert.Contains("K001004 initial S0000004 004", Samples())
+    End Sub
+
+    <Fact>
+    Public Sub PostRemediationClearingOutOfOrderSavesAndQueuesTheIssueReset()
+        Installed()
+        Query("UPDATE FixtureList SET OutOfOrder = 'Y', OOOReason = 'Clogged Drain' WHERE FixtureRef = 'K001001'")
+        FromStart(True, Sub(f) Barcode.Barcode.Scan("TAG0001"),
+                  Sub(d)
+                      Dim detail As PostRemediationSampleDetail = CType(d, PostRemediationSampleDetail)
+                      detail.OutofOrder.CheckState = CheckState.Unchecked
+                      detail.SaveButton.PerformClick()
+                  End Sub)
+        Assert.Equal({"N"}, Query("SELECT OutofOrder FROM FixtureList WHERE FixtureRef = 'K001001'"))
+        Assert.Contains("SQL,UPDATE sampleInventory SET  issueType = 'No Issue' WHERE FixtureRef = 'K001001' AND Superceded = 'N';", QueuedSql())
+        Assert.Contains("SQL,update WorkOrderDetailCohort2024 SET IssueType = 'No Issue', Decommissioned = 'N', EnteredBy = 'tech1' WHERE fixtureRef = 'K001001';", QueuedSql())
+    End Sub
 End Class
