@@ -96,7 +96,7 @@ Partial Public Class Login
                                     End Try
                                 End If
                                 Dim NewHHIDDir As New IO.DirectoryInfo("\My Documents")
-                                Dim CSVFiles As System.IO.FileInfo() = di5.GetFiles("COC*.csv")
+                                Dim CSVFiles As System.IO.FileInfo() = di5.GetFiles("COC*.CSV")
                                 Try
                                     For Each fi As System.IO.FileInfo In CSVFiles
                                         foundFiles = True
@@ -110,7 +110,7 @@ Partial Public Class Login
 
                                 Dim di3 As New IO.DirectoryInfo("\My Documents")
 
-                                Dim Ver3Files As System.IO.FileInfo() = di3.GetFiles("VER*.csv")
+                                Dim Ver3Files As System.IO.FileInfo() = di3.GetFiles("VER*.CSV")
                                 Try
                                     For Each fi As System.IO.FileInfo In Ver3Files
                                         foundFiles = True
@@ -292,7 +292,7 @@ Partial Public Class Login
                                             Do
                                                 Dim di10 As New IO.DirectoryInfo("\My Documents")
 
-                                                Dim VerFiles4 As System.IO.FileInfo() = di10.GetFiles("VER*.csv")
+                                                Dim VerFiles4 As System.IO.FileInfo() = di10.GetFiles("VER*.CSV")
                                                 SkipWTMCheck = False
                                                 Try
                                                     For Each fi As System.IO.FileInfo In VerFiles4
@@ -332,7 +332,7 @@ Partial Public Class Login
                                                 Do
                                                     Dim di22 As New IO.DirectoryInfo("\My Documents")
 
-                                                    Dim CSVFiles7 As System.IO.FileInfo() = di22.GetFiles("COC*.csv")
+                                                    Dim CSVFiles7 As System.IO.FileInfo() = di22.GetFiles("COC*.CSV")
                                                     SkipWTMCheck = False
                                                     Try
                                                         For Each fi As System.IO.FileInfo In CSVFiles7
@@ -634,7 +634,7 @@ Partial Public Class Login
                                                                         If Val(strVer) <> Val(WELDALIAVer) Then
                                                                             'update application
                                                                             RemotePath.Text = "/home/Leadwater/Program/RennoLorNoDatabases.CAB" & LTrim(RTrim(strVer))
-                                                                            LocalPath.Text = "temp\RennoLorNoDatabases.CAB"
+                                                                            LocalPath.Text = "\temp\RennoLorNoDatabases.CAB"
                                                                             MyRetVal = Transfer(TransferMethod.Download, b_oSftp)
                                                                             txtlog.Text &= "Application - " & MyRetVal & vbCrLf
                                                                             If MyRetVal > 1000000 Then

@@ -115,7 +115,7 @@ Partial Public Class Login
             Dim dirInfoLog As DirectoryInfo
             dirInfoLog = New DirectoryInfo("\My Documents")
             Dim filesCSV() As FileInfo
-            filesCSV = dirInfoLog2.GetFiles("COC*.csv")
+            filesCSV = dirInfoLog2.GetFiles("COC*.CSV")
 
 
             Try
@@ -129,7 +129,7 @@ Partial Public Class Login
             Dim dirInfoLog4 As DirectoryInfo
             dirInfoLog4 = New DirectoryInfo("\My Documents")
             Dim filesCSV2() As FileInfo
-            filesCSV2 = dirInfoLog2.GetFiles("VER*.csv")
+            filesCSV2 = dirInfoLog2.GetFiles("VER*.CSV")
 
 
             Try
