@@ -4,6 +4,7 @@
 # state folder (the system's sshd and its config are not touched), an SFTP-only user with a password,
 # and the tree the program expects under /home/Leadwater/ (absolute paths, so no chroot):
 #   Download/DeviceLeadWater<yyyyMMddHHmm>.sdf   SQLite, from src/DeviceLeadWater.sql + stubs/sample-data.sql
+#                                                + the SampleInventoryFromField table
 #   Program/                                     update CABs would go here (none)
 #   <UnitID>/version/WELDALIAVersion.txt         first line = the program's own version, so no update
 #   <UnitID>/                                    uploads land here (owned by the user)
@@ -73,6 +74,16 @@ TMPDB="$STATE/DeviceLeadWater.sdf.new"
 rm -f "$TMPDB"
 sqlite3 -bail "$TMPDB" <"$SCHEMA"
 sqlite3 -bail "$TMPDB" <"$HERE/sample-data.sql"
+# The office's database is a working one: it already holds the SampleInventoryFromField table that
+# Login_Load (FixFixtureList) adds on the device, and that Log In reads as soon as it installs it.
+sqlite3 -bail "$TMPDB" <<'SQL'
+CREATE TABLE SampleInventoryFromField (WELDALIASampleID nvarchar(25) COLLATE NOCASE NOT NULL, FixtureRef nchar(7) COLLATE NOCASE NOT NULL,
+    SampleDate nvarchar(25) COLLATE NOCASE, CONSULTANT nvarchar(25) COLLATE NOCASE, EnteredBy nvarchar(25) COLLATE NOCASE,
+    EnteredDTG datetime, SampleType nvarchar(10) COLLATE NOCASE NOT NULL, SampleSequenceNumber nchar(4) COLLATE NOCASE,
+    ProjectNumber nvarchar(25) COLLATE NOCASE);
+CREATE UNIQUE INDEX PK_SampleInventoryFromField ON SampleInventoryFromField (WELDALIASampleID, FixtureRef);
+CREATE INDEX SampleIDIndex ON SampleInventoryFromField (WELDALIASampleID);
+SQL
 rm -f "$ROOT"/Download/DeviceLeadWater[0-9]*.sdf   # one database, the newest
 install -m 644 -o root -g root "$TMPDB" "$DB"
 rm -f "$TMPDB"
