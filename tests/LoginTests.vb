@@ -9,7 +9,8 @@ Public Class LoginTests
     Private Const Remote As String = "/home/Leadwater/9999/"
     Private Const Download As String = "/home/Leadwater/Download/"
 
-    ''' <summary>The SFTP settings as the Setup screen saves them, pointing at the local server.</summary>
+    ''' <summary>The SFTP settings as the Setup screen saves them, pointing at the local server, whose
+    ''' upload folder is emptied.</summary>
     Private Shared Sub PointAtServer()
         SettingsFTP.SetValueFTP("newFTPServer", "127.0.0.1")
         SettingsFTP.SetValueFTP("newFTPPort", "2222")
@@ -20,7 +21,7 @@ Public Class LoginTests
         Next
     End Sub
 
-    ''' <summary>Runs body with a shown Login; answers Yes to the questions and closes MainForm with Back.</summary>
+    ''' <summary>Runs body with a shown Login; answers Yes to Update's question and closes MainForm with Back.</summary>
     Private Shared Sub OnLogin(ByVal body As Action(Of Login), Optional ByVal onMain As Action(Of MainForm) = Nothing)
         Dim answered As New HashSet(Of Form)
         RunUi(Sub()
@@ -39,7 +40,7 @@ Public Class LoginTests
                       Click(f, "Back")
                       Return True
                   End If
-                  If text IsNot Nothing AndAlso (text.StartsWith("Do you want to download") OrElse text.StartsWith("Exit Program")) Then
+                  If text IsNot Nothing AndAlso text.StartsWith("Do you want to download") Then
                       Click(f, "Yes")
                       Return True
                   End If
