@@ -1,8 +1,9 @@
 -- DeviceLeadWater.sdf, the handheld's main database, as a SQLite file.
 -- Only the tables and columns the program reads and writes. FixtureList has its original
 -- columns only: Login_Load (FixFixtureList) adds the others with ALTER TABLE, and the
--- SampleInventoryFromField table, the first time it runs. ActiveBuildings gets State_Code,
--- zip and BuildingAssetTag the same way. Text compares without regard to case, as in SQL CE.
+-- SampleInventoryFromField table, the first time it runs. ActiveBuildings gets State_Code
+-- and zip the same way; it holds BuildingAssetTag from the start, as Setup's Select School reads
+-- it before any log in. Text compares without regard to case, as in SQL CE.
 
 CREATE TABLE FixtureList (
     BuildingID nchar(4) COLLATE NOCASE,
@@ -29,7 +30,8 @@ CREATE TABLE ActiveBuildings (
     "FLOOR AREA WELDALIA" nvarchar(25) COLLATE NOCASE,
     t_e_a_m nvarchar(25) COLLATE NOCASE,
     lastname nvarchar(50) COLLATE NOCASE,
-    firstname nvarchar(50) COLLATE NOCASE
+    firstname nvarchar(50) COLLATE NOCASE,
+    BuildingAssetTag nvarchar(10) COLLATE NOCASE
 );
 
 CREATE TABLE Users (
