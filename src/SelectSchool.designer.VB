@@ -199,7 +199,7 @@ Partial Class SelectSchool
         'ActiveBuildingsBindingSource
         '
         Me.ActiveBuildingsBindingSource.DataMember = "ActiveBuildings"
-        Me.ActiveBuildingsBindingSource.DataSource = Me.DeviceLeadWaterBindingSource
+        Me.ActiveBuildingsBindingSource.DataSource = Me.DeviceLeadWaterDataSet
         '
         'CurrentBLDG
         '
