@@ -33,8 +33,10 @@ Namespace Symbol.Barcode
         End Property
 
         Private _enabled As Boolean
-        ' Where OnRead is raised: the UI thread's context when the scanner was enabled.
-        Private _context As SynchronizationContext
+        ' Where OnRead is raised: a control of the (UI) thread that enabled the scanner. Mono's
+        ' SynchronizationContext posts to the first UI thread of the process, not to this one.
+        Private _invoker As Control
+        <ThreadStatic> Private Shared _threadInvoker As Control
 
         Public Property EnableScanner As Boolean
             Get
@@ -45,7 +47,11 @@ Namespace Symbol.Barcode
                     _enabled = value
                     EnabledList.Remove(Me)
                     If value Then
-                        _context = SynchronizationContext.Current
+                        If _threadInvoker Is Nothing Then
+                            _threadInvoker = New Control()
+                            _threadInvoker.CreateControl()
+                        End If
+                        _invoker = _threadInvoker
                         EnabledList.Add(Me)
                         StartStdinReader()
                     End If
@@ -74,11 +80,7 @@ Namespace Symbol.Barcode
             Dim target As Barcode = Current()
             If target Is Nothing Then Return
             Dim callback As SendOrPostCallback = AddressOf Deliver
-            If target._context IsNot Nothing Then
-                target._context.Post(callback, text)
-            ElseIf Application.OpenForms.Count > 0 Then
-                Application.OpenForms(0).BeginInvoke(callback, New Object() {text})
-            End If
+            target._invoker.BeginInvoke(callback, New Object() {text})
         End Sub
 
         Private Shared Function Current() As Barcode
