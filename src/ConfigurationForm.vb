@@ -136,7 +136,7 @@ Public Class ConfigurationForm
                 ElseIf ch = "T" Or ch = "U" Or ch = "V" Then
                     ch = "8"
                 ElseIf ch = "W" Or ch = "X" Or ch = "Y" Or ch = "Z" Then
-                    ch = "8"
+                    ch = "9"
                 End If
             End If
             teststring2 = teststring2 & ch
@@ -348,7 +348,7 @@ Public Class ConfigurationForm
                     ElseIf ch = "T" Or ch = "U" Or ch = "V" Then
                         ch = "8"
                     ElseIf ch = "W" Or ch = "X" Or ch = "Y" Or ch = "Z" Then
-                        ch = "8"
+                        ch = "9"
                     End If
                 End If
                 teststring2 = teststring2 & ch
@@ -385,7 +385,7 @@ Public Class ConfigurationForm
                         ElseIf ch = "T" Or ch = "U" Or ch = "V" Then
                             ch = "8"
                         ElseIf ch = "W" Or ch = "X" Or ch = "Y" Or ch = "Z" Then
-                            ch = "8"
+                            ch = "9"
                         End If
                     End If
                     teststring = teststring & ch
