@@ -33,9 +33,8 @@ Namespace Symbol.Barcode
         End Property
 
         Private _enabled As Boolean
-        ' Where OnRead is raised: a control of the UI thread that enabled the scanner. (Mono's
-        ' WindowsFormsSynchronizationContext posts to the first UI thread of the process, whichever
-        ' thread asks, so each UI thread gets a control of its own.)
+        ' Where OnRead is raised: a control of the (UI) thread that enabled the scanner. Mono's
+        ' SynchronizationContext posts to the first UI thread of the process, not to this one.
         Private _invoker As Control
         <ThreadStatic> Private Shared _threadInvoker As Control
 
@@ -81,11 +80,7 @@ Namespace Symbol.Barcode
             Dim target As Barcode = Current()
             If target Is Nothing Then Return
             Dim callback As SendOrPostCallback = AddressOf Deliver
-            If target._invoker IsNot Nothing Then
-                target._invoker.BeginInvoke(callback, New Object() {text})
-            ElseIf Application.OpenForms.Count > 0 Then
-                Application.OpenForms(0).BeginInvoke(callback, New Object() {text})
-            End If
+            target._invoker.BeginInvoke(callback, New Object() {text})
         End Sub
 
         Private Shared Function Current() As Barcode
