@@ -64,9 +64,10 @@ Partial Public Class CohortSurveyEntry
         'FixtureListGrid table to be displayed in the dataGrid.
         Dim MyTablestyle As DataGridTableStyle
         MyTablestyle = New DataGridTableStyle()
-        ' The style is applied only while MappingName matches the DataTable name FixtureListGrid.
+        ' The style is applied only while MappingName matches the name of the list the grid shows:
+        ' FixtureListGrid on .NET, while Mono names a BindingSource's list after its item type.
         ' Columns show in the order they are added, and widths are in pixels.
-        MyTablestyle.MappingName = "FixtureListGrid"
+        MyTablestyle.MappingName = FixtureListGridBindingSource.GetListName(Nothing)
 
         Dim BldgColumn As DataGridTextBoxColumn
         BldgColumn = New DataGridTextBoxColumn()

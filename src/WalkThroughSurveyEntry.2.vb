@@ -68,9 +68,9 @@ Partial Public Class WalkThroughSurveyEntry
 
     Private Sub AddDataGridTableStyle1()
         Dim DataGridTableStyle1 As New DataGridTableStyle()
-        ' The style is picked up only if this name matches the name of the table the grid is bound
-        ' to.
-        DataGridTableStyle1.MappingName = "FixtureListGrid"
+        ' The style is picked up only if this name matches the name of the list the grid shows:
+        ' FixtureListGrid on .NET, while Mono names a BindingSource's list after its item type.
+        DataGridTableStyle1.MappingName = FixtureListGridBindingSource.GetListName(Nothing)
 
         Dim BuildingID As New DataGridTextBoxColumn
 

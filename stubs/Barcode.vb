@@ -33,8 +33,10 @@ Namespace Symbol.Barcode
         End Property
 
         Private _enabled As Boolean
-        ' Where OnRead is raised: the UI thread's context when the scanner was enabled.
-        Private _context As SynchronizationContext
+        ' Where OnRead is raised: a control made on the UI thread that first enabled the scanner.
+        ' (Mono's WindowsFormsSynchronizationContext posts to the first UI thread of the process,
+        ' which is gone once a later thread runs the forms, as in the tests.)
+        Private _invoker As Control
 
         Public Property EnableScanner As Boolean
             Get
@@ -45,7 +47,10 @@ Namespace Symbol.Barcode
                     _enabled = value
                     EnabledList.Remove(Me)
                     If value Then
-                        _context = SynchronizationContext.Current
+                        If _invoker Is Nothing Then
+                            _invoker = New Control()
+                            _invoker.CreateControl()
+                        End If
                         EnabledList.Add(Me)
                         StartStdinReader()
                     End If
@@ -74,8 +79,8 @@ Namespace Symbol.Barcode
             Dim target As Barcode = Current()
             If target Is Nothing Then Return
             Dim callback As SendOrPostCallback = AddressOf Deliver
-            If target._context IsNot Nothing Then
-                target._context.Post(callback, text)
+            If target._invoker IsNot Nothing Then
+                target._invoker.BeginInvoke(callback, New Object() {text})
             ElseIf Application.OpenForms.Count > 0 Then
                 Application.OpenForms(0).BeginInvoke(callback, New Object() {text})
             End If
