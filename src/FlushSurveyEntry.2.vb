@@ -61,10 +61,10 @@ Partial Public Class FlushSurveyEntry
     Private Sub AddDataGridTableStyle1()
         ' Add a DataGridTableStyle.
         Dim ts1 As New System.Windows.Forms.DataGridTableStyle()
-        ' The style applies only while this name matches the name of the grid's list: the data table's,
-        ' "FixtureListGrid", on the device, but Mono names a BindingSource's list after its item type, so
-        ' the list is asked. Each column's MappingName must match a column name exactly, as with "ClosetRoom".
-        ts1.MappingName = ListBindingHelper.GetListName(SurveyDataGrid.DataSource, Nothing)
+        ' The style applies only while this name matches the name of the list the grid shows (the data
+        ' table's, FixtureListGrid, on .NET, while Mono names a BindingSource's list after its item type).
+        ' Each column's MappingName must match a column name exactly, as with "ClosetRoom".
+        ts1.MappingName = FixtureListGridBindingSource.GetListName(Nothing)
 
         Dim colFloor As New DataGridTextBoxColumn()
 

@@ -68,10 +68,10 @@ Partial Public Class PostRemediationSurveyEntry
     Private Sub AddDataGridTableStyle1()
 
         Dim ts1 As New DataGridTableStyle
-        ' The MappingName must equal the name of the grid's list, or the grid ignores this style: the
-        ' DataTable's name on the device, but Mono names a BindingSource's list after its item type, so
-        ' the list is asked. Each column's MappingName must likewise match a column of FixtureListGrid.
-        ts1.MappingName = ListBindingHelper.GetListName(SurveyDataGrid.DataSource, Nothing)
+        ' The MappingName must equal the name of the list the grid shows (the DataTable's, on .NET, while
+        ' Mono names a BindingSource's list after its item type), or the grid ignores this style. Each
+        ' column's MappingName must likewise match a column of FixtureListGrid.
+        ts1.MappingName = FixtureListGridBindingSource.GetListName(Nothing)
 
         ' Creates new DataGridTableStyle and map column name and headers
 
