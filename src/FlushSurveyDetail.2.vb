@@ -240,20 +240,27 @@ FailedTest:
 
         selectstr = "SELECT outletTypeCode, scope FROM OutletLookup WHERE outletType = @outletType;"
         Dim outType As String, scope As String
-        Using db As New SQLCEDatabase
-            Dim dbCmd As SqlCeCommand = db.GetSqlCommand(selectstr)
-            dbCmd.Parameters.Add(New SqlCeParameter("@outletType", LTrim(RTrim(FixtureType.Text))))
-            Dim dbReader As SqlCeDataReader = db.ExecuteReader(dbCmd)
-            Using dbReader
-                If dbReader.Read Then
-                    outType = dbReader.Item("outletTypeCode")
-                    scope = dbReader.Item("scope")
-                Else
-                    scope = ""
-                    outType = "00"
-                End If
+        ' A blank type is not looked up, as in the other survey details: OutletLookup's blank row
+        ' (added at Login) has no code or scope.
+        If FixtureType.Text = "" Then
+            scope = ""
+            outType = "00"
+        Else
+            Using db As New SQLCEDatabase
+                Dim dbCmd As SqlCeCommand = db.GetSqlCommand(selectstr)
+                dbCmd.Parameters.Add(New SqlCeParameter("@outletType", LTrim(RTrim(FixtureType.Text))))
+                Dim dbReader As SqlCeDataReader = db.ExecuteReader(dbCmd)
+                Using dbReader
+                    If dbReader.Read Then
+                        outType = dbReader.Item("outletTypeCode")
+                        scope = dbReader.Item("scope")
+                    Else
+                        scope = ""
+                        outType = "00"
+                    End If
+                End Using
             End Using
-        End Using
+        End If
 
         NewCatID.Text = LTrim(RTrim(CurrentBLDG.Text))
         ' A floor of "3" becomes "03".

@@ -97,7 +97,8 @@ Public Class SurveyFlushPostRemediationTests
                                                         acts(f.GetType())(f)
                                                     Catch ex As Exception
                                                         If uiError Is Nothing Then uiError = ex
-                                                        f.Close()
+                                                    Finally
+                                                        If Not f.IsDisposed AndAlso f.Visible Then f.Close()
                                                     End Try
                                                 End Sub))
                        Return True
@@ -340,5 +341,340 @@ Public Class SurveyFlushPostRemediationTests
             End Sub, Acting(New Dictionary(Of Type, Action(Of Form)) From {{GetType(FlushSurveyEntry), entry}, {GetType(PostRemediationSurveyEntry), entry}}))
         Assert.Equal({"FlushSurveyEntry:" & String.Join(",", All6()), "PostRemediationSurveyEntry:" & String.Join(",", All6())}, grids)
         Assert.Equal({True, True}, back)
+    End Sub
+    ' ---- J33-J40: the survey detail ----
+
+    ''' <summary>Opens the fixture of the given grid row with Select, as a user does, and hands its detail to act.</summary>
+    Private Sub InDetail(Of TEntry As {Form, New}, TDetail As Form)(ByVal row As Integer, ByVal act As Action(Of TDetail), Optional ByVal no As Func(Of String, Boolean) = Nothing)
+        Run(Sub()
+                Dim e = Open(Of TEntry)()
+                Ctl(Of DataGrid)(e, "SurveyDataGrid").CurrentRowIndex = row
+                Ctl(Of Button)(e, "SelectButton").PerformClick()
+            End Sub, Acting(Of TDetail)(act, no))
+    End Sub
+
+    ''' <summary>J33: editing the location rebuilds the Catalog ID; Save follows its validity.</summary>
+    Private Sub EditRebuildsTheCatalogID(Of TEntry As {Form, New}, TDetail As Form)()
+        Prepare()
+        Dim seen As New List(Of String)
+        InDetail(Of TEntry, TDetail)(0, Sub(d)
+                                            Dim save = Ctl(Of Button)(d, "SaveButton")
+                                            Dim cat = Ctl(Of TextBox)(d, "NewCatID")
+                                            seen.Add(save.Enabled.ToString())
+                                            Ctl(Of TextBox)(d, "ClosetRoom").Text = "105"
+                                            seen.Add(cat.Text & " " & save.Enabled & " " & Ctl(Of Button)(d, "LogOffButton").Text)
+                                            Pick(Ctl(Of ComboBox)(d, "Floor"), "00")
+                                            seen.Add(cat.Text & " " & save.Enabled)
+                                            Pick(Ctl(Of ComboBox)(d, "Floor"), "02")
+                                            Pick(Ctl(Of ComboBox)(d, "FixtureType"), "Kitchen Sink")
+                                            seen.Add(cat.Text & " " & save.Enabled)
+                                        End Sub)
+        Assert.Equal({"False", "M01501HW000105.1B-001 True Cancel", "M01500HW000105.1B-001 False", "M01502HW000105.1K-001 True"}, seen)
+        Assert.Equal(Id1, Row("M015001", "CatalogID"))
+    End Sub
+
+    <Fact>
+    Public Sub J33_FlushEditingTheLocationRebuildsTheCatalogID()
+        EditRebuildsTheCatalogID(Of FlushSurveyEntry, FlushSurveyDetail)()
+    End Sub
+
+    <Fact>
+    Public Sub J33_PostRemediationEditingTheLocationRebuildsTheCatalogID()
+        EditRebuildsTheCatalogID(Of PostRemediationSurveyEntry, PostRemediationSurveyDetail)()
+    End Sub
+
+    ''' <summary>The Catalog ID is BLDG + 2-digit floor + space code + 6-character room + fixture number + outlet code + "-" + ref.</summary>
+    <Fact>
+    Public Sub CatalogIDIsBuiltFromItsPartsAndSaveNeedsAValidOne()
+        Prepare()
+        Dim seen As New List(Of String)
+        InDetail(Of FlushSurveyEntry, FlushSurveyDetail)(0, Sub(d)
+                                                                Pick(d.FunctionalSpace, "Kitchen")
+                                                                Pick(d.FixtureType, "Ice Machine")
+                                                                d.FixtureNumber.Text = "12"
+                                                                d.ClosetRoom.Text = "A1234567" ' over 6: first 3 and last 3
+                                                                seen.Add(d.NewCatID.Text & " " & d.SaveButton.Enabled)
+                                                                d.Floor.Text = "3"
+                                                                d.ClosetRoom.Text = "1'2"      ' apostrophe dropped, padded to 6
+                                                                seen.Add(d.NewCatID.Text & " " & d.SaveButton.Enabled)
+                                                                d.Floor.Text = "03"
+                                                                d.FixtureNumber.Text = "7"
+                                                                d.FixtureType.Text = "Sink"   ' no such outlet type
+                                                                d.ClosetRoom.Text = "12"
+                                                                seen.Add(d.NewCatID.Text & " " & d.SaveButton.Enabled)
+                                                                d.Close()
+                                                            End Sub)
+        Assert.Equal({"M01501KTA1256712I-001 True", "M01503KT00001212I-001 False", "M01503KT000012.70-001 False"}, seen)
+    End Sub
+
+    ''' <summary>J34: one status at a time, each with its reason, saved locally and reported in the queued audit row.</summary>
+    <Fact>
+    Public Sub J34_StatusFlagsAreOneAtATimeWithTheirReasons()
+        Prepare()
+        Dim seen As New List(Of String)
+        InDetail(Of FlushSurveyEntry, FlushSurveyDetail)(0, Sub(d)
+                                                                Tick(d.OutofOrder, True)
+                                                                Pick(d.OOOReason, "Clogged Drain")
+                                                                seen.Add(d.OOOReason.Visible & " " & d.InaccessibleReason.Visible)
+                                                                Tick(d.Inaccessible, True)
+                                                                seen.Add(d.OutofOrder.Checked & " " & d.OOOReason.Visible & " " & d.InaccessibleReason.Visible)
+                                                                Pick(d.InaccessibleReason, "No Room Key")
+                                                                d.SaveButton.PerformClick()
+                                                                Tick(d.Decommissioned, True)
+                                                                seen.Add(d.Inaccessible.Checked & " " & d.InaccessibleReason.Visible & " " & d.SaveButton.Enabled)
+                                                            End Sub)
+        Assert.Equal({"True False", "False False True", "False False True"}, seen)
+        Assert.Equal("N|Y|No Room Key|N|N", String.Join("|", {"OutofOrder", "Inaccessible", "InaccessibleReason", "Decommissioned", "DoesNotExist"}.Select(Function(c) Row("M015001", c))))
+        Assert.Contains(QueuedLines(), Function(l) l.StartsWith("SQL,insert into SampleInventory") AndAlso l.Contains("'Yes', 'Inaccessible', 'No Room Key'"))
+        Assert.Contains(QueuedLines(), Function(l) l.StartsWith("SQL,UPDATE WorkOrderDetailCohort2024 SET DECOMMISSIONED = 'N', IssueType = 'Inaccessible'"))
+    End Sub
+
+    ''' <summary>J35 and its rules: by hand a tag must be 5-8 characters, not another fixture's, not a sample ID; blank removes it.</summary>
+    <Fact>
+    Public Sub J35_TagByHandFollowsTheTagRulesAndBlankRemovesIt()
+        Prepare("UPDATE FixtureList SET AssetTag = 'TAG0003' WHERE FixtureRef = 'M015003';" &
+                "INSERT INTO SampleInventoryFromField (WELDALIASampleID, FixtureRef, SampleType) VALUES ('S123456', 'M015004', 'initial')")
+        Dim seen As New List(Of String)
+        InDetail(Of PostRemediationSurveyEntry, PostRemediationSurveyDetail)(0, Sub(d)
+                                                                                    For Each tag As String In {"AB12", "TAG0003", "S123456", "TAG0001"}
+                                                                                        d.AssetTag.Focus()
+                                                                                        d.AssetTag.Text = tag
+                                                                                        Assert.True(d.ExecuteManualButton.Visible)
+                                                                                        d.ExecuteManualButton.PerformClick()
+                                                                                        seen.Add(d.AssetTag.Text & " " & d.SaveButton.Enabled)
+                                                                                    Next
+                                                                                    d.SaveButton.PerformClick()
+                                                                                    seen.Add(Row("M015001", "AssetTag"))
+                                                                                    d.AssetTag.Focus()
+                                                                                    d.AssetTag.Text = ""
+                                                                                    d.ExecuteManualButton.PerformClick()
+                                                                                    d.SaveButton.PerformClick()
+                                                                                    seen.Add("[" & Row("M015001", "AssetTag") & "]")
+                                                                                    d.LogOffButton.PerformClick()
+                                                                                End Sub)
+        Assert.Equal({" False", " False", " False", "TAG0001 True", "TAG0001", "[]"}, seen)
+        Assert.Equal({"Invalid Tag Format!" & vbCrLf & "Tag: AB12" & vbCrLf & "Not Saving.",
+                      "Tag  TAG0003 Already assigned to M01501KT000112.1K-003" & vbCrLf & "Not Saving.",
+                      "Tag  S123456 is an assigned SampleID for M015004" & vbCrLf & "Not Saving.",
+                      "Do you want to delete the tag?"}, Messages)
+        Assert.Contains("SQL,UPDATE FixtureList SET AssetTag = 'TAG0001', FixtureNumber = '1', ModifiedBy = 'tech1' WHERE buildingID = 'M015' AND FixtureRef = 'M015001';", QueuedLines())
+        Assert.Contains("SQL,UPDATE FixtureList SET AssetTag = '', FixtureNumber = '1', ModifiedBy = 'tech1' WHERE buildingID = 'M015' AND FixtureRef = 'M015001';", QueuedLines())
+    End Sub
+
+    ''' <summary>J35 by scan: the detail's scanner puts a good tag on the fixture and refuses a bad one.</summary>
+    Private Sub ScanAssignsTheTag(Of TEntry As {Form, New}, TDetail As Form)()
+        Prepare("UPDATE FixtureList SET AssetTag = 'TAG0003' WHERE FixtureRef = 'M015003'")
+        Dim seen As New List(Of String)
+        InDetail(Of TEntry, TDetail)(0, Sub(d)
+                                            For Each tag As String In {"TAG0003", "TAG0001"}
+                                                Symbol.Barcode.Barcode.Scan(tag)
+                                                Pump()
+                                                seen.Add(Ctl(Of TextBox)(d, "AssetTag").Text)
+                                            Next
+                                            d.Close()
+                                        End Sub)
+        Assert.Equal({"", "TAG0001"}, seen)
+        Assert.Equal({"Tag  TAG0003 Already assigned to M01501KT000112.1K-003" & vbCrLf & "Not Saving."}, Messages)
+    End Sub
+
+    <Fact>
+    Public Sub J35_FlushScanAssignsTheTag()
+        ScanAssignsTheTag(Of FlushSurveyEntry, FlushSurveyDetail)()
+    End Sub
+
+    <Fact>
+    Public Sub J35_PostRemediationScanAssignsTheTag()
+        ScanAssignsTheTag(Of PostRemediationSurveyEntry, PostRemediationSurveyDetail)()
+    End Sub
+
+    ''' <summary>J36: Save writes FixtureList locally (Flush marks it walked through) and queues FixtureList, SampleInventory and work-order statements.</summary>
+    <Fact>
+    Public Sub J36_FlushSaveWritesLocallyAndQueuesItsStatements()
+        Prepare()
+        Dim seen As New List(Of String)
+        InDetail(Of FlushSurveyEntry, FlushSurveyDetail)(0, Sub(d)
+                                                                d.ClosetRoom.Text = "105"
+                                                                d.SaveButton.PerformClick()
+                                                                seen.Add(d.iTag.Text & " " & d.LogOffButton.Text & " " & d.SaveButton.Enabled)
+                                                                d.LogOffButton.PerformClick()
+                                                            End Sub)
+        Assert.Equal({"M01501HW000105.1B-001 Back False"}, seen)
+        Assert.Equal("M01501HW000105.1B-001|" & Id1 & "|105|Y|tech1", String.Join("|", {"CatalogID", "OldCatalogID", "ClosetRoom", "WalkThrough", "ModifiedBy"}.Select(Function(c) Row("M015001", c))))
+        Dim q = Queued()
+        Assert.Equal(4, q.Length)
+        Assert.Equal("SQL,UPDATE FixtureList SET Floor = '01', ClosetRoom = '105', FixtureType = 'Bubbler', FixtureNumber = '1', CatalogID = 'M01501HW000105.1B-001',  FunctionSpace = 'Hallway', SpaceUseCode  = 'HW', OldCatalogID = '" & Id1 & "', AssetTag = '', ModifiedBy = 'tech1' WHERE buildingID = 'M015' AND FixtureRef = 'M015001';", q(0))
+        Assert.Equal("SQL,UPDATE WorkOrderDetailCohort2024 SET CatalogID = 'M01501HW000105.1B-001', ModifiedBy = 'tech1' WHERE buildingID = 'M015' AND FixtureRef = 'M015001';", q(1))
+        Assert.StartsWith("SQL,UPDATE WorkOrderDetailCohort2024 SET DECOMMISSIONED = 'N', IssueType = 'No Issue', dateCompletion = '", q(2))
+        Assert.StartsWith("SQL,insert into SampleInventory (FixtureRef, CatalogID, OnOriginalInventory, FixtureLabeled, SampleCollected, Issue, IssueType, IssueNotes,  Decommissioned, consultant,  SampleType, EnteredBy, CLASSIFCATION, sampleDate)VALUES('M015001', 'M01501HW000105.1B-001', 'No', 'Yes', 'No', 'No', 'No Issue', '','ACTIVE', 'Re-Labeling', 'WalkThr', 'tech1', 'WALKTHROUGH-COHORT2024', '", q(3))
+    End Sub
+
+    <Fact>
+    Public Sub J36_PostRemediationSaveCloseSavesAndReturnsToTheGrid()
+        Prepare()
+        Dim cats As New List(Of String)
+        Run(Sub()
+                Dim e = Open(Of PostRemediationSurveyEntry)()
+                e.SelectButton.PerformClick()
+                cats.Add(CStr(e.SurveyDataGrid(0, 0)))
+            End Sub, Acting(Of PostRemediationSurveyDetail)(Sub(d)
+                                                                d.ClosetRoom.Text = "105"
+                                                                d.SaveCloseButton.PerformClick()
+                                                            End Sub))
+        Assert.Equal({"M01501HW000105.1B-001"}, cats)
+        Assert.Equal("M01501HW000105.1B-001|" & Id1 & "|105", String.Join("|", {"CatalogID", "OldCatalogID", "ClosetRoom"}.Select(Function(c) Row("M015001", c))))
+        Dim q = Queued()
+        Assert.Equal(4, q.Length)
+        Assert.StartsWith("SQL,UPDATE FixtureList SET Floor = '01', ClosetRoom = '105'", q(0))
+        Assert.Contains("'WALKTHROUGH-COHORT2024'", q(3))
+    End Sub
+
+    ''' <summary>A new outlet's save inserts it and queues its insert, an INITIAL-NOT-SAMPLED row and a work-order insert into the inspection's table.</summary>
+    <Fact>
+    Public Sub NewOutletSaveQueuesInsertsIntoTheInspectionsWorkOrderTable()
+        Prepare()
+        Run(Sub()
+                Dim e = Open(Of FlushSurveyEntry)()
+                e.InspectionType.Text = "Cohort2023 Post Remediation"
+                e.NewButton.PerformClick()
+            End Sub, Acting(Of FlushSurveyDetail)(Sub(d)
+                                                      Pick(d.Floor, "02")
+                                                      Pick(d.FunctionalSpace, "Classroom")
+                                                      Pick(d.FixtureType, "Bubbler")
+                                                      Pick(d.FixtureNumber, "1")
+                                                      d.ClosetRoom.Text = "210"
+                                                      d.SaveButton.PerformClick()
+                                                      d.LogOffButton.PerformClick()
+                                                  End Sub))
+        Assert.Equal("M01502CR000210.1B-007|Y|02|Classroom|CR", String.Join("|", {"CatalogID", "NewRecord", "Floor", "FunctionSpace", "SpaceUseCode"}.Select(Function(c) Row("M015007", c))))
+        Dim q = Queued()
+        Assert.Equal(3, q.Length)
+        Assert.Equal("SQL,insert into FixtureList (buildingID, FixtureRef, Floor, ClosetRoom, FixtureType, CatalogID, FunctionSpace, SpaceUseCode, AssetTag, ModifiedBy, NewRecord, fixtureNumber)VALUES('M015', 'M015007', '02', '210', 'Bubbler', 'M01502CR000210.1B-007', 'Classroom', 'CR', '', 'tech1', 'Y', '1');", q(0))
+        Assert.Equal("SQL,insert into WorkOrderDetailCohort2023 (buildingID, FixtureRef, CatalogID, IssueType, Decommissioned, EnteredBy)VALUES('M015', 'M015007', 'M01502CR000210.1B-007', 'No Issue', 'N', 'tech1');", q(2))
+        Assert.Contains("'GetID', 'INITIAL-NOT-SAMPLED'", q(1))
+    End Sub
+
+    ''' <summary>J37 (PostRemediation): Replace turns the form into a new outlet replacing this one; saving marks the old one DNE with ReplacedBy.</summary>
+    <Fact>
+    Public Sub J37_PostRemediationReplaceMakesANewOutletAndMarksTheOldOneDNE()
+        Prepare()
+        Dim seen As New List(Of String)
+        InDetail(Of PostRemediationSurveyEntry, PostRemediationSurveyDetail)(0, Sub(d)
+                                                                                    seen.Add(d.SaveCloseButton.Text)
+                                                                                    d.SaveCloseButton.PerformClick()
+                                                                                    seen.Add(String.Join("|", d.fixtureRef.Text, d.ReplacedFrom.Text, d.NewRecord.Text, d.iTag.Text))
+                                                                                    Pick(d.FixtureType, "Bubbler")
+                                                                                    Pick(d.FixtureNumber, "2")
+                                                                                    d.SaveButton.PerformClick()
+                                                                                    d.LogOffButton.PerformClick()
+                                                                                End Sub)
+        Assert.Equal({"Replace", "M015007|" & Id1 & "|Y|"}, seen)
+        AssertReplaced("M01501HW000101.2B-007")
+    End Sub
+
+    ''' <summary>J37 (Flush, which has no Replace button): a new outlet whose Replaced From is picked replaces that one.</summary>
+    <Fact>
+    Public Sub J37_FlushNewOutletReplacedFromMarksTheOldOneDNE()
+        Prepare()
+        Run(Sub()
+                Dim e = Open(Of FlushSurveyEntry)()
+                e.NewButton.PerformClick()
+            End Sub, Acting(Of FlushSurveyDetail)(Sub(d)
+                                                      Pick(d.Floor, "01")
+                                                      Pick(d.FunctionalSpace, "Hallway")
+                                                      Pick(d.FixtureType, "Bubbler")
+                                                      Pick(d.FixtureNumber, "2")
+                                                      d.ClosetRoom.Text = "101"
+                                                      Pick(d.ReplacedFromLookup, Id1)
+                                                      d.SaveButton.PerformClick()
+                                                      d.LogOffButton.PerformClick()
+                                                  End Sub))
+        AssertReplaced("M01501HW000101.2B-007")
+    End Sub
+
+    Private Shared Sub AssertReplaced(ByVal newId As String)
+        Assert.Equal(newId & "|" & Id1 & "|Y", String.Join("|", {"CatalogID", "ReplacedFrom", "NewRecord"}.Select(Function(c) Row("M015007", c))))
+        Assert.Equal(newId & "|Y", Row("M015001", "ReplacedBy") & "|" & Row("M015001", "DoesNotExist"))
+        Assert.Contains("SQL,Update fixtureList SET ReplacedBy = '" & newId & "' WHERE FixtureRef = 'M015001';", QueuedLines())
+        Assert.Contains(QueuedLines(), Function(l) l.StartsWith("SQL,insert into SampleInventory") AndAlso l.Contains("'M015001', '" & Id1 & "', 'No', 'Yes', 'No', 'Yes', 'Does Not Exist'"))
+    End Sub
+
+    ''' <summary>J38: Start Flush, the 10-minute bar (End only when full), End Flush, Clr Flush.</summary>
+    <Fact>
+    Public Sub J38_TimedPreFlushStartsEndsWhenTheBarIsFullAndClears()
+        Prepare("UPDATE FixtureList SET AssetTag = 'TAG0001' WHERE FixtureRef = 'M015001'")
+        Dim seen As New List(Of String)
+        Dim state = Function(d As FlushSurveyDetail) String.Join("|", Row("M015001", "PreFlushScan"), d.StartEndFlushButton.Text, d.StartEndFlushButton.Enabled, d.ClearFlushButton.Enabled)
+        InDetail(Of FlushSurveyEntry, FlushSurveyDetail)(0, Sub(d)
+                                                                d.Timer1.Enabled = False
+                                                                seen.Add(state(d))
+                                                                d.StartEndFlushButton.PerformClick()
+                                                                seen.Add(state(d) & "|" & (Row("M015001", "PreFlushStartDTG") = d.BeginFlush.Text))
+                                                                Raise(d, "Timer1_Tick")
+                                                                seen.Add(d.ProgressBar1.Visible & "|" & d.StartEndFlushButton.Enabled & "|" & d.SaveButton.Enabled & "|" & d.DoesNotExist.Enabled)
+                                                                d.BeginFlush.Text = Now.AddMinutes(-11).ToString("yyyy-MM-dd HH:mm:ss") ' ten minutes on
+                                                                Raise(d, "Timer1_Tick")
+                                                                Raise(d, "Timer1_Tick")
+                                                                seen.Add(d.ProgressBar1.Value & "|" & d.StartEndFlushButton.Enabled)
+                                                                d.StartEndFlushButton.PerformClick()
+                                                                seen.Add(state(d) & "|" & (Row("M015001", "PreFlushEndDTG") = d.EndFlush.Text))
+                                                                d.ClearFlushButton.PerformClick()
+                                                                seen.Add(state(d) & "|" & Row("M015001", "PreFlushStartDTG") & "|" & d.BeginFlush.Text)
+                                                                d.LogOffButton.PerformClick()
+                                                            End Sub)
+        Assert.Equal({"|Start Flush|True|False",
+                      "A|End Flush|True|True|True",
+                      "True|False|False|False",
+                      "600|True",
+                      "Y|End Flush|False|True|True",
+                      "N|Start Flush|True|False||"}, seen)
+        Assert.Equal("Cancel Flush - are you sure?", Messages.Single())
+        Dim line As String = "SQL,UPDATE FixtureList SET AssetTag = 'TAG0001', FixtureNumber = '1', ModifiedBy = 'tech1' WHERE buildingID = 'M015' AND FixtureRef = 'M015001';"
+        Assert.Equal({line, line, line}, QueuedLines())
+    End Sub
+
+    ''' <summary>J39: Samples opens this fixture's sample detail with its samples.</summary>
+    <Fact>
+    Public Sub J39_PostRemediationSamplesOpensThisFixturesSampleDetail()
+        Prepare("INSERT INTO SampleInventoryFromField (WELDALIASampleID, FixtureRef, SampleType, SampleSequenceNumber) VALUES ('S100001', 'M015001', 'initial', 4)")
+        Dim seen As New List(Of String)
+        Dim acts As New Dictionary(Of Type, Action(Of Form))
+        acts(GetType(PostRemediationSurveyDetail)) = Sub(f)
+                                                         Dim d As PostRemediationSurveyDetail = f
+                                                         seen.Add(d.SamplesButton.Enabled.ToString())
+                                                         d.SamplesButton.PerformClick()
+                                                         d.LogOffButton.PerformClick()
+                                                     End Sub
+        acts(GetType(PostRemediationSampleDetail)) = Sub(f)
+                                                         Dim s As PostRemediationSampleDetail = f
+                                                         seen.Add(String.Join("|", s.fixtureRef.Text, s.iTag.Text, s.SampleInitial.Text, s.SampleNumberInitial.Text))
+                                                         s.BackButton.PerformClick()
+                                                     End Sub
+        Run(Sub()
+                Dim e = Open(Of PostRemediationSurveyEntry)()
+                e.SelectButton.PerformClick()
+            End Sub, Acting(acts))
+        Assert.Equal({"True", "M015001|" & Id1 & "|S100001|4"}, seen)
+    End Sub
+
+    ''' <summary>J40: Back with unsaved changes asks first; No stays, Yes leaves without saving.</summary>
+    <Fact>
+    Public Sub J40_BackWithUnsavedChangesAsksFirst()
+        Prepare()
+        Dim seen As New List(Of String)
+        Dim asked As Integer = 0
+        InDetail(Of PostRemediationSurveyEntry, PostRemediationSurveyDetail)(0, Sub(d)
+                                                                                    d.ClosetRoom.Text = "105"
+                                                                                    d.LogOffButton.PerformClick()
+                                                                                    seen.Add(d.LogOffButton.Text & " " & d.DialogResult.ToString())
+                                                                                    d.LogOffButton.PerformClick()
+                                                                                    seen.Add(d.DialogResult.ToString())
+                                                                                End Sub, Function(t)
+                                                                                             asked += 1
+                                                                                             Return asked = 1
+                                                                                         End Function)
+        Assert.Equal({"Cancel None", "OK"}, seen)
+        Assert.Equal({"Exit without Saving - Are You Sure?", "Exit without Saving - Are You Sure?"}, Messages)
+        Assert.Equal("101", Row("M015001", "ClosetRoom"))
+        Assert.Empty(QueuedLines())
     End Sub
 End Class
