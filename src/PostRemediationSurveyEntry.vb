@@ -68,9 +68,10 @@ Partial Public Class PostRemediationSurveyEntry
     Private Sub AddDataGridTableStyle1()
 
         Dim ts1 As New DataGridTableStyle
-        ' The MappingName must equal the DataTable name, or the grid ignores this style. Each
+        ' The MappingName must equal the name of the list the grid shows (the DataTable's, on .NET, while
+        ' Mono names a BindingSource's list after its item type), or the grid ignores this style. Each
         ' column's MappingName must likewise match a column of FixtureListGrid.
-        ts1.MappingName = "FixtureListGrid"
+        ts1.MappingName = FixtureListGridBindingSource.GetListName(Nothing)
 
         ' Creates new DataGridTableStyle and map column name and headers
 
