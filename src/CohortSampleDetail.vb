@@ -893,7 +893,7 @@ Public Class CohortSampleDetail
         Dim WorkTable As String = ""
 
         Dim inspectionText As String = Me.InspectionType.Text
-        If inspectionText.IndexOf("Non Program") > 0 Then
+        If inspectionText.IndexOf("Non Program") >= 0 Then
             WorkTable = "WorkOrderDetailNP"
             InspectionType = "WALKTHROUGH-NP"
         ElseIf inspectionText.IndexOf("20") > 0 Then

@@ -87,9 +87,7 @@ Partial Public Class CohortSampleEntry
         Dim InspectionTypeValue As String
         InspectionTypeValue = InspectionType.Text
         Dim workOrderDetailstr As String = ""
-        ' IndexOf > 0 skips a match at position 0, so text that starts with "Non Program" or "20"
-        ' is not recognised.
-        If InspectionTypeValue.IndexOf("Non Program") > 0 Then
+        If InspectionTypeValue.IndexOf("Non Program") >= 0 Then
             workOrderDetailstr = "WorkOrderDetailNP"
         Else
             If InspectionTypeValue.IndexOf("20") > 0 Then

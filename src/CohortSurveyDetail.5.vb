@@ -143,9 +143,7 @@ Partial Public Class CohortSurveyDetail
                     End If
                     iInspectionType = Me.InspectionType.Text
                     iProgramType = ""
-                    ' A match at index 0 is not counted, so the inspection text must have
-                    ' something before "Non Program" or "20" to select a table.
-                    If iInspectionType.IndexOf("Non Program") > 0 Then
+                    If iInspectionType.IndexOf("Non Program") >= 0 Then
                         iProgramType = "WorkOrderDetailNP"
                     ElseIf iInspectionType.IndexOf("20") > 0 Then
                         ' Mid is 1-based and IndexOf is 0-based, so IndexOf + 3 points at the two
@@ -381,7 +379,7 @@ Partial Public Class CohortSurveyDetail
                     Dim iProgramType As String
                     iInspectionType = Me.InspectionType.Text
                     iProgramType = ""
-                    If iInspectionType.IndexOf("Non Program") > 0 Then
+                    If iInspectionType.IndexOf("Non Program") >= 0 Then
                         iProgramType = "WorkOrderDetailNP"
                     ElseIf iInspectionType.IndexOf("20") > 0 Then
                         iProgramType = "WorkOrderDetailCohort20" & Mid(iInspectionType, iInspectionType.IndexOf("20") + 3, 2)
@@ -474,7 +472,7 @@ Partial Public Class CohortSurveyDetail
                     End If
                     iInspectionType = Me.InspectionType.Text
                     iProgramType = ""
-                    If iInspectionType.IndexOf("Non Program") > 0 Then
+                    If iInspectionType.IndexOf("Non Program") >= 0 Then
                         iProgramType = "WorkOrderDetailNP"
                     ElseIf iInspectionType.IndexOf("20") > 0 Then
                         iProgramType = "WorkOrderDetailCohort20" & Mid(iInspectionType, iInspectionType.IndexOf("20") + 3, 2)
@@ -483,7 +481,7 @@ Partial Public Class CohortSurveyDetail
                     ' "Cohort 2023" gives "WALKTHROUGH-COHORT2023". Any other text leaves it
                     ' empty, and it falls back to "-Update-" below.
                     Dim consultant As String = ""
-                    If iInspectionType.IndexOf("Non Program") > 0 Then
+                    If iInspectionType.IndexOf("Non Program") >= 0 Then
                         iProgramType = "WorkOrderDetailNP"
                         consultant = "WALKTHROUGH-NP"
                     ElseIf iInspectionType.IndexOf("20") > 0 Then

@@ -51,9 +51,7 @@ Partial Public Class CohortSurveyDetail
 
                     InspectionString = InspectionType.Text
                     TargetDB = ""
-                    ' IndexOf returns -1 when absent and 0 at the very start, so text matches only
-                    ' from the second character on.
-                    If InspectionString.IndexOf("Non Program") > 0 Then
+                    If InspectionString.IndexOf("Non Program") >= 0 Then
                         TargetDB = "WorkOrderDetailNP"
                     ElseIf InspectionString.IndexOf("20") > 0 Then
                         ' IndexOf is zero-based and Mid is one-based, so +3 starts right after
@@ -69,7 +67,7 @@ Partial Public Class CohortSurveyDetail
 
                     ' This repeats the table choice above and also sets the class code from the
                     ' same two characters. The two blocks must stay in step.
-                    If InspectionString.IndexOf("Non Program") > 0 Then
+                    If InspectionString.IndexOf("Non Program") >= 0 Then
                         TargetDB = "WorkOrderDetailNP"
                         ClassCode = "REPLACED-NP"
                     ElseIf InspectionString.IndexOf("20") > 0 Then

@@ -452,8 +452,7 @@ Partial Public Class CohortSurveyEntry
         Dim inspectionTypeBase As String = Me.InspectionType.Text()
         Dim detailTableName As String
         detailTableName = ""
-        ' The test is "> 0", not ">= 0", so a match at the very start of the text is not counted.
-        If (inspectionTypeBase.IndexOf("Non Program") > 0) Then
+        If (inspectionTypeBase.IndexOf("Non Program") >= 0) Then
             detailTableName = "WorkOrderDetailNP"
         ElseIf (inspectionTypeBase.IndexOf("20") > 0) Then
             ' IndexOf is zero-based but Mid is one-based, so IndexOf + 3 starts at the two

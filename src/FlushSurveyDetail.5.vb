@@ -100,10 +100,8 @@ Partial Public Class FlushSurveyDetail
 
                         Dim iCohort As String = CStr(InspectionType.Text)
                         Dim workOrderDetailTable As String = ""
-                        ' A match at position 0 does not count, so "Non Program" or "20" must have
-                        ' other text before it. With no match the table stays blank and falls back
-                        ' to WorkOrderDetailCohort2024 before use.
-                        If iCohort.IndexOf("Non Program") > 0 Then
+                        ' With no match the table stays blank and falls back to WorkOrderDetailCohort2024 before use.
+                        If iCohort.IndexOf("Non Program") >= 0 Then
                             workOrderDetailTable = "WorkOrderDetailNP"
                         ElseIf iCohort.IndexOf("20") > 0 Then
                             ' IndexOf is zero-based but Mid is one-based, so IndexOf + 3 lands on
@@ -254,7 +252,7 @@ Partial Public Class FlushSurveyDetail
 
                         Dim iCohort As String = CStr(InspectionType.Text)
                         Dim workOrderDetailTable As String = ""
-                        If iCohort.IndexOf("Non Program") > 0 Then
+                        If iCohort.IndexOf("Non Program") >= 0 Then
                             workOrderDetailTable = "WorkOrderDetailNP"
                         ElseIf iCohort.IndexOf("20") > 0 Then
                             workOrderDetailTable = "WorkOrderDetailCohort20" & Mid(iCohort, iCohort.IndexOf("20") + 3, 2)
@@ -322,7 +320,7 @@ Partial Public Class FlushSurveyDetail
 
                         Dim iCohort As String = CStr(InspectionType.Text)
                         Dim workOrderDetailTable As String = ""
-                        If iCohort.IndexOf("Non Program") > 0 Then
+                        If iCohort.IndexOf("Non Program") >= 0 Then
                             workOrderDetailTable = "WorkOrderDetailNP"
                         ElseIf iCohort.IndexOf("20") > 0 Then
                             workOrderDetailTable = "WorkOrderDetailCohort20" & Mid(iCohort, iCohort.IndexOf("20") + 3, 2)
@@ -330,7 +328,7 @@ Partial Public Class FlushSurveyDetail
                         ' Classification follows the same cohort test, so "Cohort 2024" gives
                         ' WALKTHROUGH-COHORT2024. With no match it becomes "-Update-" below.
                         Dim clasification As String = ""
-                        If iCohort.IndexOf("Non Program") > 0 Then
+                        If iCohort.IndexOf("Non Program") >= 0 Then
                             workOrderDetailTable = "WorkOrderDetailNP"
                             clasification = "WALKTHROUGH-NP"
                         ElseIf iCohort.IndexOf("20") > 0 Then

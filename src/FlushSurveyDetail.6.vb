@@ -37,7 +37,7 @@ Partial Public Class FlushSurveyDetail
                     issueFlag = "Yes"
                     Dim inspType As String = InspectionType.Text
                     Dim tablename As String = ""
-                    If inspType.IndexOf("Non Program") > 0 Then
+                    If inspType.IndexOf("Non Program") >= 0 Then
                         tablename = "WorkOrderDetailNP"
                     ElseIf inspType.IndexOf("20") > 0 Then
                         ' Takes the two characters right after "20" (IndexOf is 0-based, Mid is
@@ -47,7 +47,7 @@ Partial Public Class FlushSurveyDetail
                     Else
                     End If
                     TYPEMISMATCH = ""
-                    If inspType.IndexOf("Non Program") > 0 Then
+                    If inspType.IndexOf("Non Program") >= 0 Then
                         tablename = "WorkOrderDetailNP"
                         TYPEMISMATCH = "WALKTHROUGH-NP"
                     ElseIf inspType.IndexOf("20") > 0 Then

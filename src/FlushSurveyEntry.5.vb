@@ -458,9 +458,7 @@ Partial Public Class FlushSurveyEntry
         Dim qry As String
         currentIT = InspectionType.Text
         detailTableName = ""
-        ' IndexOf(...) > 0 means a match at position 0 is not counted, so text that starts with
-        ' "Non Program" or "20" leaves detailTableName empty.
-        If currentIT.IndexOf("Non Program") > 0 Then
+        If currentIT.IndexOf("Non Program") >= 0 Then
             detailTableName = "WorkOrderDetailNP"
 
         ElseIf currentIT.IndexOf("20") > 0 Then

@@ -57,7 +57,7 @@ Partial Public Class PostRemediationSampleDetail
 
         Dim cohort As String = InspectionType.Text
         Dim detailtable As String = ""
-        If cohort.IndexOf("Non Program") > 0 Then
+        If cohort.IndexOf("Non Program") >= 0 Then
             detailtable = "WorkOrderDetailNP"
         ElseIf cohort.IndexOf("20") > 0 Then
             ' Mid is 1-based and IndexOf is 0-based, so +3 lands just past the "20". For "Cohort
@@ -67,7 +67,7 @@ Partial Public Class PostRemediationSampleDetail
         End If
 
         Dim walktype As String = ""
-        If cohort.IndexOf("Non Program") > 0 Then
+        If cohort.IndexOf("Non Program") >= 0 Then
             detailtable = "WorkOrderDetailNP"
             walktype = "WALKTHROUGH-NP"
         ElseIf cohort.IndexOf("20") > 0 Then

@@ -9,8 +9,7 @@ Partial Public Class PostRemediationSampleEntry
         NewButton.Focus()
         Dim temptext As String = InspectionType.Text
         Dim ltablename As String = ""
-        ' A match at position 0 is ignored, because IndexOf returns 0 there and -1 when absent.
-        If temptext.IndexOf("Non Program") > 0 Then
+        If temptext.IndexOf("Non Program") >= 0 Then
             ltablename = "WorkOrderDetailNP"
         ElseIf temptext.IndexOf("20") > 0 Then
             ' Mid is 1-based, so IndexOf + 3 gives the two characters after the first "20". For

@@ -72,10 +72,8 @@ Partial Public Class PostRemediationSurveyDetail
                     End If
                     visitType = InspectionType.Text
                     workOrderDetail = ""
-                    ' IndexOf must be greater than 0, so a visit type that starts with "Non
-                    ' Program" or "20" matches neither branch and takes the default table further
-                    ' on.
-                    If visitType.IndexOf("Non Program") > 0 Then
+                    ' A visit type that matches neither branch takes the default table further on.
+                    If visitType.IndexOf("Non Program") >= 0 Then
                         workOrderDetail = "WorkOrderDetailNP"
                     ElseIf visitType.IndexOf("20") > 0 Then
                         ' Mid is 1-based and IndexOf is 0-based, so IndexOf + 3 lands on the two
@@ -156,7 +154,7 @@ Partial Public Class PostRemediationSurveyDetail
 
                     visitType = InspectionType.Text
                     workOrderDetail = ""
-                    If visitType.IndexOf("Non Program") > 0 Then
+                    If visitType.IndexOf("Non Program") >= 0 Then
                         workOrderDetail = "WorkOrderDetailNP"
                     ElseIf visitType.IndexOf("20") > 0 Then
                         workOrderDetail = "WorkOrderDetailCohort20" & Mid(visitType, visitType.IndexOf("20") + 3, 2)
@@ -233,14 +231,14 @@ Partial Public Class PostRemediationSurveyDetail
 
                     visitType = InspectionType.Text
                     workOrderDetail = ""
-                    If visitType.IndexOf("Non Program") > 0 Then
+                    If visitType.IndexOf("Non Program") >= 0 Then
                         workOrderDetail = "WorkOrderDetailNP"
                     ElseIf visitType.IndexOf("20") > 0 Then
                         workOrderDetail = "WorkOrderDetailCohort20" & Mid(visitType, visitType.IndexOf("20") + 3, 2)
                     End If
 
                     auditType = ""
-                    If visitType.IndexOf("Non Program") > 0 Then
+                    If visitType.IndexOf("Non Program") >= 0 Then
                         workOrderDetail = "WorkOrderDetailNP"
                         auditType = "WALKTHROUGH-NP"
                     ElseIf visitType.IndexOf("20") > 0 Then

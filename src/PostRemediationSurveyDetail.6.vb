@@ -47,9 +47,7 @@ Partial Public Class PostRemediationSurveyDetail
           Dim decom As String = "Yes"
           Dim cohortNo = InspectionType.Text
           Dim tableName As String = ""
-          ' IndexOf must be greater than 0, so a match at the very start of the text is not
-          ' counted.
-          If cohortNo.IndexOf("Non Program") > 0 Then
+          If cohortNo.IndexOf("Non Program") >= 0 Then
             tableName = "WorkOrderDetailNP"
           ElseIf cohortNo.IndexOf("20") > 0 Then
             tableName = "WorkOrderDetailCohort20" & Mid(cohortNo, cohortNo.IndexOf("20") + 3, 2)
@@ -58,7 +56,7 @@ Partial Public Class PostRemediationSurveyDetail
           ' The two characters after "20" name the table and survey type: for "Cohort 2024",
           ' IndexOf gives 7, and one-based Mid at 10 returns "24", giving
           ' "WorkOrderDetailCohort2024".
-          If cohortNo.IndexOf("Non Program") > 0 Then
+          If cohortNo.IndexOf("Non Program") >= 0 Then
             tableName = "WorkOrderDetailNP"
             surveyType = "WALKTHROUGH-NP"
           ElseIf cohortNo.IndexOf("20") > 0 Then

@@ -358,9 +358,8 @@ Partial Public Class PostRemediationSurveyEntry
         NewButton.Focus()
         Dim IT As String = Me.InspectionType.Text
         Dim tempTable As String = ""
-        ' The test is "> 0", so a match at the very start of the text does not count and falls
-        ' through to the default table below.
-        If IT.IndexOf("Non Program") > 0 Then
+        ' Text that matches neither falls through to the default table below.
+        If IT.IndexOf("Non Program") >= 0 Then
             tempTable = "WorkOrderDetailNP"
         ElseIf IT.IndexOf("20") > 0 Then
             ' IndexOf is zero-based and Mid is one-based, so adding 3 skips past the "20" and

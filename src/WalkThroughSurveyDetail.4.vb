@@ -46,9 +46,7 @@ Partial Public Class WalkThroughSurveyDetail
         Dim wo As String = ""
         managementLabel = ""
         issueType = InspectionType.Text
-        ' IndexOf returns -1 when the text is absent, and the > 0 test also ignores a match at the
-        ' very first character.
-        If issueType.IndexOf("Non Program") > 0 Then
+        If issueType.IndexOf("Non Program") >= 0 Then
             wo = "WorkOrderDetailNP"
             managementLabel = "WALKTHROUGH-NP"
         ElseIf issueType.IndexOf("20") > 0 Then
@@ -327,13 +325,13 @@ Partial Public Class WalkThroughSurveyDetail
                         End If
                         issueType = InspectionType.Text
                         wo = ""
-                        If issueType.IndexOf("Non Program") > 0 Then
+                        If issueType.IndexOf("Non Program") >= 0 Then
                             wo = "WorkOrderDetailNP"
                         ElseIf issueType.IndexOf("20") > 0 Then
                             wo = "WorkOrderDetailCohort20" & Mid(issueType, issueType.IndexOf("20") + 3, 2)
                         End If
                         managementLabel = ""
-                        If issueType.IndexOf("Non Program") > 0 Then
+                        If issueType.IndexOf("Non Program") >= 0 Then
                             wo = "WorkOrderDetailNP"
                             managementLabel = "WALKTHROUGH-NP"
                         ElseIf issueType.IndexOf("20") > 0 Then

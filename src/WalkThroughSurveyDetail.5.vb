@@ -32,9 +32,7 @@ Partial Public Class WalkThroughSurveyDetail
                     Dim Insptn$ = CStr(Me.InspectionType.Text)
                     Dim sampleType = ""
                     Dim WOTable As String = ""
-                    ' IndexOf must be above zero, so text that starts with "Non Program" or "20"
-                    ' matches neither branch.
-                    If Insptn.IndexOf("Non Program") > 0 Then
+                    If Insptn.IndexOf("Non Program") >= 0 Then
                         WOTable = "WorkOrderDetailNP"
                     ElseIf Insptn.IndexOf("20") > 0 Then
                         ' Takes the two characters after the first "20": for "Walkthrough 2024",
@@ -43,7 +41,7 @@ Partial Public Class WalkThroughSurveyDetail
                         WOTable = "WorkOrderDetailCohort20" & Mid(Insptn, Insptn.IndexOf("20") + 3, 2)
                     End If
                     Dim cat$ = ""
-                    If Insptn.IndexOf("Non Program") > 0 Then
+                    If Insptn.IndexOf("Non Program") >= 0 Then
                         WOTable = "WorkOrderDetailNP"
                         cat = "WALKTHROUGH-NP"
                     ElseIf Insptn.IndexOf("20") > 0 Then

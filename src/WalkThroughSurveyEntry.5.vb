@@ -370,7 +370,7 @@ Partial Public Class WalkThroughSurveyEntry
         NewButton.Focus()
         Dim IT As String = InspectionType.Text
         Dim Cohort As String = ""
-        If IT.IndexOf("Non Program") > 0 Then
+        If IT.IndexOf("Non Program") >= 0 Then
             Cohort = "WorkOrderDetailNP"
         ElseIf IT.IndexOf("20") > 0 Then
             ' IndexOf is zero-based and Mid is one-based, so +3 skips the "20" and takes the next

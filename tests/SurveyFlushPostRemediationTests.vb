@@ -529,12 +529,14 @@ Public Class SurveyFlushPostRemediationTests
     End Sub
 
     ''' <summary>A new outlet's save inserts it and queues its insert, an INITIAL-NOT-SAMPLED row and a work-order insert into the inspection's table.</summary>
-    <Fact>
-    Public Sub NewOutletSaveQueuesInsertsIntoTheInspectionsWorkOrderTable()
+    <Theory>
+    <InlineData("Cohort2023 Post Remediation", "WorkOrderDetailCohort2023")>
+    <InlineData("Non Program Post Remediation", "WorkOrderDetailNP")>
+    Public Sub NewOutletSaveQueuesInsertsIntoTheInspectionsWorkOrderTable(inspection As String, table As String)
         Prepare()
         Run(Sub()
                 Dim e = Open(Of FlushSurveyEntry)()
-                e.InspectionType.Text = "Cohort2023 Post Remediation"
+                e.InspectionType.Text = inspection
                 e.NewButton.PerformClick()
             End Sub, Acting(Of FlushSurveyDetail)(Sub(d)
                                                       Pick(d.Floor, "02")
@@ -549,7 +551,7 @@ Public Class SurveyFlushPostRemediationTests
         Dim q = Queued()
         Assert.Equal(3, q.Length)
         Assert.Equal("SQL,insert into FixtureList (buildingID, FixtureRef, Floor, ClosetRoom, FixtureType, CatalogID, FunctionSpace, SpaceUseCode, AssetTag, ModifiedBy, NewRecord, fixtureNumber)VALUES('M015', 'M015007', '02', '210', 'Bubbler', 'M01502CR000210.1B-007', 'Classroom', 'CR', '', 'tech1', 'Y', '1');", q(0))
-        Assert.Equal("SQL,insert into WorkOrderDetailCohort2023 (buildingID, FixtureRef, CatalogID, IssueType, Decommissioned, EnteredBy)VALUES('M015', 'M015007', 'M01502CR000210.1B-007', 'No Issue', 'N', 'tech1');", q(2))
+        Assert.Equal("SQL,insert into " & table & " (buildingID, FixtureRef, CatalogID, IssueType, Decommissioned, EnteredBy)VALUES('M015', 'M015007', 'M01502CR000210.1B-007', 'No Issue', 'N', 'tech1');", q(2))
         Assert.Contains("'GetID', 'INITIAL-NOT-SAMPLED'", q(1))
     End Sub
 
