@@ -92,8 +92,8 @@ Namespace DeviceLeadWaterDataSetTableAdapters
             Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand(0) {}
             Me._commandCollection(0) = New Global.System.Data.SqlServerCe.SqlCeCommand()
             Me._commandCollection(0).Connection = Me.Connection
-            Me._commandCollection(0).CommandText = "SELECT SUBSTRING(Floor + '       ', 1, 7) + ' ' + ClosetRoom AS ClosestRoom FROM"& _ 
-                " FixtureList WHERE (BuildingID = @vBuildingID) UNION SELECT ' ' ORDER BY Closest"& _ 
+            Me._commandCollection(0).CommandText = "SELECT DISTINCT SUBSTRING(Floor + '       ', 1, 7) + ' ' + ClosetRoom AS ClosestRoom FROM"& _ 
+                " FixtureList WHERE (BuildingID = @vBuildingID) ORDER BY Closest"& _ 
                 "Room"
             Me._commandCollection(0).CommandType = Global.System.Data.CommandType.Text
             Me._commandCollection(0).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@vBuildingID", Global.System.Data.SqlDbType.NChar, 4, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "BuildingID", Global.System.Data.DataRowVersion.Current, Nothing))

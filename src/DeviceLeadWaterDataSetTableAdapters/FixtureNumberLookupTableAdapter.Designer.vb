@@ -92,8 +92,8 @@ Namespace DeviceLeadWaterDataSetTableAdapters
             Me._commandCollection = New Global.System.Data.SqlServerCe.SqlCeCommand(0) {}
             Me._commandCollection(0) = New Global.System.Data.SqlServerCe.SqlCeCommand()
             Me._commandCollection(0).Connection = Me.Connection
-            Me._commandCollection(0).CommandText = "SELECT SUBSTRING(FixtureRef, 5, 3) AS FNumber FROM FixtureList WHERE (BuildingID"& _ 
-                " = @vBuildingID) UNION SELECT ' ' ORDER BY FNumber"
+            Me._commandCollection(0).CommandText = "SELECT DISTINCT SUBSTRING(FixtureRef, 5, 3) AS FNumber FROM FixtureList WHERE (BuildingID"& _ 
+                " = @vBuildingID) ORDER BY FNumber"
             Me._commandCollection(0).CommandType = Global.System.Data.CommandType.Text
             Me._commandCollection(0).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@vBuildingID", Global.System.Data.SqlDbType.NChar, 4, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "BuildingID", Global.System.Data.DataRowVersion.Current, Nothing))
         End Sub
