@@ -2,7 +2,9 @@
 ' (HandHeldProducts.Embedded.SignatureUserControl.SignatureControl).
 ' Here it is a plain control that records the strokes drawn on it with the mouse and paints them
 ' with PenColor. IsValid is True once there is a stroke; Clear forgets them; SaveImage writes the
-' drawing (white background, the strokes, the control's size) to a file in the format asked. The
+' drawing (white background, the strokes, the control's size) to a file in the format asked, and
+' names an extensionless file "<name>.jpg" whatever the format, because every report links the
+' signature and Upload sends it under that name (browsers show a BMP or GIF by its content). The
 ' other properties the designers set are kept but draw nothing (the forms turn guide, logo, prompt
 ' and line off).
 
@@ -20,8 +22,7 @@ Namespace HandHeldProducts.Embedded.SignatureUserControl
         End Enum
 
         ''' <summary>
-        ''' The file format for SaveImage. The program passes Bmp, Gif and 0; its reports look for
-        ''' the signature as "&lt;name&gt;.jpg", so 0 is Jpeg.
+        ''' The file format for SaveImage. The program passes Bmp, Gif and 0.
         ''' </summary>
         Public Enum ImgFormat
             Jpeg = 0
@@ -83,12 +84,12 @@ Namespace HandHeldProducts.Embedded.SignatureUserControl
 
         ''' <summary>
         ''' Writes the drawing to <paramref name="path"/> (backslashes become slashes; when the name
-        ''' has no extension, the format's is added). Quality applies to Jpeg.
+        ''' has no extension, ".jpg" is added). Quality applies to Jpeg.
         ''' </summary>
         Public Function SaveImage(path As String, format As ImgFormat, quality As Integer) As Boolean
             Dim file As String = path.Replace("\"c, "/"c)
             If IO.Path.GetExtension(file) = "" Then
-                file &= If(format = ImgFormat.Bmp, ".bmp", If(format = ImgFormat.Gif, ".gif", ".jpg"))
+                file &= ".jpg"
             End If
             Using bmp As New Bitmap(Math.Max(1, Width), Math.Max(1, Height))
                 Using g As Graphics = Graphics.FromImage(bmp)

@@ -368,13 +368,13 @@ Public Class HomeTests
         Assert.Equal(Now.ToString("yyyy-MM-dd"), Settings.GetString("ConsultantOutDTG").Substring(0, 10))
     End Sub
 
-    ''' <summary>Each home screen's own survey report: its signature format, and a VER report of every fixture.</summary>
+    ''' <summary>Each home screen's own survey report: a VER report of every fixture, whose signature image exists.</summary>
     <Theory>
-    <InlineData("Cohort2024 Initial Survey", GetType(Cohort), "SurveyReportButton", "jpg")>
-    <InlineData("Cohort2024 Initial Survey", GetType(Walkthrough), "WalkThroughReportButton", "bmp")>
-    <InlineData("Cohort2024 Post Remediation", GetType(Flush), "FlushReportButton", "bmp")>
-    <InlineData("Cohort2024 Post Remediation", GetType(PostRemediation), "SurveyReportButton", "gif")>
-    Public Sub SurveyReportSignedWritesAVerificationReportOfEveryFixture(ByVal inspection As String, ByVal home As Type, ByVal reportButton As String, ByVal ext As String)
+    <InlineData("Cohort2024 Initial Survey", GetType(Cohort), "SurveyReportButton")>
+    <InlineData("Cohort2024 Initial Survey", GetType(Walkthrough), "WalkThroughReportButton")>
+    <InlineData("Cohort2024 Post Remediation", GetType(Flush), "FlushReportButton")>
+    <InlineData("Cohort2024 Post Remediation", GetType(PostRemediation), "SurveyReportButton")>
+    Public Sub SurveyReportSignedWritesAVerificationReportOfEveryFixture(ByVal inspection As String, ByVal home As Type, ByVal reportButton As String)
         Fresh()
         LogIn(inspection, Scripts(
             GetType(MainForm), Sub(f)
@@ -391,8 +391,8 @@ Public Class HomeTests
                   End Sub))
         Assert.Equal({"Verification queued to server"}, Messages)
         Assert.Empty(Unscripted)
-        Assert.Single(Docs("K001*." & ext))
-        Assert.Single(Docs("VER_K001_page_01_of_01_*.html"))
+        Dim page As String = File.ReadAllText("/My Documents/" & Docs("VER_K001_page_01_of_01_*.html").Single())
+        Assert.True(File.Exists("/My Documents/" & Text.RegularExpressions.Regex.Match(page, "<img src=""(K001[^""]+)""").Groups(1).Value))
         Dim rows As String() = File.ReadAllLines("/My Documents/" & Docs("VER_K001*.CSV").Single())
         Assert.Equal(6, rows.Length)
         Assert.Contains(rows, Function(r) r.StartsWith("K00102CR000215.1C-003,") AndAlso r.Contains(",03,K001-3,"))
