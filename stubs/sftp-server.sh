@@ -4,7 +4,8 @@
 # state folder (the system's sshd and its config are not touched), an SFTP-only user with a password,
 # and the tree the program expects under /home/Leadwater/ (absolute paths, so no chroot):
 #   Download/DeviceLeadWater<yyyyMMddHHmm>.sdf   SQLite, from src/DeviceLeadWater.sql + stubs/sample-data.sql
-#                                                + the SampleInventoryFromField table
+#                                                + the SampleInventoryFromField table and the
+#                                                FixtureList columns Login_Load adds
 #   Program/                                     update CABs would go here (none)
 #   <UnitID>/version/WELDALIAVersion.txt         first line = the program's own version, so no update
 #   <UnitID>/                                    uploads land here (owned by the user)
@@ -74,8 +75,10 @@ TMPDB="$STATE/DeviceLeadWater.sdf.new"
 rm -f "$TMPDB"
 sqlite3 -bail "$TMPDB" <"$SCHEMA"
 sqlite3 -bail "$TMPDB" <"$HERE/sample-data.sql"
-# The office's database is a working one: it already holds the SampleInventoryFromField table that
-# Login_Load (FixFixtureList) adds on the device, and that Log In reads as soon as it installs it.
+# The office's database is a working one: it already holds the SampleInventoryFromField table and
+# the FixtureList columns that Login_Load (FixFixtureList) adds on the device, and that Log In and
+# the home screens read as soon as it is installed, before the program starts again.
+grep -o "Alter Table fixtureList ADD [^;]*;" "$SRC/Login.5.vb" | sqlite3 -bail "$TMPDB"
 sqlite3 -bail "$TMPDB" <<'SQL'
 CREATE TABLE SampleInventoryFromField (WELDALIASampleID nvarchar(25) COLLATE NOCASE NOT NULL, FixtureRef nchar(7) COLLATE NOCASE NOT NULL,
     SampleDate nvarchar(25) COLLATE NOCASE, CONSULTANT nvarchar(25) COLLATE NOCASE, EnteredBy nvarchar(25) COLLATE NOCASE,
