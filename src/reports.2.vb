@@ -288,13 +288,7 @@ Partial Friend Class reports
                     ' Slot 1 of the page. Every slot does the same work: read one row, skip rows
                     ' with an empty CatalogID, then copy the fields, or blank them all when no row
                     ' is left.
-                    If qReader.Read Then
-                        ' Rows whose CatalogID is an empty string are passed over, so they take no
-                        ' slot on the page and never reach the CSV. Each of the seven slots
-                        ' repeats this read-and-skip step.
-                        Do Until qReader("CatalogID") <> ""
-                            If Not qReader.Read Then Exit Do
-                        Loop
+                    If ReadFixtureRow(qReader) Then
 
                         ' These status fields reach only the CSV. Commas become hyphens because
                         ' the CSV is written without quoting, and a comma would shift every later
@@ -399,12 +393,9 @@ Partial Friend Class reports
                         PreFlushEndDTG = ""
                     End If
                     'Fixture 2
-                    If qReader.Read Then
+                    If ReadFixtureRow(qReader) Then
                         ' Slot 2, held in the variables with suffix 1. It follows the same skip
                         ' and field rules as slot 1.
-                        Do Until qReader("CatalogID") <> ""
-                            If Not qReader.Read Then Exit Do
-                        Loop
 
                         OldCatalogID1 = If((IsDBNull(qReader("OldCatalogID"))), "", Replace(qReader("OldCatalogID"), ",", "-"))
                         DecomFixture1 = If((IsDBNull(qReader("Decommissioned"))), "", Replace(qReader("Decommissioned"), ",", "-"))
@@ -493,11 +484,8 @@ Partial Friend Class reports
                     End If
 
                     'Fixture 3
-                    If qReader.Read Then
+                    If ReadFixtureRow(qReader) Then
                         ' Slot 3, held in the variables with suffix 2.
-                        Do Until qReader("CatalogID") <> ""
-                            If Not qReader.Read Then Exit Do
-                        Loop
 
                         OldCatalogID2 = If((IsDBNull(qReader("OldCatalogID"))), "", Replace(qReader("OldCatalogID"), ",", "-"))
                         DecomFixture2 = If((IsDBNull(qReader("Decommissioned"))), "", Replace(qReader("Decommissioned"), ",", "-"))
@@ -587,11 +575,8 @@ Partial Friend Class reports
                     End If
 
                     'Fixture 4
-                    If qReader.Read Then
+                    If ReadFixtureRow(qReader) Then
                         ' Slot 4, held in the variables with suffix 3.
-                        Do Until qReader("CatalogID") <> ""
-                            If Not qReader.Read Then Exit Do
-                        Loop
 
                         OldCatalogID3 = If((IsDBNull(qReader("OldCatalogID"))), "", Replace(qReader("OldCatalogID"), ",", "-"))
                         DecomFixture3 = If((IsDBNull(qReader("Decommissioned"))), "", Replace(qReader("Decommissioned"), ",", "-"))
@@ -681,11 +666,8 @@ Partial Friend Class reports
                     End If
 
                     'Fixture 5
-                    If qReader.Read Then
+                    If ReadFixtureRow(qReader) Then
                         ' Slot 5, held in the variables with suffix 4.
-                        Do Until qReader("CatalogID") <> ""
-                            If Not qReader.Read Then Exit Do
-                        Loop
 
                         OldCatalogID4 = If((IsDBNull(qReader("OldCatalogID"))), "", Replace(qReader("OldCatalogID"), ",", "-"))
                         DecomFixture4 = If((IsDBNull(qReader("Decommissioned"))), "", Replace(qReader("Decommissioned"), ",", "-"))
@@ -775,11 +757,8 @@ Partial Friend Class reports
                     End If
 
                     'Fixture 6
-                    If qReader.Read Then
+                    If ReadFixtureRow(qReader) Then
                         ' Slot 6, held in the variables with suffix 5.
-                        Do Until qReader("CatalogID") <> ""
-                            If Not qReader.Read Then Exit Do
-                        Loop
 
                         OldCatalogID5 = If((IsDBNull(qReader("OldCatalogID"))), "", Replace(qReader("OldCatalogID"), ",", "-"))
                         DecomFixture5 = If((IsDBNull(qReader("Decommissioned"))), "", Replace(qReader("Decommissioned"), ",", "-"))
@@ -876,12 +855,7 @@ Partial Friend Class reports
                     Dim prpagebreak As Boolean = True
 
                     'Fixture 7
-                    If qReader.Read Then
-                        Do Until qReader("CatalogID") <> ""
-                            'a row in the database can be blank even though we read has figured out we still have data so we keep reading until we find a row with data or until we
-                            'reach the end of the data anyway
-                            If Not qReader.Read Then Exit Do
-                        Loop
+                    If ReadFixtureRow(qReader) Then
 
                         ' Slot 7 uses suffix 6. Besides filling its fields, this slot's read
                         ' decides prpagebreak, and with it whether another page follows.
@@ -1364,5 +1338,15 @@ Partial Friend Class reports
         MsgBox("Verification queued to server")
 
     End Sub
+
+    ' Reads on to the next row whose CatalogID is not an empty string. Rows with an empty
+    ' CatalogID, such as the placeholder row a survey screen adds, take no slot on the page and
+    ' never reach the CSV. False when no such row is left, and the slot is then blanked.
+    Private Function ReadFixtureRow(ByVal qReader As SqlCeDataReader) As Boolean
+        Do
+            If Not qReader.Read Then Return False
+        Loop Until qReader("CatalogID") <> ""
+        Return True
+    End Function
 
 End Class

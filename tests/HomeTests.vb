@@ -399,6 +399,28 @@ Public Class HomeTests
         Assert.True(File.Exists("/My Documents/background1.jpg"))
     End Sub
 
+    ''' <summary>No samples yet, and the Survey screen has added its placeholder row: the VER report still lists every fixture.</summary>
+    <Fact>
+    Public Sub SurveyReportAfterTheSurveyScreensPlaceholderRowListsEveryFixture()
+        Fresh()
+        LogIn("Cohort2024 Initial Survey", Scripts(
+            GetType(MainForm), Sub(f)
+                                   DirectCast(f, MainForm).WalkthroughButton.PerformClick()
+                                   DirectCast(f, MainForm).LogOffButton.PerformClick()
+                               End Sub,
+            GetType(Walkthrough), Sub(f)
+                                      Dim w As Walkthrough = f
+                                      w.surveyButton.PerformClick()
+                                      w.WalkThroughReportButton.PerformClick()
+                                      Sign(Pad(w))
+                                      w.signatureOKButton.PerformClick()
+                                      w.LogOffButton.PerformClick()
+                                  End Sub,
+            GetType(WalkThroughSurveyEntry), Sub(f) DirectCast(f, WalkThroughSurveyEntry).LogOffButton.PerformClick()))
+        Assert.Equal({"Verification queued to server"}, Messages)
+        Assert.Equal(6, File.ReadAllLines("/My Documents/" & Docs("VER_K001*.CSV").Single()).Length)
+    End Sub
+
     <Fact>
     Public Sub SignaturePadOkWithoutSignatureStaysOpenClearAndCancelCloseNothing()
         Fresh()
