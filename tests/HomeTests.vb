@@ -399,10 +399,11 @@ Public Class HomeTests
         Assert.True(File.Exists("/My Documents/background1.jpg"))
     End Sub
 
-    ''' <summary>No samples yet, and the Survey screen has added its placeholder row: the VER report still lists every fixture.</summary>
+    ''' <summary>M015 has no samples and no placeholder row until its Survey screen adds one: the VER report still lists every fixture.</summary>
     <Fact>
     Public Sub SurveyReportAfterTheSurveyScreensPlaceholderRowListsEveryFixture()
         Fresh()
+        Settings.SetValue("CurrentBLDG", "M015")
         LogIn("Cohort2024 Initial Survey", Scripts(
             GetType(MainForm), Sub(f)
                                    DirectCast(f, MainForm).WalkthroughButton.PerformClick()
@@ -418,7 +419,7 @@ Public Class HomeTests
                                   End Sub,
             GetType(WalkThroughSurveyEntry), Sub(f) DirectCast(f, WalkThroughSurveyEntry).LogOffButton.PerformClick()))
         Assert.Equal({"Verification queued to server"}, Messages)
-        Assert.Equal(6, File.ReadAllLines("/My Documents/" & Docs("VER_K001*.CSV").Single()).Length)
+        Assert.Equal(7, File.ReadAllLines("/My Documents/" & Docs("VER_M015*.CSV").Single()).Length)
     End Sub
 
     <Fact>
