@@ -81,6 +81,26 @@ CREATE TABLE UploadTable (
     UploadText nvarchar(4000) COLLATE NOCASE
 );
 
+-- The program only writes this table: a Replace records the replaced outlet as gone here, and
+-- queues that insert only once it has run.
+CREATE TABLE SampleInventory (
+    FixtureRef nchar(7) COLLATE NOCASE,
+    CatalogID nvarchar(25) COLLATE NOCASE,
+    OnOriginalInventory nvarchar(3) COLLATE NOCASE,
+    FixtureLabeled nvarchar(3) COLLATE NOCASE,
+    SampleCollected nvarchar(3) COLLATE NOCASE,
+    Issue nvarchar(25) COLLATE NOCASE,
+    IssueType nvarchar(25) COLLATE NOCASE,
+    IssueNotes nvarchar(255) COLLATE NOCASE,
+    Decommissioned nvarchar(6) COLLATE NOCASE,
+    consultant nvarchar(25) COLLATE NOCASE,
+    SampleType nvarchar(10) COLLATE NOCASE,
+    EnteredBy nvarchar(25) COLLATE NOCASE,
+    SurveyVersionID nvarchar(25) COLLATE NOCASE,
+    CLASSIFCATION nvarchar(50) COLLATE NOCASE,
+    sampleDate nvarchar(25) COLLATE NOCASE
+);
+
 -- The blank row the survey screens keep for the current building (FixtureRef ''): the start-up
 -- schema repair reads the first FixtureList row and so needs one.
 INSERT INTO FixtureList (BuildingID, FixtureRef, Floor, FunctionSpace, ClosetRoom, FixtureType, CatalogID, SpaceUseCode, AssetTag, OldCatalogID)
