@@ -519,6 +519,7 @@ Public Class SurveyCohortWalkThroughTests
     <Fact>
     Public Sub CohortReplaceMakesANewOutletAndTheOldOneDoesNotExist()
         ReplaceMakesANewOutletAndTheOldOneDNE(Of CohortSurveyEntry, CohortSurveyDetail)(Function(d) d.SaveCloseButton)
+        Assert.Contains(QueuedLines(), Function(l) l.Contains("VALUES('M015003', 'M01501KT000112.1K-003', 'Yes', 'Yes', 'No', 'Does Not Exist', 'REPLACED'"))
     End Sub
 
     <Fact>

@@ -571,6 +571,7 @@ Public Class SurveyFlushPostRemediationTests
                                                                                 End Sub)
         Assert.Equal({"Replace", "M015007|" & Id1 & "|Y|"}, seen)
         AssertReplaced("M01501HW000101.2B-007")
+        Assert.Contains(QueuedLines(), Function(l) l.Contains("VALUES('M015001', '" & Id1 & "', 'Yes', 'Yes', 'No', 'Does Not Exist', 'REPLACED'"))
     End Sub
 
     ''' <summary>J37 (Flush, which has no Replace button): a new outlet whose Replaced From is picked replaces that one.</summary>
