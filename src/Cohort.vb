@@ -540,7 +540,7 @@ Public Class Cohort
                 Dim tempCommand As SqlCeCommand = TempDB.GetSqlCommand(SelectStatement)
                 tempCommand.Parameters.AddWithValue("@BLDG", CurrentBLDG)
                 Dim reader As SqlCeDataReader = TempDB.ExecuteReader(tempCommand)
-
+                Using reader
                 If reader.Read Then
                     ' Worked numbers: a max of 41 gives "00" & 42 = "0042", and the rightmost
                     ' three give "042". No rows for the building gives DBNull, so "001". A max of
@@ -549,6 +549,7 @@ Public Class Cohort
                 Else
                     NextSample = "001"
                 End If
+                End Using
             End Using
         Catch ex As Exception
             MsgBox("Error -- Unspecified -- GetNextSample" & vbNewLine & ex.Message)
@@ -596,12 +597,13 @@ Public Class Cohort
     Private Sub signatureOKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles signatureOKButton.Click
         ' TodaysDate is a 14-digit timestamp in yyyyMMddHHmmss form. Each part is zero-padded to
         ' two digits, so an hour of 9 becomes "09".
-        Dim TodaysDate As String = Year(Now) & Strings.Right("0" & Month(Now), 2) & Strings.Right("0" & Microsoft.VisualBasic.DateAndTime.Day(Now), 2) & _
-        Strings.Right("0" & Hour(Now), 2) & Strings.Right("0" & Minute(Now), 2) & Strings.Right("0" & Second(Now), 2)
+        Dim SigNow As Date = Now
+        Dim TodaysDate As String = Year(SigNow) & Strings.Right("0" & Month(SigNow), 2) & Strings.Right("0" & Microsoft.VisualBasic.DateAndTime.Day(SigNow), 2) & _
+        Strings.Right("0" & Hour(SigNow), 2) & Strings.Right("0" & Minute(SigNow), 2) & Strings.Right("0" & Second(SigNow), 2)
         ' fullDTGX holds the same moment in "yyyy-MM-dd HH:mm:ss" form, and is stored as
         ' ConsultantOutDTG.
-        Dim fullDTGX As String = Year(Now) & "-" & Strings.Right("0" & Month(Now), 2) & "-" & Strings.Right("0" & Microsoft.VisualBasic.DateAndTime.Day(Now), 2) & " " & _
-        Strings.Right("0" & Hour(Now), 2) & ":" & Strings.Right("0" & Minute(Now), 2) & ":" & Strings.Right("0" & Second(Now), 2)
+        Dim fullDTGX As String = Year(SigNow) & "-" & Strings.Right("0" & Month(SigNow), 2) & "-" & Strings.Right("0" & Microsoft.VisualBasic.DateAndTime.Day(SigNow), 2) & " " & _
+        Strings.Right("0" & Hour(SigNow), 2) & ":" & Strings.Right("0" & Minute(SigNow), 2) & ":" & Strings.Right("0" & Second(SigNow), 2)
 
         ' An invalid signature leaves the pad open and the main buttons disabled until the user
         ' signs again or cancels.
