@@ -174,9 +174,7 @@ Partial Public Class CohortSampleEntry
         ' The style only takes effect once it is added to the grid's TableStyles collection.
         SampleDataGrid.TableStyles.Add(ts1)
 
-        ts1.Dispose()
         guidCol.Dispose()
-        floorCOL.Dispose()
     End Sub
 
     Private Sub GetCurrentSurvey()
