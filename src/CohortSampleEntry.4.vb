@@ -273,6 +273,7 @@ Partial Public Class CohortSampleEntry
 
         Catch ex As Exception
 
+            MsgBox("Error - The barcode could not be looked up." & vbCrLf & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
             Exit Sub
 
         End Try
