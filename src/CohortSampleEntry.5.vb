@@ -8,16 +8,16 @@ Partial Public Class CohortSampleEntry
         ' 49 is OK/Cancel with an exclamation icon. A result of 1 means OK.
         If MsgBox("Warning!! you are creating a new record - Are you SURE this outlet did not previously exist?" & vbCrLf & "To continue press OK", 49) = 1 Then
             ' The refs sort as text in descending order, so the first row holds the highest ref. A
-            ' building with no fixtures returns no row, and then no dialog opens.
+            ' building with no fixtures returns no row, and then the first ref is 001.
             Dim sqlstatement As String = "SELECT fixtureRef from FixtureList WHERE BuildingID = @BuildingID " & "ORDER BY FixtureRef DESC;"
             Using dbs As New SQLCEDatabase
                 Dim cmd As SqlCeCommand = dbs.GetSqlCommand(sqlstatement)
                 cmd.Parameters.AddWithValue("@BuildingID", CurrentBLDG.Text)
                 Using dr As SqlCeDataReader = dbs.ExecuteReader(cmd)
-                    If dr.Read Then
+                    Dim sResults As String = ""
+                    If dr.Read Then sResults = Microsoft.VisualBasic.Right(dr("fixtureRef"), 3)
                         ' Val returns 0 for a non-numeric tail, so the first new ref is then 001.
                         ' For "...045" the next ref is building & "046".
-                        Dim sResults As String = Microsoft.VisualBasic.Right(dr("fixtureRef"), 3)
                         Dim s As Integer = CInt(Val(sResults))
                         ' Skip200 is a one-shot flag. It is reset at once, so only the next new
                         ' outlet jumps ahead, for example from 045 to 246.
@@ -58,7 +58,7 @@ Partial Public Class CohortSampleEntry
                             End Try
                             Try
                                 FixtureEntry.FixtureType.Text = ""
-                                FixtureEntry.FunctionalSpace.SelectedValue = ""
+                                FixtureEntry.FixtureType.SelectedValue = ""
                             Catch ex As Exception
                             End Try
                             Try
@@ -85,7 +85,6 @@ Partial Public Class CohortSampleEntry
                             barcodeReaderOn()
                         End Using
 
-                    End If
                 End Using
             End Using
         End If
@@ -356,6 +355,7 @@ Partial Public Class CohortSampleEntry
                     Else
                         sResults = "001"
                     End If
+                    dr.Close()
 
                 End Using
             Catch ex As Exception
