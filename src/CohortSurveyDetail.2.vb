@@ -309,7 +309,7 @@ Partial Public Class CohortSurveyDetail
         End If
 
 
-        If ((Len(Me.AssetTag.Text) > 5 And Len(Me.AssetTag.Text) <= 9) Or LTrim(RTrim(Me.AssetTag.Text)) = "") And Len(Me.Floor.Text) = 2 And Me.Floor.Text <> "00" And Not Len(Me.FixtureNumber.Text) = 0 And Not Val(Me.FixtureNumber.Text) = 0 And Not Len(LTrim(RTrim(Me.FunctionalSpace.Text))) = 0 And Not Len(LTrim(RTrim(Me.ClosetRoom.Text))) = 0 And Not Len(LTrim(RTrim(Me.FixtureType.Text))) = 0 And dirty And CheckForSpecialCharacters(Me.NewCatID.Text) Then
+        If ((Len(Me.AssetTag.Text) >= 5 And Len(Me.AssetTag.Text) <= 9) Or LTrim(RTrim(Me.AssetTag.Text)) = "") And Len(Me.Floor.Text) = 2 And Me.Floor.Text <> "00" And Not Len(Me.FixtureNumber.Text) = 0 And Not Val(Me.FixtureNumber.Text) = 0 And Not Len(LTrim(RTrim(Me.FunctionalSpace.Text))) = 0 And Not Len(LTrim(RTrim(Me.ClosetRoom.Text))) = 0 And Not Len(LTrim(RTrim(Me.FixtureType.Text))) = 0 And dirty And CheckForSpecialCharacters(Me.NewCatID.Text) Then
             Me.SaveCloseButton.Enabled = True
             Me.SaveButton.Enabled = True
         Else
