@@ -278,6 +278,7 @@ Partial Public Class CohortSurveyDetail
                 Dim com As SqlCeCommand = db.GetSqlCommand(sSelect)
                 com.Parameters.AddWithValue("@currentBLDG", CurrentBLDG)
                 Dim datareader As SqlCeDataReader = db.ExecuteReader(com)
+                Using (datareader)
 
                 If datareader.Read Then
                     ' The next number is the building's highest sequence number plus one: a
@@ -286,6 +287,7 @@ Partial Public Class CohortSurveyDetail
                 Else
                     NextSample = 1
                 End If
+                End Using
             End Using
 
         Catch ex As Exception
