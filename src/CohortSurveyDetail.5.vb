@@ -195,7 +195,9 @@ Partial Public Class CohortSurveyDetail
 
                     End If
                 Catch ex As Exception
-
+                    MsgBox("Fixture could not be saved: " & ex.Message, 16)
+                    dirty = True
+                    Exit Sub
                 Finally
                 End Try
             Else
@@ -403,6 +405,9 @@ Partial Public Class CohortSurveyDetail
                     End If
 
                 Catch ex As Exception
+                    MsgBox("Fixture could not be saved: " & ex.Message, 16)
+                    dirty = True
+                    Exit Sub
                 Finally
                 End Try
             End If
@@ -580,8 +585,8 @@ Partial Public Class CohortSurveyDetail
         If AssetTag.Text = "delete" Then
             AssetTag.Text = ""
         End If
-        ' The form counts as saved from here on. The replacement link writes below do not set it
-        ' back.
+        ' The form counts as saved from here on. The replacement link writes below set it back
+        ' only when one of them fails.
         dirty = False
 
         AssetTag.Focus()
@@ -614,7 +619,9 @@ Partial Public Class CohortSurveyDetail
                     SaveLine(lineOUT)
 
                 Catch ex As Exception
-
+                    MsgBox("Replaced-By could not be saved: " & ex.Message, 16)
+                    dirty = True
+                    SaveButton.Enabled = True
                 Finally
                 End Try
                 Dim newRef As String
@@ -642,13 +649,15 @@ Partial Public Class CohortSurveyDetail
                         SaveLine(lineOUT)
 
                     Catch ex As Exception
-
+                        MsgBox("Replaced-By link could not be saved: " & ex.Message, 16)
+                        dirty = True
+                        SaveButton.Enabled = True
                     Finally
                     End Try
                 End If
-                ' The baseline is updated only after the writes, so the next save sees no change
-                ' unless the field is edited again.
-                OrgReplacedBy = ReplacedBy.Text
+                ' The baseline is updated only when the writes succeed, so the next save sees no
+                ' change unless the field is edited again or a write failed.
+                If Not dirty Then OrgReplacedBy = ReplacedBy.Text
             End If
             If ReplacedFrom.Text <> OrgReplacedFrom Then
                 sSql = "Update fixtureList SET ReplacedFrom = '" & EscapeQuotes(ReplacedFrom.Text) & "' WHERE FixtureRef = '" & EscapeQuotes(fixtureRef.Text) & "';"
@@ -660,7 +669,9 @@ Partial Public Class CohortSurveyDetail
                     SaveLine(lineOUT)
 
                 Catch ex As Exception
-
+                    MsgBox("Replaced-From could not be saved: " & ex.Message, 16)
+                    dirty = True
+                    SaveButton.Enabled = True
                 Finally
                 End Try
                 Dim newRef As String
@@ -684,7 +695,9 @@ Partial Public Class CohortSurveyDetail
 
 
                     Catch ex As Exception
-
+                        MsgBox("Replaced-From link could not be saved: " & ex.Message, 16)
+                        dirty = True
+                        SaveButton.Enabled = True
                     Finally
                     End Try
                     'Need to see if it is still DNE...
@@ -694,7 +707,7 @@ Partial Public Class CohortSurveyDetail
                     End If
 
                 End If
-                OrgReplacedFrom = ReplacedFrom.Text
+                If Not dirty Then OrgReplacedFrom = ReplacedFrom.Text
             End If
 
             NewRecord.Text = "N"
@@ -705,8 +718,8 @@ Partial Public Class CohortSurveyDetail
             'Need to update the replacedBy/replacedFrom
             'I am doing it below.. but need to ALSO update the OTHER record
             If inReplace = True Then
-                ' The flag is cleared before the writes, so this block runs at most once per
-                ' replace even if a write fails.
+                ' The flag is cleared before the writes and set again when one fails, so the
+                ' block runs again on the next save.
                 inReplace = False
                 ' This matches on catalogID, not FixtureRef, so it reaches the replaced row even
                 ' without the derived reference.
@@ -720,7 +733,10 @@ Partial Public Class CohortSurveyDetail
                     SaveLine(lineOUT)
 
                 Catch ex As Exception
-
+                    MsgBox("Replaced fixture could not be updated: " & ex.Message, 16)
+                    inReplace = True
+                    dirty = True
+                    SaveButton.Enabled = True
                 Finally
                 End Try
 
@@ -752,7 +768,10 @@ Partial Public Class CohortSurveyDetail
                     SaveLine(lineOUT)
 
                 Catch ex As Exception
-
+                    MsgBox("Replaced fixture record could not be saved: " & ex.Message, 16)
+                    inReplace = True
+                    dirty = True
+                    SaveButton.Enabled = True
                 Finally
                 End Try
 
