@@ -136,9 +136,7 @@ Partial Public Class CohortSurveyEntry
         MyTablestyle.GridColumnStyles.Add(ReplByColumn)
 
         SurveyDataGrid.TableStyles.Add(MyTablestyle)
-        MyTablestyle.Dispose()
         BldgColumn.Dispose()
-        FloorColumn.Dispose()
 
     End Sub
 
