@@ -166,7 +166,7 @@ Partial Public Class CohortSurveyEntry
             End If
 
         Catch ex As Exception
-
+            MsgBox("Error reading barcode -" & vbNewLine & ex.Message, MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly)
         End Try
     End Sub
 
