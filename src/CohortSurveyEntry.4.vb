@@ -112,7 +112,7 @@ Partial Public Class CohortSurveyEntry
                         End Try
                         Try
                             SurveyDetail.FixtureType.Text = CStr(rdr("FixtureType"))
-                            SurveyDetail.FunctionalSpace.SelectedValue = rdr("FixtureType")
+                            SurveyDetail.FixtureType.SelectedValue = rdr("FixtureType")
                         Catch ex As Exception
 
                         End Try
