@@ -129,7 +129,7 @@ Namespace DeviceLeadWaterDataSetTableAdapters
                 "FixtureList.FixtureRef END = @vFixtureRef) AND                           (CASE @vOldCatalogID WHEN '0' THEN "& _ 
                 "@vOldCatalogID ELSE OldCatalogID END = @vOldCatalogID) AND (CASE @vAssetTag WHEN '0' THEN @vAssetTag ELSE "& _ 
                 "AssetTag END = @vAssetTag) AND (CASE @ReplacedBy WHEN 'Y' THEN LEN(ReplacedBy) ELSE 10 END > 9) AND (CASE "& _ 
-                "@vAssetTag WHEN '0' THEN @vAssetTag ELSE AssetTag END = @vAssetTag) "
+                "@ReplacedFrom WHEN 'Y' THEN LEN(ReplacedFrom) ELSE 10 END > 9) "
             Me._commandCollection(0).CommandType = Global.System.Data.CommandType.Text
             Me._commandCollection(0).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@vBuildingID", Global.System.Data.SqlDbType.NChar, 4, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "BuildingID", Global.System.Data.DataRowVersion.Current, Nothing))
             Me._commandCollection(0).Parameters.Add(New Global.System.Data.SqlServerCe.SqlCeParameter("@vfloor", Global.System.Data.SqlDbType.NVarChar, 1024, Global.System.Data.ParameterDirection.Input, true, CType(0,Byte), CType(0,Byte), "", Global.System.Data.DataRowVersion.Current, Nothing))
