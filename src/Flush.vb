@@ -504,6 +504,7 @@ Partial Public Class Flush
                     command = csdata.GetSqlCommand(strSQL)
                     command.Parameters.Add(New SqlCeParameter("@BLDG", CurrentBLDG))
                     reader = csdata.ExecuteReader(command)
+                    Using reader
                     If reader.Read() Then
                         ' Pads max(SampleSequenceNumber)+1 to three digits with Right("00" & n,
                         ' 3). For example, a max of 7 gives "008", and a null max (no rows for
@@ -514,6 +515,7 @@ Partial Public Class Flush
                     Else
                         GetNextSample = "001"
                     End If
+                    End Using
                 End Using
             Catch ex As Exception
                 MsgBox("Error -- Unspecified -- GetNextSample" & Chr(13) & Chr(10) & ex.Message())
