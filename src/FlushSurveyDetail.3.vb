@@ -60,6 +60,7 @@ Partial Public Class FlushSurveyDetail
                             If Not barcodeData = "delete" Then
                                 MsgBox("You must enter a legal catalogID before you can assign a tag!", vbCritical)
                             End If
+                            AssetTag.Text = oldTag
                             StartEndFlushButton.Enabled = False
                             SaveButton.Enabled = False
 
@@ -202,10 +203,10 @@ Partial Public Class FlushSurveyDetail
                 cmd.Parameters.AddWithValue("@fixtureNumber", FixtureNumber.Text)
                 dr = sqlDB.ExecuteReader(cmd)
                 Using dr
-                    ' Only the first conflicting row is examined. Characters 9 to 18 of its
+                    ' Every conflicting row is examined. Characters 9 to 18 of its
                     ' catalogID are compared with iTag. If they differ, the duplicate is accepted
                     ' silently; if they match, the user must confirm.
-                    If dr.Read Then
+                    While dr.Read
                         'there exists a record with this FixtureNumber
                         otherCatID = dr("catalogID")
                         'since there is an existing record, see if it is equal to this one up until the counter field... if so, proceed... if not, save with message
@@ -224,13 +225,10 @@ Partial Public Class FlushSurveyDetail
                                 Return True
                             End If
 
-                        Else
-                            Return True 'passed the tests for uniqueness of FixtureNumber
                         End If
 
-                    Else
-                        Return True 'passed the test for uniqueness of FixtureNumber
-                    End If
+                    End While
+                    Return True 'passed the test for uniqueness of FixtureNumber
                 End Using
             End Using
 
@@ -252,6 +250,8 @@ Partial Public Class FlushSurveyDetail
         Dim sHour As String
         Dim sMin As String
         Dim sSec As String
+        Dim oldBeginFlush As String = BeginFlush.Text
+        Dim oldEndFlush As String = EndFlush.Text
 
         ' The timestamp is yyyy-MM-dd HH:mm:ss, with month, day, hour, minute and second padded to
         ' two digits. It holds only digits, dashes, colons and a space, so it is concatenated
@@ -305,14 +305,19 @@ Partial Public Class FlushSurveyDetail
                 cmd.Parameters.AddWithValue("@fixtureRef", fixtureRef.Text)
                 Try
                     ' The queue line is written only if the local update succeeds. Any exception
-                    ' is swallowed with no message and no queue file, but BeginFlush or EndFlush
-                    ' has already been set on screen above.
+                    ' is reported, BeginFlush and EndFlush are put back on screen, nothing is
+                    ' queued and the form stays dirty.
                     cmd.ExecuteNonQuery()
                     ' The queued line format is the word SQL, a comma, then the full statement.
                     savedata = "SQL" + "," + sqlString2
                     saveline(savedata)
 
                 Catch ex As Exception
+                    MsgBox("Flush time could not be saved." & vbCrLf & ex.Message, vbCritical)
+                    BeginFlush.Text = oldBeginFlush
+                    EndFlush.Text = oldEndFlush
+                    dirty = True
+                    Exit Sub
                 End Try
             End Using
             barcodeReaderOff()
