@@ -67,9 +67,9 @@ Partial Public Class FlushSurveyDetail
 
                     Try
                         aCommand.ExecuteNonQuery()
-                        ' The log line is written only after the local statement succeeds. Any
-                        ' exception is swallowed, so a failed save leaves neither the row nor the
-                        ' log line and shows no message.
+                        ' The log line is written only after the local statement succeeds. A
+                        ' failed save leaves neither the row nor the log line, shows a message and
+                        ' keeps the form unsaved.
                         fullLine = "SQL," + sqlString
                         saveline(fullLine)
 
@@ -137,6 +137,8 @@ Partial Public Class FlushSurveyDetail
                         End If
 
                     Catch ex As Exception
+                        MsgBox(ex.Message, MsgBoxStyle.Critical)
+                        Exit Sub
                     End Try
 
                 Else
@@ -269,14 +271,15 @@ Partial Public Class FlushSurveyDetail
                         End If
 
                     Catch ex As Exception
+                        MsgBox(ex.Message, MsgBoxStyle.Critical)
+                        Exit Sub
                     End Try
                 End If
             End Using
 
             barcodeReaderOff()
 
-            ' The row is read back after saving so the sample record uses the stored flags. If the
-            ' update failed, these are the earlier values.
+            ' The row is read back after saving so the sample record uses the stored flags.
             SqlString1 = "SELECT * FROM FixtureList  WHERE buildingID = '" & SqlText(Strings.Left(fixtureRef.Text, 4)) & "' AND FixtureRef = '" & SqlText(fixtureRef.Text) & "';"
 
 
@@ -425,12 +428,15 @@ Partial Public Class FlushSurveyDetail
                     ' These link updates match on FixtureRef only, not buildingID.
                     SqlString1 = "Update fixtureList SET ReplacedBy = '" & SqlText(ReplacedBy.Text) & "' WHERE FixtureRef = '" & SqlText(fixtureRef.Text) & "';"
                     Dim aCommand As SqlServerCe.SqlCeCommand = theCommand.GetSqlCommand(SqlString1)
+                    Dim linkSaved As Boolean = True
 
                     Try
                         aCommand.ExecuteNonQuery()
                         fullLine = "SQL," + SqlString1
                         saveline(fullLine)
                     Catch ex As Exception
+                        linkSaved = False
+                        MsgBox(ex.Message, MsgBoxStyle.Critical)
                     End Try
 
                     Dim partFixtureRef = ""
@@ -461,6 +467,8 @@ Partial Public Class FlushSurveyDetail
                             fullLine = "SQL," + SqlString1
                             saveline(fullLine)
                         Catch ex As Exception
+                            linkSaved = False
+                            MsgBox(ex.Message, MsgBoxStyle.Critical)
                         End Try
                     End If
 
@@ -468,7 +476,12 @@ Partial Public Class FlushSurveyDetail
                     ' Resetting the baseline stops the next save from repeating these link
                     ' statements. The classification above compares against the old value, so it
                     ' has to run before this.
-                    OrgReplacedBy = ReplacedBy.Text
+                    If linkSaved Then
+                        OrgReplacedBy = ReplacedBy.Text
+                    Else
+                        dirty = True
+                        SaveButton.Enabled = True
+                    End If
 
 
                 End If
@@ -476,13 +489,15 @@ Partial Public Class FlushSurveyDetail
                 If ReplacedFrom.Text <> OrgReplacedFrom Then
                     SqlString1 = "Update fixtureList SET ReplacedFrom = '" & SqlText(ReplacedFrom.Text) & "' WHERE FixtureRef = '" & SqlText(fixtureRef.Text) & "';"
                     Dim acommand As SqlServerCe.SqlCeCommand = theCommand.GetSqlCommand(SqlString1)
+                    Dim fromSaved As Boolean = True
 
                     Try
                         acommand.ExecuteNonQuery()
                         fullLine = "SQL," + SqlString1
                         saveline(fullLine)
                     Catch ex As Exception
-
+                        fromSaved = False
+                        MsgBox(ex.Message, MsgBoxStyle.Critical)
                     End Try
 
                     Dim partFixtureRef = ""
@@ -505,6 +520,8 @@ Partial Public Class FlushSurveyDetail
                             fullLine = "SQL," + SqlString1
                             saveline(fullLine)
                         Catch ex As Exception
+                            fromSaved = False
+                            MsgBox(ex.Message, MsgBoxStyle.Critical)
                         End Try
                         ' SetDNE is called on the partner only when a link is set, not when it is
                         ' cleared.
@@ -513,7 +530,12 @@ Partial Public Class FlushSurveyDetail
                         End If
                     End If
 
-                    OrgReplacedFrom = ReplacedFrom.Text
+                    If fromSaved Then
+                        OrgReplacedFrom = ReplacedFrom.Text
+                    Else
+                        dirty = True
+                        SaveButton.Enabled = True
+                    End If
                 End If
             End Using
 
