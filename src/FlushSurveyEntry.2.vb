@@ -131,9 +131,7 @@ Partial Public Class FlushSurveyEntry
 
         ' Add the DataGridTableStyle to the DataGrid.
         SurveyDataGrid.TableStyles.Add(ts1)
-        ts1.Dispose()
         colFloor.Dispose()
-        colFloor1.Dispose()
 
     End Sub
 
