@@ -189,7 +189,7 @@ Partial Public Class FlushSurveyEntry
                 End Using
             End Using
         Catch ex As Exception
-
+            MsgBox("Error - " & ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, Nothing)
         End Try
 
     End Sub
