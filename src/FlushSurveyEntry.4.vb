@@ -120,7 +120,7 @@ Partial Public Class FlushSurveyEntry
                                 FlushDetail.FixtureType.Text = .Item("FixtureType")
 
                                 'Selects the drop down list in the Stored Procedures form
-                                FlushDetail.FunctionalSpace.SelectedValue = .Item("FixtureType")
+                                FlushDetail.FixtureType.SelectedValue = .Item("FixtureType")
                             Catch ex As Exception
                             End Try
 
