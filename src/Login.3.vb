@@ -126,8 +126,7 @@ Partial Public Class Login
                     Dim NewName As String
                     ' Up to five final names are tried: the plain name, then "_1" to "_4", e.g.
                     ' "S12_1.csv". Any exception from a rename moves on to the next suffix. If all
-                    ' five fail, the file stays under the temporary name and the byte count is
-                    ' still returned.
+                    ' five fail, the file stays under the temporary name and the call returns -1.
                     For tryNumber = 0 To 4
                         If tryNumber = 0 Then
                             NewName = StrippedPath & "." & Extention
@@ -145,6 +144,9 @@ Partial Public Class Login
                         End Try
 
                     Next
+                    If tryNumber > 4 Then
+                        Throw New IOException("Could not rename uploaded file " & TempRemote)
+                    End If
                     pbProgress.Visible = False
                     lblState.Visible = False
                     Application.DoEvents()
