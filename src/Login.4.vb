@@ -56,9 +56,10 @@ Partial Public Class Login
                 cmd.Parameters.AddWithValue("@buildingID", If(CurrentBuilding, ""))
                 ' Use ExecuteReader since we want to use a SqlCeDataReader
                 Using reader As SqlCeDataReader = db.ExecuteReader(cmd)
-                    ' If no row matches, reading "buildingID" after a failed Read throws.
-                    reader.Read()
-                    Test1 = reader("buildingID")
+                    ' "buildingID" is read only when a row matches.
+                    If reader.Read() Then
+                        Test1 = reader("buildingID")
+                    End If
                 End Using
             End Using
 
@@ -70,8 +71,9 @@ Partial Public Class Login
                 cmd.Parameters.AddWithValue("@buildingID", If(CurrentBuilding, ""))
                 ' Use ExecuteReader since we want to use a SqlCeDataReader
                 Using reader As SqlCeDataReader = db.ExecuteReader(cmd)
-                    reader.Read()
-                    Test2 = reader("buildingID")
+                    If reader.Read() Then
+                        Test2 = reader("buildingID")
+                    End If
                 End Using
             End Using
 
@@ -88,8 +90,9 @@ Partial Public Class Login
                 cmd.Parameters.AddWithValue("@buildingID", If(CurrentBuilding, ""))
                 ' Use ExecuteReader since we want to use a SqlCeDataReader
                 Using reader As SqlCeDataReader = db.ExecuteReader(cmd)
-                    reader.Read()
-                    Test4 = reader("buildingID")
+                    If reader.Read() Then
+                        Test4 = reader("buildingID")
+                    End If
                 End Using
             End Using
 
