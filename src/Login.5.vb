@@ -30,14 +30,13 @@ Partial Public Class Login
             sqlCmd = sCEDb.GetSqlCommand(sSQL)
             rs = sCEDb.ExecuteReader(sqlCmd)
             Using rs
-                ' On an empty fixtureList, Read returns False and the whole check is skipped, so
-                ' this column is added only once the table holds at least one row.
-                If rs.Read Then
+                ' The column lookup needs no row, so the check also runs on an empty fixtureList.
+                If rs.FieldCount > 0 Then
                     Try
-                        ' The value read here is never used. Reading a column by name that the
+                        ' The ordinal found here is never used. Looking up a column by name that the
                         ' table lacks throws, and that exception is the only signal that leads to
                         ' the ALTER below.
-                        If IsDBNull(rs("ModifiedBy")) Then
+                        If rs.GetOrdinal("ModifiedBy") < 0 Then
                             'Do nothing
                         End If
                     Catch ex As Exception
@@ -79,9 +78,9 @@ Partial Public Class Login
             sqlCmd = sCEDb.GetSqlCommand(sSQL)
             rs = sCEDb.ExecuteReader(sqlCmd)
             Using rs
-                If rs.Read Then
+                If rs.FieldCount > 0 Then
                     Try
-                        If IsDBNull(rs("EnteredBy")) Then
+                        If rs.GetOrdinal("EnteredBy") < 0 Then
 
                         End If
                     Catch ex As Exception
@@ -112,9 +111,9 @@ Partial Public Class Login
             sqlCmd = sCEDb.GetSqlCommand(sSQL)
             rs = sCEDb.ExecuteReader(sqlCmd)
             Using rs
-                If rs.Read Then
+                If rs.FieldCount > 0 Then
                     Try
-                        If IsDBNull(rs("EnteredDTGFixturelist")) Then
+                        If rs.GetOrdinal("EnteredDTGFixturelist") < 0 Then
 
                         End If
                     Catch ex As Exception
@@ -145,9 +144,9 @@ Partial Public Class Login
             sqlCmd = sCEDb.GetSqlCommand(sSQL)
             rs = sCEDb.ExecuteReader(sqlCmd)
             Using rs
-                If rs.Read Then
+                If rs.FieldCount > 0 Then
                     Try
-                        If IsDBNull(rs("WalkThroughDTG")) Then
+                        If rs.GetOrdinal("WalkThroughDTG") < 0 Then
 
                         End If
                     Catch ex As Exception
@@ -178,9 +177,9 @@ Partial Public Class Login
             sqlCmd = sCEDb.GetSqlCommand(sSQL)
             rs = sCEDb.ExecuteReader(sqlCmd)
             Using rs
-                If rs.Read Then
+                If rs.FieldCount > 0 Then
                     Try
-                        If IsDBNull(rs("PreFlushStartDTG")) Then
+                        If rs.GetOrdinal("PreFlushStartDTG") < 0 Then
 
                         End If
                     Catch ex As Exception
@@ -211,9 +210,9 @@ Partial Public Class Login
             sqlCmd = sCEDb.GetSqlCommand(sSQL)
             rs = sCEDb.ExecuteReader(sqlCmd)
             Using rs
-                If rs.Read Then
+                If rs.FieldCount > 0 Then
                     Try
-                        If IsDBNull(rs("PreFlushEndDTG")) Then
+                        If rs.GetOrdinal("PreFlushEndDTG") < 0 Then
 
                         End If
                     Catch ex As Exception
@@ -245,9 +244,9 @@ Partial Public Class Login
             sqlCmd = sCEDb.GetSqlCommand(sSQL)
             rs = sCEDb.ExecuteReader(sqlCmd)
             Using rs
-                If rs.Read Then
+                If rs.FieldCount > 0 Then
                     Try
-                        If IsDBNull(rs("Decommissioned")) Then
+                        If rs.GetOrdinal("Decommissioned") < 0 Then
 
                         End If
                     Catch ex As Exception
@@ -283,9 +282,9 @@ Partial Public Class Login
             sqlCmd = sCEDb.GetSqlCommand(sSQL)
             rs = sCEDb.ExecuteReader(sqlCmd)
             Using rs
-                If rs.Read Then
+                If rs.FieldCount > 0 Then
                     Try
-                        If IsDBNull(rs("DoesNotExist")) Then
+                        If rs.GetOrdinal("DoesNotExist") < 0 Then
 
                         End If
                     Catch ex As Exception
@@ -316,9 +315,9 @@ Partial Public Class Login
             sqlCmd = sCEDb.GetSqlCommand(sSQL)
             rs = sCEDb.ExecuteReader(sqlCmd)
             Using rs
-                If rs.Read Then
+                If rs.FieldCount > 0 Then
                     Try
-                        If IsDBNull(rs("OutofOrder")) Then
+                        If rs.GetOrdinal("OutofOrder") < 0 Then
 
                         End If
                     Catch ex As Exception
@@ -350,9 +349,9 @@ Partial Public Class Login
             sqlCmd = sCEDb.GetSqlCommand(sSQL)
             rs = sCEDb.ExecuteReader(sqlCmd)
             Using rs
-                If rs.Read Then
+                If rs.FieldCount > 0 Then
                     Try
-                        If IsDBNull(rs("NewRecord")) Then
+                        If rs.GetOrdinal("NewRecord") < 0 Then
 
                         End If
                     Catch ex As Exception
@@ -384,9 +383,9 @@ Partial Public Class Login
             sqlCmd = sCEDb.GetSqlCommand(sSQL)
             rs = sCEDb.ExecuteReader(sqlCmd)
             Using rs
-                If rs.Read Then
+                If rs.FieldCount > 0 Then
                     Try
-                        If IsDBNull(rs("Inaccessible")) Then
+                        If rs.GetOrdinal("Inaccessible") < 0 Then
 
                         End If
                     Catch ex As Exception
@@ -419,9 +418,9 @@ Partial Public Class Login
             sqlCmd = sCEDb.GetSqlCommand(sSQL)
             rs = sCEDb.ExecuteReader(sqlCmd)
             Using rs
-                If rs.Read Then
+                If rs.FieldCount > 0 Then
                     Try
-                        If IsDBNull(rs("OOOReason")) Then
+                        If rs.GetOrdinal("OOOReason") < 0 Then
 
                         End If
                     Catch ex As Exception
@@ -454,9 +453,9 @@ Partial Public Class Login
             sqlCmd = sCEDb.GetSqlCommand(sSQL)
             rs = sCEDb.ExecuteReader(sqlCmd)
             Using rs
-                If rs.Read Then
+                If rs.FieldCount > 0 Then
                     Try
-                        If IsDBNull(rs("InaccessibleReason")) Then
+                        If rs.GetOrdinal("InaccessibleReason") < 0 Then
 
                         End If
                     Catch ex As Exception
@@ -488,9 +487,9 @@ Partial Public Class Login
             sqlCmd = sCEDb.GetSqlCommand(sSQL)
             rs = sCEDb.ExecuteReader(sqlCmd)
             Using rs
-                If rs.Read Then
+                If rs.FieldCount > 0 Then
                     Try
-                        If IsDBNull(rs("Issue")) Then
+                        If rs.GetOrdinal("Issue") < 0 Then
 
                         End If
                     Catch ex As Exception
@@ -521,9 +520,9 @@ Partial Public Class Login
             sqlCmd = sCEDb.GetSqlCommand(sSQL)
             rs = sCEDb.ExecuteReader(sqlCmd)
             Using rs
-                If rs.Read Then
+                If rs.FieldCount > 0 Then
                     Try
-                        If IsDBNull(rs("WalkThrough")) Then
+                        If rs.GetOrdinal("WalkThrough") < 0 Then
 
                         End If
                     Catch ex As Exception
@@ -555,9 +554,9 @@ Partial Public Class Login
             sqlCmd = sCEDb.GetSqlCommand(sSQL)
             rs = sCEDb.ExecuteReader(sqlCmd)
             Using rs
-                If rs.Read Then
+                If rs.FieldCount > 0 Then
                     Try
-                        If IsDBNull(rs("preFlushScan")) Then
+                        If rs.GetOrdinal("preFlushScan") < 0 Then
 
                         End If
                     Catch ex As Exception

@@ -322,12 +322,22 @@ Namespace System.Data.SqlServerCe
             End Get
         End Property
 
+        Public ReadOnly Property FieldCount As Integer
+            Get
+                Return Names.Length
+            End Get
+        End Property
+
         ' A column that isn't in the result throws, as SQL CE does.
+        Public Function GetOrdinal(name As String) As Integer
+            Dim i As Integer = Array.FindIndex(Names, Function(n) String.Equals(n, name, StringComparison.OrdinalIgnoreCase))
+            If i < 0 Then Throw New IndexOutOfRangeException(name)
+            Return i
+        End Function
+
         Default Public ReadOnly Property Item(name As String) As Object
             Get
-                Dim i As Integer = Array.FindIndex(Names, Function(n) String.Equals(n, name, StringComparison.OrdinalIgnoreCase))
-                If i < 0 Then Throw New IndexOutOfRangeException(name)
-                Return Row(i)
+                Return Row(GetOrdinal(name))
             End Get
         End Property
 
