@@ -175,15 +175,14 @@ Partial Public Class Login
                                         If uniULoginPwd <> "" Then
                                             b_oSftp.Login(uniULoginID, uniULoginPwd)
                                         Else
-                                            Dim keyRoute As String
+                                            Dim keyRoute As String = strKey
 
                                             If File.Exists("/application/wtm_privateKey.ppk") Then
                                                 keyRoute = "/application/wtm_privateKey.ppk"
-
-                                                Dim PrivateKey As New SshPrivateKey(keyRoute, "")
-                                                b_oSftp.Login(uniULoginID, PrivateKey)
-
                                             End If
+
+                                            Dim PrivateKey As New SshPrivateKey(keyRoute, "")
+                                            b_oSftp.Login(uniULoginID, PrivateKey)
                                         End If
 
                                     Catch ex As Exception
@@ -407,9 +406,9 @@ Partial Public Class Login
                                                         MyCount = MyCount + 1
                                                     Loop Until MyCount > 5
                                                     If MyCount < 6 Then
+                                                        MyCount = 1
                                                     End If
 
-                                                    MyCount = 1
                                                     Do
                                                         Dim di12 As New IO.DirectoryInfo("\My Documents")
 
@@ -509,7 +508,10 @@ Partial Public Class Login
 
                                                                 If SkipWTMCheck = False Then
                                                                     'UPLOADS DIRECTORY DELETED
-                                                                    System.IO.Directory.Delete(foundFile)
+                                                                    Try
+                                                                        System.IO.Directory.Delete(foundFile)
+                                                                    Catch exDel As Exception
+                                                                    End Try
                                                                 End If
 
                                                             End If
@@ -709,7 +711,9 @@ Partial Public Class Login
                                 End If
 
                             Catch ex As Exception
-
+                                MsgBox("Upload error " & vbCrLf & ex.Message, 48)
+                                AllButtonsOn()
+                                Return
                             End Try
                             If MyCount > 5 Then
 
