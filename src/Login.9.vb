@@ -35,6 +35,7 @@ Partial Public Class Login
 
         AllButtonsOff()
 
+        Dim ftp As Sftp = Nothing
         Try
             txtlog.Text = ""
             ShowCheck.Focus()
@@ -45,7 +46,7 @@ Partial Public Class Login
             lblState.Text = "Opening FTP"
             Application.DoEvents()
 
-            Dim ftp As New Sftp()
+            ftp = New Sftp()
 
             lblState.Visible = True
             lblState.Text = "Connecting to Server"
@@ -195,6 +196,8 @@ Partial Public Class Login
                             Dim keyPath As String = "/rennolor/wtm_privateKey.ppk"
                             Dim key As New Rebex.Net.SshPrivateKey(keyPath, "YOUR_KEY_PASSPHRASE")
                             ftp.Login(user, key)
+                        Else
+                            Throw New Exception("No password or private key available for login")
                         End If
 
                     End If
@@ -312,7 +315,10 @@ Partial Public Class Login
                             Exit For
                         Next
                         If bFilesToTransmit = False Then
-                            Directory.Delete(foundFile)
+                            Try
+                                Directory.Delete(foundFile)
+                            Catch exDel As Exception
+                            End Try
                         End If
                     End If
                 Next
@@ -337,6 +343,18 @@ Partial Public Class Login
             lblState.Visible = False
         Catch ex As Exception
             MsgBox("Untrapped" & vbCrLf & ex.Message)
+            If ftp IsNot Nothing Then
+                Try
+                    ftp.Disconnect()
+                Catch exDisc As Exception
+                End Try
+                Try
+                    RemoveHandler ftp.TransferProgress, AddressOf Me.TransferProgress
+                    ftp.Dispose()
+                Catch exDisp As Exception
+                End Try
+            End If
+            lblState.Visible = False
         End Try
         AllButtonsOn()
     End Sub
