@@ -102,9 +102,9 @@ Public Class MainForm
                 FlushButton.Enabled = False
                 PostRemediationButton.Enabled = False
             Case Else
-                ' "> 0" matches only when "Initial" appears after the first character, as in a
-                ' follow-up. Text that starts with "Initial" falls to the Else branch.
-                If InspectionType.Text.IndexOf("Initial") > 0 Then
+                ' ">= 0" matches "Initial" anywhere in the text, at the start or after it, as in a
+                ' follow-up. Text without "Initial" falls to the Else branch.
+                If InspectionType.Text.IndexOf("Initial") >= 0 Then
                     ' if its a Follow-up Initial, walkthrough allowed
                     CohortButton.Enabled = True
                     WalkthroughButton.Enabled = True
