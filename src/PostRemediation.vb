@@ -548,6 +548,7 @@ Public Class PostRemediation
                     Dim cmd As SqlCeCommand = db.GetSqlCommand(sqlString)
                     cmd.Parameters.AddWithValue("@BLDG", CurrentBLDG)
                     Dim rdr As SqlCeDataReader = db.ExecuteReader(cmd)
+                    Using rdr
                     If rdr.Read Then
                         ' MAX is NULL when the building has no numbered samples, which gives 1.
                         ' Otherwise the value is the maximum plus 1.
@@ -559,6 +560,7 @@ Public Class PostRemediation
                         Return "001"
                         ' new sample 
                     End If
+                    End Using
                 End Using
             Catch ex As Exception
                 MsgBox("Error -- Unspecified -- GetNextSample" + vbNewLine & ex.Message)
