@@ -173,7 +173,7 @@ Partial Public Class PostRemediationSampleDetail
                         End Try
                         Try
                             frm.FixtureType.Text = CStr(rdr("FixtureType"))
-                            frm.FunctionalSpace.SelectedValue = rdr("FixtureType")
+                            frm.FixtureType.SelectedValue = rdr("FixtureType")
                         Catch ex As Exception
                         End Try
 
@@ -208,9 +208,14 @@ Partial Public Class PostRemediationSampleDetail
                             frm.DoesNotExist.Checked = If(Not IsDBNull(rdr("DoesNotExist")), If(LTrim(RTrim(CStr(rdr("DoesNotExist")))) <> "Y", 0, 1), 0)
                         Catch ex As Exception
                         End Try
-                        ' This read has no Try, so a null CatalogID raises here before the dialog
-                        ' opens.
-                        frm.iTag.Text = CStr(rdr("CatalogID"))
+                        ' A null CatalogID still raises here before the dialog opens, once the
+                        ' reader has been turned back on.
+                        Try
+                            frm.iTag.Text = CStr(rdr("CatalogID"))
+                        Catch ex As Exception
+                            barcodeReaderOn()
+                            Throw
+                        End Try
                         frm.InspectionType.Text = Me.InspectionType.Text
                         frm.ShowDialog()
                         frm.Close()
@@ -225,9 +230,9 @@ Partial Public Class PostRemediationSampleDetail
                         cmd2.Parameters.AddWithValue("@fixtureref", Me.fixtureRef.Text)
                         Using rdr2 As SqlCeDataReader = db2.ExecuteReader(cmd2)
                             If rdr2.Read() Then
-                                Me.OldCatID.Text = CStr(rdr2("OldCatalogID"))
+                                Me.OldCatID.Text = If(IsDBNull(rdr2("OldCatalogID")), "", CStr(rdr2("OldCatalogID")))
                                 Me.iTag.Text = CStr(rdr2("CatalogID"))
-                                Me.AssetTag.Text = CStr(rdr2("AssetTag"))
+                                Me.AssetTag.Text = If(IsDBNull(rdr2("AssetTag")), "", CStr(rdr2("AssetTag")))
                                 Me.Decommissioned.Checked = If(Not IsDBNull(rdr2("Decommissioned")), If(LTrim(RTrim(CStr(rdr2("Decommissioned")))) <> "Y", 0, 1), 0)
                                 Me.OutofOrder.Checked = If(Not IsDBNull(rdr2("OutofOrder")), If(LTrim(RTrim(CStr(rdr2("OutofOrder")))) <> "Y", 0, 1), 0)
                                 Me.DoesNotExist.Checked = If(Not IsDBNull(rdr2("DoesNotExist")), If(LTrim(RTrim(CStr(rdr2("DoesNotExist")))) <> "Y", 0, 1), 0)
