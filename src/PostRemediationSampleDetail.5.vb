@@ -183,7 +183,7 @@ Partial Public Class PostRemediationSampleDetail
             End Using
 
         Catch ex As Exception
-
+            MsgBox("Error! Scan could not be processed -" & Chr(13) & Chr(10) & barcodeData & Chr(13) & Chr(10) & ex.Message, MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical)
         End Try
     End Sub
     Private Sub FixtureGet()
