@@ -250,6 +250,7 @@ Partial Public Class PostRemediationSampleDetail
             Me.scanNextTagRadioButton.Enabled = False
             Me.Scan30SecondRadioButton.Enabled = False
             Me.ViewDetailButton.Enabled = False
+            Me.Manual30SecondButton.Enabled = False
 
             Me.ProgressBar1.Value = 0
             Me.ProgressBar1.Visible = True
@@ -285,6 +286,7 @@ Partial Public Class PostRemediationSampleDetail
         Me.scanNextTagRadioButton.Checked = True
         Me.Scan30SecondRadioButton.Checked = False
         Me.ViewDetailButton.Enabled = True
+        Me.Manual30SecondButton.Enabled = True
     End Function
 
     ''' <summary>
