@@ -149,9 +149,7 @@ Partial Public Class PostRemediationSampleEntry
 
         SampleDataGrid.TableStyles.Add(TableStyle)
 
-        TableStyle.Dispose()
         StatusColumn.Dispose()
-        FloorColumn.Dispose()
     End Sub
 
     ''' <summary>
