@@ -70,7 +70,7 @@ Partial Public Class PostRemediationSampleEntry
                             End Try
                             Try
                                 tmpPreReMaintnance.FixtureType.Text = ""
-                                tmpPreReMaintnance.FunctionalSpace.SelectedValue = ""
+                                tmpPreReMaintnance.FixtureType.SelectedValue = ""
                             Catch ex As Exception
                             End Try
                             Try
@@ -231,6 +231,9 @@ Partial Public Class PostRemediationSampleEntry
 
     Private Sub SurveyDataGrid_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SampleDataGrid.DoubleClick
         ' Column 0 of the grid holds the CatalogID.
+        If SampleDataGrid.CurrentRowIndex < 0 Then
+            Exit Sub
+        End If
         iTag.Text = SampleDataGrid.Item(SampleDataGrid.CurrentRowIndex, 0)
         fixtureGet()
 
@@ -387,7 +390,7 @@ Partial Public Class PostRemediationSampleEntry
                     sql = "SELECT max(convert(int, SampleSequenceNumber)) as NextSampleNumber FROM SampleInventoryFromField  WHERE substring(FixtureRef,1,4) = @BuildingID"
                     Dim NextSampleNumberCommand = DB.GetSqlCommand(sql)
                     NextSampleNumberCommand.Parameters.AddWithValue("@BuildingID", CurrentBLDG)
-                    Dim NextSampleNumberReader As SqlCeDataReader = DB.ExecuteReader(NextSampleNumberCommand)
+                    Using NextSampleNumberReader As SqlCeDataReader = DB.ExecuteReader(NextSampleNumberCommand)
 
                     If NextSampleNumberReader.Read Then
                         ' MAX returns one row even when nothing matches, with a null value, which
@@ -400,6 +403,7 @@ Partial Public Class PostRemediationSampleEntry
                         ' Not reached through the MAX query, which always returns one row.
                         GetNextSample = "001"
                     End If
+                    End Using
                 End Using
 
                 Exit Function
