@@ -305,9 +305,9 @@ Partial Public Class PostRemediationSurveyDetail
             LogOffButton.Text = "Cancel"
         End If
 
-        'Enable Save and Save-Close only when AssetTag is empty or Len(AssetTag) > 5 and <= 9
+        'Enable Save and Save-Close only when AssetTag is empty or Len(AssetTag) >= 5 and <= 9
 
-        If ((Len(AssetTag.Text) > 5 And Len(AssetTag.Text) <= 9) Or LTrim(RTrim(AssetTag.Text)) = "") _
+        If ((Len(AssetTag.Text) >= 5 And Len(AssetTag.Text) <= 9) Or LTrim(RTrim(AssetTag.Text)) = "") _
              And Len(Floor.Text) = 2 _
              And Floor.Text <> "00" _
              And Len(FixtureNumber.Text) <> 0 _
