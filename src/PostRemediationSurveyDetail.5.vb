@@ -39,8 +39,8 @@ Partial Public Class PostRemediationSurveyDetail
                 LastInsertID = FixtureList.GetSqlCommand(NewFInsert)
                 Try
                     ' The log line is written only after the local command succeeds. If it throws,
-                    ' nothing is logged, the follow-on entries in this block are skipped, and no
-                    ' error is shown.
+                    ' nothing is logged, the follow-on entries in this block are skipped, the error
+                    ' is shown and the form stays unsaved.
                     LastInsertID.ExecuteNonQuery()
                     KeepText = "SQL," & OldFInsert
                     saveline(KeepText)
@@ -102,6 +102,9 @@ Partial Public Class PostRemediationSurveyDetail
                         saveline(KeepText)
                     End If
                 Catch ex As Exception
+                    MsgBox("The fixture could not be saved: " & ex.Message, 16)
+                    dirty = True
+                    Exit Sub
                 End Try
             Else
                 Dim visitType As String
@@ -170,6 +173,9 @@ Partial Public Class PostRemediationSurveyDetail
                         saveline(KeepText)
                     End If
                 Catch ex As Exception
+                    MsgBox("The fixture could not be saved: " & ex.Message, 16)
+                    dirty = True
+                    Exit Sub
                 End Try
             End If
         End Using
@@ -331,6 +337,7 @@ Partial Public Class PostRemediationSurveyDetail
                 OldFInsert = "Update fixtureList SET ReplacedBy = '" & SqlLiteral(ReplacedBy.Text) & "' WHERE FixtureRef = '" & SqlLiteral(fixtureRef.Text) & "';"
 
                 Dim LastInsertID2 As System.Data.SqlServerCe.SqlCeCommand
+                Dim replacedByFailed As Boolean = False
 
                 LastInsertID2 = FixtureRecord.GetSqlCommand(OldFInsert)
                 Try
@@ -339,6 +346,10 @@ Partial Public Class PostRemediationSurveyDetail
                     saveline(KeepText)
 
                 Catch ex As Exception
+                    MsgBox("The Replaced-By link could not be saved: " & ex.Message, 16)
+                    replacedByFailed = True
+                    dirty = True
+                    SaveButton.Enabled = True
                 End Try
                 Dim ReplacedByRef As String = ""
                 ' The partner's FixtureRef is the first four plus the last three characters of its
@@ -365,17 +376,24 @@ Partial Public Class PostRemediationSurveyDetail
                         saveline(KeepText)
 
                     Catch ex As Exception
+                        MsgBox("The Replaced-By link could not be saved: " & ex.Message, 16)
+                        replacedByFailed = True
+                        dirty = True
+                        SaveButton.Enabled = True
                     End Try
 
 
                 End If
-                ' The stored original is updated so another save without further edits does not
-                ' rewrite the links.
-                OrgReplacedBy = ReplacedBy.Text
+                ' The stored original is updated, unless the link update failed, so another save
+                ' without further edits does not rewrite the links.
+                If replacedByFailed = False Then
+                    OrgReplacedBy = ReplacedBy.Text
+                End If
 
             End If
 
             If ReplacedFrom.Text <> OrgReplacedFrom Then
+                Dim replacedFromFailed As Boolean = False
                 OldFInsert = "Update fixtureList SET ReplacedFrom = '" & SqlLiteral(ReplacedFrom.Text) & "' WHERE FixtureRef = '" & SqlLiteral(fixtureRef.Text) & "';"
 
                 Dim LastInsertID2 As System.Data.SqlServerCe.SqlCeCommand
@@ -387,6 +405,10 @@ Partial Public Class PostRemediationSurveyDetail
                     saveline(KeepText)
 
                 Catch ex As Exception
+                    MsgBox("The Replaced-From link could not be saved: " & ex.Message, 16)
+                    replacedFromFailed = True
+                    dirty = True
+                    SaveButton.Enabled = True
                 End Try
                 Dim ReplacedFromRef As String = ""
                 If Len(ReplacedFrom.Text) > 6 Then
@@ -407,6 +429,10 @@ Partial Public Class PostRemediationSurveyDetail
                         saveline(KeepText)
 
                     Catch ex As Exception
+                        MsgBox("The Replaced-From link could not be saved: " & ex.Message, 16)
+                        replacedFromFailed = True
+                        dirty = True
+                        SaveButton.Enabled = True
                     End Try
                     ' The predecessor is passed to SetDNE only when a link is set, not when one is
                     ' cleared.
@@ -416,7 +442,9 @@ Partial Public Class PostRemediationSurveyDetail
                     End If
                 End If
 
-                OrgReplacedFrom = ReplacedFrom.Text
+                If replacedFromFailed = False Then
+                    OrgReplacedFrom = ReplacedFrom.Text
+                End If
             End If
             ' After the first save the record is no longer new, so later saves on this screen
             ' write the walk-through audit row.
@@ -425,8 +453,8 @@ Partial Public Class PostRemediationSurveyDetail
                 SaveCloseButton.Text = "Replace"
                 SaveCloseButton.Enabled = True
             End If
-            ' The flag is cleared first, so this block runs once per replace. The predecessor is
-            ' matched by catalogID rather than by FixtureRef.
+            ' The flag is cleared first and set again when a write fails, so the block runs again
+            ' on the next save. The predecessor is matched by catalogID rather than by FixtureRef.
             If inReplace = True Then
                 inReplace = False
                 OldFInsert = "update fixtureList set replacedBy = '" & SqlLiteral(iTag.Text) & "'  WHERE catalogID = '" & SqlLiteral(ReplacedFrom.Text) & "';"
@@ -439,6 +467,10 @@ Partial Public Class PostRemediationSurveyDetail
                     KeepText = "SQL," & OldFInsert
                     saveline(KeepText)
                 Catch ex As Exception
+                    MsgBox("The replaced fixture could not be updated: " & ex.Message, 16)
+                    inReplace = True
+                    dirty = True
+                    SaveButton.Enabled = True
                 End Try
 
                 ' Unlike the link updates above, this has no length check. For an ID of six or
@@ -454,6 +486,10 @@ Partial Public Class PostRemediationSurveyDetail
                     KeepText = "SQL," & OldFInsert
                     saveline(KeepText)
                 Catch ex As Exception
+                    MsgBox("The replaced fixture could not be updated: " & ex.Message, 16)
+                    inReplace = True
+                    dirty = True
+                    SaveButton.Enabled = True
                 End Try
 
             End If
