@@ -153,6 +153,7 @@ Partial Public Class PostRemediationSurveyEntry
             End Using
 
         Catch ex As Exception
+            MsgBox("Barcode lookup failed -" & vbNewLine & ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical)
         End Try
     End Sub
 End Class
