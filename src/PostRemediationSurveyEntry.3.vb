@@ -113,7 +113,7 @@ Partial Public Class PostRemediationSurveyEntry
 
                         Try
                             f.FixtureType.Text = CType(SqlDr.Item("FixtureType"), String)
-                            f.FunctionalSpace.SelectedValue = SqlDr.Item("FixtureType")
+                            f.FixtureType.SelectedValue = SqlDr.Item("FixtureType")
                         Catch ex As Exception
                         End Try
 
