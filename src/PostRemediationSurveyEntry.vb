@@ -158,9 +158,7 @@ Partial Public Class PostRemediationSurveyEntry
         ' Add the new DataGridTableStyle instances to the GridTableStylesCollection.
         Me.SurveyDataGrid.TableStyles.Add(ts1)
 
-        ts1.Dispose()
         StatColumn.Dispose()
-        City1Column.Dispose()
 
     End Sub
 
