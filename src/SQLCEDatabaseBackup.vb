@@ -67,7 +67,7 @@ Public Class SQLCEDatabaseBackup
 
     Protected Function AddParameter(ByVal cmd As SqlCeCommand, ByVal name As String, ByVal type As System.Data.SqlDbType, ByVal direction As System.Data.ParameterDirection, ByVal value As Object) As SqlCeParameter
         Dim parameter As SqlCeParameter = cmd.CreateParameter
-        parameter.DbType = type
+        parameter.SqlDbType = type
         parameter.ParameterName = name
         parameter.Value = value
         parameter.Direction = direction
@@ -77,7 +77,7 @@ Public Class SQLCEDatabaseBackup
 
     Protected Function AddParameter(ByVal cmd As SqlCeCommand, ByVal name As String, ByVal type As System.Data.SqlDbType, ByVal direction As System.Data.ParameterDirection, ByVal size As Integer, ByVal value As Object) As SqlCeParameter
         Dim parameter As SqlCeParameter = cmd.CreateParameter
-        parameter.DbType = type
+        parameter.SqlDbType = type
         parameter.ParameterName = name
         parameter.Size = size
         parameter.Value = value
@@ -88,7 +88,7 @@ Public Class SQLCEDatabaseBackup
 
     Protected Function AddParameter(ByVal cmd As SqlCeCommand, ByVal name As String, ByVal type As System.Data.SqlDbType, ByVal direction As System.Data.ParameterDirection, ByVal precision As Integer, ByVal scale As Integer, ByVal value As Object) As SqlCeParameter
         Dim parameter As SqlCeParameter = cmd.CreateParameter
-        parameter.DbType = type
+        parameter.SqlDbType = type
         parameter.ParameterName = name
         ' Precision and scale must fit in a Byte (0 to 255); a larger value throws
         ' OverflowException here.
