@@ -262,9 +262,9 @@ Partial Public Class WalkThroughSurveyDetail
             dirty = True
             LogOffButton.Text = "Cancel"
         End If
-        ' Here the tag must be blank or 6 to 9 characters, and saving also needs dirty set and a
+        ' Here the tag must be blank or 5 to 9 characters, and saving also needs dirty set and a
         ' valid NewCatID.
-        If ((Len(AssetTag.Text) > 5 And Len(AssetTag.Text) <= 9) Or LTrim(RTrim(AssetTag.Text)) = "") And Len(Floor.Text) = 2 And Floor.Text <> "00" And Len(FixtureNumber.Text) <> Nothing And Val(FixtureNumber.Text) <> Nothing And Len(LTrim(RTrim(FunctionalSpace.Text))) <> 0 And Len(LTrim(RTrim(ClosetRoom.Text))) <> 0 And Len(LTrim(RTrim(FixtureType.Text))) <> 0 And dirty = True And CheckForSpecialCharacters(NewCatID.Text) Then
+        If ((Len(AssetTag.Text) >= 5 And Len(AssetTag.Text) <= 9) Or LTrim(RTrim(AssetTag.Text)) = "") And Len(Floor.Text) = 2 And Floor.Text <> "00" And Len(FixtureNumber.Text) <> Nothing And Val(FixtureNumber.Text) <> Nothing And Len(LTrim(RTrim(FunctionalSpace.Text))) <> 0 And Len(LTrim(RTrim(ClosetRoom.Text))) <> 0 And Len(LTrim(RTrim(FixtureType.Text))) <> 0 And dirty = True And CheckForSpecialCharacters(NewCatID.Text) Then
             SaveCloseButton.Enabled = True
             SaveButton.Enabled = True
         Else
