@@ -34,11 +34,11 @@ Partial Public Class WalkThroughSurveyDetail
                 Dim sqlrdr As SqlCeDataReader = asset.ExecuteReader(sqlcmd)
                 Dim eMessage As String
                 Using sqlrdr
-                    ' Only the first returned row is examined; any further matches are ignored.
-                    If sqlrdr.Read() Then
+                    ' Every returned row is examined until a conflict is found.
+                    While sqlrdr.Read()
                         eMessage = sqlrdr("catalogID")
                         ' A conflict counts only when the ten characters starting at position 9 of
-                        ' the found catalog ID equal those of iTag; otherwise the save proceeds.
+                        ' the found catalog ID equal those of iTag; otherwise the next row is checked.
                         If Mid(eMessage, 9, 10) = Mid(iTag.Text, 9, 10) Then
                             ' Style 1 + 16 is an OK/Cancel box with a critical icon; anything but
                             ' OK aborts the save.
@@ -55,10 +55,8 @@ Partial Public Class WalkThroughSurveyDetail
                                 Return True
                             End If
 
-                        Else
-                            Return True
                         End If
-                    End If
+                    End While
                     Return True
                 End Using
             End Using
