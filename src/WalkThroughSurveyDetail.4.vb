@@ -65,7 +65,7 @@ Partial Public Class WalkThroughSurveyDetail
             Dim compdb As SQLCEDatabase
             compdb = New SQLCEDatabase
             Try
-                If IsDBNull(NewRecord.Text) Then
+                If NewRecord.Text = "" Then
                     NewRecord.Text = "N"
                 End If
                 ' A catalog tag that is empty or only spaces means the fixture has no row yet.
@@ -97,7 +97,7 @@ Partial Public Class WalkThroughSurveyDetail
                         & "');"
                     ' Only this insert runs locally. Its log line is written after it succeeds, so
                     ' a failed insert leaves no log line, skips the sample and work-order lines
-                    ' below, and is not reported.
+                    ' below, and is reported without marking the form saved.
                     Dim insertCmd = compdb.GetSqlCommand(CommandText)
                     Try
                         insertCmd.ExecuteNonQuery()
@@ -144,6 +144,8 @@ Partial Public Class WalkThroughSurveyDetail
 
                         End If
                     Catch ex As Exception
+                        MsgBox("Save Fail" & vbCrLf & ex.Message, MsgBoxStyle.Critical)
+                        Exit Sub
                     End Try
                 Else
                     'update
@@ -269,6 +271,8 @@ Partial Public Class WalkThroughSurveyDetail
                             saveline(sqlLine)
                         End If
                     Catch ex As Exception
+                        MsgBox("Save Fail" & vbCrLf & ex.Message, MsgBoxStyle.Critical)
+                        Exit Sub
                     End Try
                 End If
 
@@ -410,6 +414,7 @@ Partial Public Class WalkThroughSurveyDetail
             If NewCatID.Text <> "" Then iTag.Text = NewCatID.Text
             NewCatID.Text = "" 'clear out the NewCatId string
 
+            Dim linkFailed As Boolean = False
             Dim rbdb As SQLCEDatabase
             rbdb = New SQLCEDatabase
             Try
@@ -424,6 +429,8 @@ Partial Public Class WalkThroughSurveyDetail
                         sqlLine = "SQL," & CommandText
                         saveline(sqlLine)
                     Catch ex As Exception
+                        MsgBox("Save Fail" & vbCrLf & ex.Message, MsgBoxStyle.Critical)
+                        linkFailed = True
                     End Try
                     ' The other fixture's FixtureRef is rebuilt from the first four and last three
                     ' characters, so "ABCD123XYZ" gives "ABCDXYZ". A value of six characters or
@@ -449,11 +456,12 @@ Partial Public Class WalkThroughSurveyDetail
                             saveline(sqlLine)
                         Catch ex As Exception
                             MsgBox("Line 1096 Save Fail" & vbCrLf & ex.Message)
+                            linkFailed = True
                         End Try
                     End If
-                    ' This is set even if the statements above failed, so a repeat save will not
-                    ' run them again.
-                    OrgReplacedBy = ReplacedBy.Text
+                    ' This is not set after a failed update of this fixture, so a repeat save runs
+                    ' the statements again.
+                    If Not linkFailed Then OrgReplacedBy = ReplacedBy.Text
                 End If
                 ' Mirror of the Replaced-By block. This fixture's ReplacedFrom is set, and the
                 ' other fixture's ReplacedBy either points back at iTag or is cleared.
@@ -465,6 +473,8 @@ Partial Public Class WalkThroughSurveyDetail
                         sqlLine = "SQL," & CommandText
                         saveline(sqlLine)
                     Catch ex As Exception
+                        MsgBox("Save Fail" & vbCrLf & ex.Message, MsgBoxStyle.Critical)
+                        linkFailed = True
                     End Try
                     Dim rf As String = ""
                     If Len(ReplacedFrom.Text) > 6 Then
@@ -484,17 +494,24 @@ Partial Public Class WalkThroughSurveyDetail
                             sqlLine = "SQL," & CommandText
                             saveline(sqlLine)
                         Catch ex As Exception
+                            MsgBox("Save Fail" & vbCrLf & ex.Message, MsgBoxStyle.Critical)
+                            linkFailed = True
                         End Try
                     End If
                     ' rf is empty here when Replaced-From holds six characters or fewer.
                     If ReplacedFrom.Text <> "" Then SetDNE(rf)
-                    OrgReplacedFrom = ReplacedFrom.Text
+                    If Not linkFailed Then OrgReplacedFrom = ReplacedFrom.Text
                 End If
             Finally
                 If rbdb IsNot Nothing Then
                     DirectCast(rbdb, IDisposable).Dispose()
                 End If
             End Try
+            If linkFailed Then
+                dirty = True
+                SaveButton.Enabled = True
+                SaveCloseButton.Enabled = True
+            End If
             ' Later saves of this row on this screen are treated as not new.
             NewRecord.Text = "N"
             ReplacedByLookup.Enabled = True
