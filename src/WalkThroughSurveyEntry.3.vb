@@ -10,7 +10,7 @@ Partial Public Class WalkThroughSurveyEntry
     ''' <summary>
     ''' Tries four lookups in turn: CatalogID, OldCatalogID, AssetTag, then fixtureRef. The first
     ''' lookup that returns a row decides the outcome and ends the sub, so later lookups run only
-    ''' when earlier ones find nothing. Any exception ends the scan without a message.
+    ''' when earlier ones find nothing. Any exception ends the scan and shows its message.
     ''' </summary>
     Private Sub myBarcode2_ScanNotify() Handles Barcode_Login.OnRead
         Try
@@ -207,6 +207,7 @@ Partial Public Class WalkThroughSurveyEntry
             End Using           'Database
 
         Catch ex As Exception
+            MsgBox("Scan error - " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub 'BARCODE SCAN
