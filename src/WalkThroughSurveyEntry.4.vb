@@ -92,7 +92,7 @@ Partial Public Class WalkThroughSurveyEntry
                         End Try
                         Try
                             pForm.FixtureType.Text = dr.Item("FixtureType")
-                            pForm.FunctionalSpace.SelectedValue = dr.Item("FixtureType")
+                            pForm.FixtureType.SelectedValue = dr.Item("FixtureType")
                         Catch ex As Exception
                         End Try
                         Try
