@@ -62,11 +62,12 @@ Partial Public Class WalkThroughSurveyEntry
                 Using (fixturereader)
                     Dim MyNewFixtureRef As String
                     Dim FixtureValue As Integer
-                    ' If the building has no outlets yet, no row is read and the detail form never
-                    ' opens.
+                    ' If the building has no outlets yet, no row is read and numbering starts
+                    ' from zero.
                     If fixturereader.Read Then
                         MyNewFixtureRef = Microsoft.VisualBasic.Right(fixturereader.Item("fixtureRef"), 3)
                         FixtureValue = Val(MyNewFixtureRef)
+                    End If
                         ' The 200 jump applies to one new record only, because the flag is reset
                         ' to N straight away.
                         If Settings.GetString("Skip200") = "Y" Then
@@ -110,7 +111,7 @@ Partial Public Class WalkThroughSurveyEntry
                             End Try
                             Try
                                 MyWalkThroughSurveyDetail.FixtureType.Text = ""
-                                MyWalkThroughSurveyDetail.FunctionalSpace.SelectedValue = ""
+                                MyWalkThroughSurveyDetail.FixtureType.SelectedValue = ""
                             Catch ex As Exception
                             End Try
                             Try
@@ -138,7 +139,6 @@ Partial Public Class WalkThroughSurveyEntry
                             MyWalkThroughSurveyDetail.Dispose()
                             barcodeReaderOn()
                         End Using
-                    End If
                 End Using
             End Using
         End If
