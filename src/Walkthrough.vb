@@ -621,7 +621,6 @@ Public Class Walkthrough
     End Sub
     Private Sub ClearSigButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearSigButton.Click
         ConsultantSignature.Clear()
-        RestoreButtonState()
     End Sub
 
     Private Sub VerificationButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
