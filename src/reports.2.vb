@@ -1339,13 +1339,13 @@ Partial Friend Class reports
 
     End Sub
 
-    ' Reads on to the next row whose CatalogID is not an empty string. Rows with an empty
-    ' CatalogID, such as the placeholder row a survey screen adds, take no slot on the page and
-    ' never reach the CSV. False when no such row is left, and the slot is then blanked.
+    ' Reads on to the next row whose CatalogID is neither NULL nor an empty string. Rows without
+    ' one, such as the placeholder row a survey screen adds, take no slot on the page and never
+    ' reach the CSV. False when no such row is left, and the slot is then blanked.
     Private Function ReadFixtureRow(ByVal qReader As SqlCeDataReader) As Boolean
         Do
             If Not qReader.Read Then Return False
-        Loop Until qReader("CatalogID") <> ""
+        Loop Until Not IsDBNull(qReader("CatalogID")) AndAlso qReader("CatalogID") <> ""
         Return True
     End Function
 

@@ -220,6 +220,7 @@ Partial Friend Class reports
             ' The header is written on every call. Because the file opens in append mode, a name
             ' collision within the same second would put a second header inside the existing file.
             fs = New StreamWriter(VerFileName, True)
+            Try
             fs.WriteLine("CatalogID" & "," & "Tag" & "," & "Floor" & "," & "FunctionalSpace" & "," & "ClosestRoom" & "," & "Type" & "," & "SampleSequenceNumber" & "," & "SampleNumber" & "," & "TimeOfCollection")
             Do
                 '********************************************************************************************************
@@ -236,7 +237,7 @@ Partial Friend Class reports
 
                 ' First slot. When the reader is already exhausted, the Else branch blanks the
                 ' slot and the page is still written.
-                If rsGridQuery.Read() = True Then
+                If ReadFixtureRow(rsGridQuery) = True Then
                     ' Skip rows whose CatalogID is empty so the slot takes the next row that has
                     ' one. A single slot can therefore consume several rows. The rows skipped here
                     ' never appear on any page or in any slot.
@@ -309,7 +310,7 @@ Partial Friend Class reports
                 End If
                 ' Second slot, filled from the next non-empty row with the same skip, padding and
                 ' time rules as the first.
-                If rsGridQuery.Read() = True Then
+                If ReadFixtureRow(rsGridQuery) = True Then
 
                     While (rsGridQuery("CatalogID") = "")
                         If (rsGridQuery.Read <> True) Then
@@ -358,7 +359,7 @@ Partial Friend Class reports
 
 
                 ' Third slot, same rules as the first.
-                If rsGridQuery.Read() = True Then
+                If ReadFixtureRow(rsGridQuery) = True Then
 
                     While (rsGridQuery("CatalogID") = "")
                         If (rsGridQuery.Read <> True) Then
@@ -406,7 +407,7 @@ Partial Friend Class reports
                 End If
 
                 ' Fourth slot, same rules as the first.
-                If rsGridQuery.Read() = True Then
+                If ReadFixtureRow(rsGridQuery) = True Then
 
                     While (rsGridQuery("CatalogID") = "")
                         If (rsGridQuery.Read <> True) Then
@@ -454,7 +455,7 @@ Partial Friend Class reports
                 End If
 
                 ' Fifth slot, same rules as the first.
-                If rsGridQuery.Read() = True Then
+                If ReadFixtureRow(rsGridQuery) = True Then
 
                     While (rsGridQuery("CatalogID") = "")
                         If (rsGridQuery.Read <> True) Then
@@ -502,7 +503,7 @@ Partial Friend Class reports
                 End If
 
                 ' Sixth slot, same rules as the first.
-                If rsGridQuery.Read() = True Then
+                If ReadFixtureRow(rsGridQuery) = True Then
 
                     While (rsGridQuery("CatalogID") = "")
                         If (rsGridQuery.Read <> True) Then
@@ -555,7 +556,7 @@ Partial Friend Class reports
                 FirstRecord = True
 
                 ' Seventh and last slot on a page.
-                If rsGridQuery.Read() = True Then
+                If ReadFixtureRow(rsGridQuery) = True Then
 
                     While (rsGridQuery("CatalogID") = "")
                         If (rsGridQuery.Read <> True) Then
@@ -785,7 +786,7 @@ Partial Friend Class reports
                 fr.WriteLine("<div style=""position:absolute;left:419.00px;top:492.00px"" class=""cls_007""><span class=""cls_007""></span></div> ")
 
                 fr.WriteLine("<div style=""position:absolute;left:13.00px;top:507.00px"" class=""cls_007""><span class=""cls_007"">III.</span></div> ")
-                fr.WriteLine("<div style=""position:absolute;left:419.00px;top:507.00px"" class=""cls_007""><span class=""cls_007""" & "</span></div> ")
+                fr.WriteLine("<div style=""position:absolute;left:419.00px;top:507.00px"" class=""cls_007""><span class=""cls_007"">" & "</span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:523.99px;top:507.00px"" class=""cls_007""><span class=""cls_007""></span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:13.00px;top:523.00px"" class=""cls_004""><span class=""cls_004"">" & "</span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:268.50px;top:521.50px"" class=""cls_015""><span class=""cls_015"">Consultant Email:</span></div> ")
@@ -822,8 +823,12 @@ Partial Friend Class reports
                     Exit Do
                 End If
             Loop
-            ' The CSV writer spans the whole loop and is closed only after the last page.
-            fs.Close()
+            ' The CSV writer spans the whole loop and is closed after the last page or when a
+            ' page fails.
+            Finally
+                If fr IsNot Nothing Then fr.Close()
+                fs.Close()
+            End Try
         End Using
 
 
