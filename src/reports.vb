@@ -56,12 +56,13 @@ Partial Class reports
 
             Using db As New SQLCEDatabase
 
-                ' count(CatalogID) leaves out rows whose CatalogID is NULL. The result only sets
+                ' count(CatalogID) leaves out rows whose CatalogID is NULL, and the WHERE clause
+                ' leaves out empty ones, matching the rows the pages skip. The result only sets
                 ' the page total printed on each page and used in the file names.
                 SQLstr = "Select count(FixtureList.CatalogID) as countSamples " & _
                         "From SampleInventoryFromField " & _
                         "INNER JOIN FixtureList ON SampleInventoryFromField.FixtureRef = FixtureList.FixtureRef " & _
-                        "WHERE FixtureList.BuildingID = @BuildingID;"
+                        "WHERE FixtureList.BuildingID = @BuildingID AND FixtureList.CatalogID <> '';"
 
                 Dim Cmd As SqlServerCe.SqlCeCommand
                 Dim Reader As SqlServerCe.SqlCeDataReader
@@ -194,7 +195,7 @@ Partial Class reports
                         "WHERE BuildingID = @BuildingID " & _
                         "ORDER BY SampleSequenceNumber, SampleInventoryFromField.FixtureRef;"
 
-        ' Unlike the three lookups above, this block has no Try, so an error while reading or
+        ' Unlike the three lookups above, this block has no Catch, so an error while reading or
         ' writing files reaches the caller.
         Using db As New SQLCEDatabase
 
@@ -213,6 +214,7 @@ Partial Class reports
             FileCOC = "\my documents\" & "COC_" & LTrim(RTrim(CurrentBLDG)) & MyDate & ".CSV"
 
             filewriter = New System.IO.StreamWriter(FileCOC, True)
+            Try
             ' The header has ten columns, and the row writes below must keep this order. The
             ' SampleNumber column receives WELDALIASampleID (currNote), and SampleSequenceNumber
             ' receives the formatted sample number.
@@ -230,14 +232,14 @@ Partial Class reports
                 ' Each page gets its own file, opened for append. It is closed before the loop
                 ' decides whether to go on, so the last page is always complete when the loop
                 ' exits.
-                Dim writer As New System.IO.StreamWriter(pageFilename, True)
+                Using writer As New System.IO.StreamWriter(pageFilename, True)
 
                 ' All seven slots read from one shared reader, in query order. A page takes the
                 ' next seven usable rows, and the following page carries on where this one
                 ' stopped.
-                If Reader.Read Then
-                    ' Rows whose CatalogID is an empty string are passed over, so the slot takes
-                    ' the next row that has one. The slot keeps whatever row the reader stops on.
+                If ReadFixtureRow(Reader) Then
+                    ' Rows whose CatalogID is NULL or an empty string are passed over, so the slot
+                    ' takes the next row that has one. If no such row is left, the slot is blanked.
                     While (Reader.Item("CatalogID") = "")
 
                         If Reader.Read Then
@@ -305,7 +307,7 @@ Partial Class reports
                 End If
                 ' Slots two to seven repeat the slot one steps field for field. A change to how
                 ' one slot reads or formats a row has to be made in all seven.
-                If Reader.Read Then
+                If ReadFixtureRow(Reader) Then
                     While (Reader.Item("CatalogID") = "")
 
                         If Reader.Read Then
@@ -362,7 +364,7 @@ Partial Class reports
                     currNote2 = ""
                     currTime2 = ""
                 End If
-                If Reader.Read Then
+                If ReadFixtureRow(Reader) Then
                     While (Reader.Item("CatalogID") = "")
 
                         If Reader.Read Then
@@ -417,7 +419,7 @@ Partial Class reports
                     currNote3 = ""
                     currTime3 = ""
                 End If
-                If Reader.Read Then
+                If ReadFixtureRow(Reader) Then
                     While (Reader.Item("CatalogID") = "")
 
                         If Reader.Read Then
@@ -471,7 +473,7 @@ Partial Class reports
                     currNote4 = ""
                     currTime4 = ""
                 End If
-                If Reader.Read Then
+                If ReadFixtureRow(Reader) Then
                     While (Reader.Item("CatalogID") = "")
 
                         If Reader.Read Then
@@ -529,7 +531,7 @@ Partial Class reports
                     currNote5 = ""
                     currTime5 = ""
                 End If
-                If Reader.Read Then
+                If ReadFixtureRow(Reader) Then
                     While (Reader.Item("CatalogID") = "")
 
                         If Reader.Read Then
@@ -588,7 +590,7 @@ Partial Class reports
                 ' with fewer than seven rows is always the last page written. A full seventh slot
                 ' leaves it True, and the loop then relies on the page-number check below to stop.
                 incrementPage = True
-                If Reader.Read Then
+                If ReadFixtureRow(Reader) Then
                     While (Reader.Item("CatalogID") = "")
 
                         If Reader.Read Then
@@ -980,6 +982,7 @@ Partial Class reports
 
 
                 writer.Close()
+                End Using
 
                 ' Ends after a short page. Otherwise it moves to the next page number, which the
                 ' check below compares with pageTotal.
@@ -999,10 +1002,12 @@ Partial Class reports
                     End If
                 End If
             End While
+            Finally
 
-            ' Closed only after every page is written, so the CSV holds the rows of all pages in
-            ' query order.
+            ' Closed after every page is written, or when an error stops the pages, so the CSV
+            ' holds the rows of all written pages in query order.
             filewriter.Close()
+            End Try
 
         End Using
 
