@@ -148,10 +148,7 @@ Partial Public Class WalkThroughSurveyEntry
 
         SurveyDataGrid.TableStyles.Add(DataGridTableStyle1)
 
-        ' These are disposed right after being added to the grid.
-        DataGridTableStyle1.Dispose()
         BuildingID.Dispose()
-        Floor.Dispose()
 
     End Sub
 
