@@ -206,7 +206,7 @@ Public Class CohortSampleDetail
                         End Try
                         Try
                             mydetail.FixtureType.Text = rd("FixtureType")
-                            mydetail.FunctionalSpace.SelectedValue = rd("FixtureType")
+                            mydetail.FixtureType.SelectedValue = rd("FixtureType")
                         Catch ex As Exception
                         End Try
                         Try

@@ -149,7 +149,7 @@ Partial Public Class CohortSurveyEntry
 
                             Try
                                 PassCodeForm.FixtureType.Text = ""
-                                PassCodeForm.FunctionalSpace.SelectedValue = ""
+                                PassCodeForm.FixtureType.SelectedValue = ""
                             Catch ex1 As Exception
 
                             End Try

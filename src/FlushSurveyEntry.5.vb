@@ -124,7 +124,7 @@ Partial Public Class FlushSurveyEntry
 
                             Try
                                 sdetl.FixtureType.Text = ""
-                                sdetl.FunctionalSpace.SelectedValue = ""
+                                sdetl.FixtureType.SelectedValue = ""
                             Catch ex As Exception
                             End Try
 

@@ -108,7 +108,7 @@ Partial Public Class PostRemediationSurveyEntry
                             End Try
                             Try
                                 Details.FixtureType.Text = ""
-                                Details.FunctionalSpace.SelectedValue = ""
+                                Details.FixtureType.SelectedValue = ""
                             Catch ex As Exception
                             End Try
                             Try
