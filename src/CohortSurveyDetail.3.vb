@@ -58,11 +58,11 @@ Partial Public Class CohortSurveyDetail
 
             reader = db.ExecuteReader(cmd)
             Using reader
-                If reader.Read() Then
+                While reader.Read()
                     s = CType(reader("catalogID"), String)
 
-                    ' Only the first matching row is checked, and the warning appears only when
-                    ' characters 9 to 18 of that row's catalog ID equal the same characters of
+                    ' Every matching row is checked, and the warning appears only when
+                    ' characters 9 to 18 of a row's catalog ID equal the same characters of
                     ' iTag. Any other match is treated as unique.
                     If (Mid(s, 9, 10) = Mid(iTag.Text, 9, 10)) Then
                         If (MsgBox("New Catalog ID: " & NewCatID.Text & ControlChars.CrLf & _
@@ -84,14 +84,10 @@ Partial Public Class CohortSurveyDetail
                             ' The second box only informs the user.
                             Return True
                         End If
-                    Else
-                        'OK to proceed with this number
-                        Return True
                     End If
-                Else
-                    ' No other fixture in this room has this type and number.
-                    Return True
-                End If
+                End While
+                ' No other fixture in this room has this type and number.
+                Return True
             End Using
 
 
