@@ -156,6 +156,8 @@ Partial Public Class FlushSurveyDetail
                         & "PreFlushStartDTG = '', " _
                         & "PreFlushEndDTG = '' " _
                         & "WHERE buildingID = @buildingID AND FixtureRef = @fixtureRef;"
+                Dim oldBeginFlush As String = BeginFlush.Text
+                Dim oldEndFlush As String = EndFlush.Text
                 EndFlush.Text = ""
                 BeginFlush.Text = ""
                 ' save to CSV file
@@ -176,6 +178,11 @@ Partial Public Class FlushSurveyDetail
                     ' never holds a change the local database lacks.
                     Call saveline(res)
                 Catch ex As Exception
+                    MsgBox("Flush time could not be cleared." & vbCrLf & ex.Message, vbCritical)
+                    BeginFlush.Text = oldBeginFlush
+                    EndFlush.Text = oldEndFlush
+                    dirty = True
+                    Exit Sub
                 End Try
             End Using
 
