@@ -156,8 +156,8 @@ Partial Public Class Login
 
     ''' <summary>
     ''' This adds State_Code, zip and BuildingAssetTag to ActiveBuildings when they are missing.
-    ''' Each column is probed by reading it from the first row, because looking up an absent column
-    ''' throws. If the table is empty, Read returns False and nothing is checked or added.
+    ''' Each column is probed by looking up its ordinal, because looking up an absent column
+    ''' throws. The lookup needs no row, so an empty table is checked too.
     ''' </summary>
     Private Sub fixActiveBuildings()
 
@@ -167,11 +167,11 @@ Partial Public Class Login
             sql = "SELECT top (1) * FROM  ActiveBuildings;"
             Dim cmd As SqlCeCommand = db.GetSqlCommand(sql)
             Using reader3 As SqlCeDataReader = db.ExecuteReader(cmd)
-                If reader3.Read = True Then
+                If reader3.FieldCount > 0 Then
                     Try
                         ' The result is discarded. This line only makes the lookup throw when the
                         ' column is absent.
-                        IsDBNull(reader3("State_Code"))
+                        reader3.GetOrdinal("State_Code")
                     Catch ex As Exception
                         Try
                             Try
@@ -200,9 +200,9 @@ Partial Public Class Login
             sql = "SELECT top (1) * FROM  ActiveBuildings;"
             Dim cmd As sqlCeCommand = db.GetSqlCommand(sql)
             Using reader3 As SqlCeDataReader = db.ExecuteReader(cmd)
-                If reader3.Read = True Then
+                If reader3.FieldCount > 0 Then
                     Try
-                        IsDBNull(reader3("zip"))
+                        reader3.GetOrdinal("zip")
                     Catch ex As Exception
                         Try
                             Try
@@ -226,9 +226,9 @@ Partial Public Class Login
             sql = "SELECT top (1) * FROM  ActiveBuildings;"
             Dim cmd As sqlCeCommand = db.GetSqlCommand(sql)
             Using reader3 As SqlCeDataReader = db.ExecuteReader(cmd)
-                If reader3.Read = True Then
+                If reader3.FieldCount > 0 Then
                     Try
-                        IsDBNull(reader3("BuildingAssetTag"))
+                        reader3.GetOrdinal("BuildingAssetTag")
                     Catch ex As Exception
                         Try
                             Try
