@@ -96,10 +96,9 @@ Partial Friend Class reports
         'Get number of pages for the building
         Try
             Using Db As New SQLCEDatabase()
-                ' COUNT of a column skips NULLs, so fixtures with a NULL CatalogID add no pages. A
-                ' CatalogID holding an empty string is still counted, although the slot reading
-                ' below passes over such rows.
-                MyString = "Select count(FixtureList.CatalogID) as countSamples From FixtureList WHERE FixtureList.BuildingID = @BuildingID;"
+                ' COUNT of a column skips NULLs and the WHERE clause skips empty ones, matching
+                ' the rows the slot reading below passes over.
+                MyString = "Select count(FixtureList.CatalogID) as countSamples From FixtureList WHERE FixtureList.BuildingID = @BuildingID AND FixtureList.CatalogID <> '';"
                 Dim someCmd As System.Data.SqlServerCe.SqlCeCommand = Db.GetSqlCommand(MyString)
                 ' The building ID is trimmed here and in every later use, so padding in
                 ' CurrentBLDG does not affect the matching or the file names.
