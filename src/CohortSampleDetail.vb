@@ -703,11 +703,13 @@ Public Class CohortSampleDetail
                     sql = "SELECT max(convert(int, SampleSequenceNumber)) as NextSampleNumber FROM SampleInventoryFromField  WHERE substring(FixtureRef,1,4) = '" & SqlText(CurrentBLDG) & "'"
                     Dim cmd As SqlCeCommand = db.GetSqlCommand(sql)
                     Dim rd As SqlCeDataReader = db.ExecuteReader(cmd)
+                    Using rd
                     If rd.Read Then
                         GetNextSample = Microsoft.VisualBasic.Right("00" & (If(IsDBNull(rd("NextSampleNumber")), 1, Val(rd("NextSampleNumber")) + 1)), 3)
                     Else
                         GetNextSample = "001"
                     End If
+                    End Using
                 End Using
 
             Catch ex As Exception

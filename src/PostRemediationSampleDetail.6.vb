@@ -311,11 +311,13 @@ Partial Public Class PostRemediationSampleDetail
                     cmd.Parameters.AddWithValue("@bldg", CurrentBLDG)
                     Dim dr As SqlCeDataReader = db.ExecuteReader(cmd)
 
+                    Using dr
                     If dr.Read Then
                         GetNextSample = Microsoft.VisualBasic.Right("00" & If(IsDBNull(dr("NextSampleNumber")), 1, Val(dr("NextSampleNumber")) + 1), 3)
                     Else
                         GetNextSample = "001"
                     End If
+                    End Using
                 End Using
             Catch ex As Exception
                 MsgBox("Error -- Unspecified -- GetNextSample" & vbCrLf & ex.Message)

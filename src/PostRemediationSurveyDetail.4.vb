@@ -302,6 +302,7 @@ Partial Public Class PostRemediationSurveyDetail
                 sampNumCmd.Parameters.Add(New SqlCeParameter("@CurrentBLDG", CurrentBLDG))
                 sampNumrdr = sampNumDB.ExecuteReader(sampNumCmd)
 
+                Using sampNumrdr
                 If sampNumrdr.Read Then
                     ' MAX over no rows, or over only nulls, yields a single null row, which gives
                     ' 1; otherwise Val parses the leading digits, so "41" gives "42" and a
@@ -310,6 +311,7 @@ Partial Public Class PostRemediationSurveyDetail
                 Else
                     GetNextSample = 1
                 End If
+                End Using
             End Using
         Catch ex As Exception
             MsgBox("Error -- Unspecified -- GetNextSample" & vbCrLf & ex.Message)

@@ -521,6 +521,7 @@ Public Class Walkthrough
                     cmd.Parameters.AddWithValue("@BLDG", CurrentBLDG)
 
                     Dim MyReader = retData.ExecuteReader(cmd)
+                    Using MyReader
                     If MyReader.Read Then
                         ' The next number is the highest SampleSequenceNumber among rows whose
                         ' FixtureRef starts with this building's four characters, plus one, kept
@@ -530,6 +531,7 @@ Public Class Walkthrough
                     Else
                         GetNextSample = "001"
                     End If
+                    End Using
 
                 End Using
             Catch exp As Exception
