@@ -238,9 +238,14 @@ Public Class CohortSampleDetail
                         Catch ex As Exception
                         End Try
 
-                        ' This line is outside any Try, so a null CatalogID raises here before the
-                        ' dialog opens.
-                        mydetail.iTag.Text = rd("CatalogID")
+                        ' A null CatalogID still raises here before the dialog opens, once the
+                        ' reader has been turned back on.
+                        Try
+                            mydetail.iTag.Text = rd("CatalogID")
+                        Catch ex As Exception
+                            barcodeReaderOn()
+                            Throw
+                        End Try
                         mydetail.InspectionType.Text = Me.InspectionType.Text
 
                         mydetail.ShowDialog()
@@ -254,9 +259,9 @@ Public Class CohortSampleDetail
                         Dim cmd2 As SqlCeCommand = db2.GetSqlCommand(sql)
                         Using rd2 As SqlCeDataReader = db2.ExecuteReader(cmd)
                             If rd2.Read Then
-                                OldCatID.Text = rd2("OldCatalogID")
+                                OldCatID.Text = If(IsDBNull(rd2("OldCatalogID")), "", rd2("OldCatalogID"))
                                 iTag.Text = rd2("CatalogID")
-                                AssetTag.Text = rd2("AssetTag")
+                                AssetTag.Text = If(IsDBNull(rd2("AssetTag")), "", rd2("AssetTag"))
                                 Decommissioned.Checked = If(Not IsDBNull(rd2("Decommissioned")), If(LTrim(RTrim(rd2("Decommissioned"))) = "Y", True, False), False)
                                 OutofOrder.Checked = If(Not IsDBNull(rd2("OutofOrder")), If(LTrim(RTrim(rd2("OutofOrder"))) = "Y", True, False), False)
                                 DoesNotExist.Checked = If(Not IsDBNull(rd2("DoesNotExist")), If(LTrim(RTrim(rd2("DoesNotExist"))) = "Y", True, False), False)
