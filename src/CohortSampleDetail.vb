@@ -315,7 +315,7 @@ Public Class CohortSampleDetail
     ''' Resolves a scanned code by trying, in order, AssetTag, CatalogID, OldCatalogID and finally a
     ''' fixtureRef built from the code. The first table hit ends the search, even if the building
     ''' check then rejects it. Building IDs compare case-insensitively. Any exception ends the
-    ''' lookup with no message.
+    ''' lookup with a message.
     ''' </summary>
     Private Sub nextAsset(ByVal barcodeData As String)
         Try
@@ -424,7 +424,7 @@ Public Class CohortSampleDetail
             End Using
 
         Catch ex As Exception
-
+            MsgBox("Error! Scan could not be processed -" & Chr(13) & Chr(10) & barcodeData & Chr(13) & Chr(10) & ex.Message, MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical)
         End Try
     End Sub
 

@@ -117,7 +117,7 @@ Partial Public Class PostRemediationSampleEntry
     ''' <summary>
     ''' Handles a scan. It tries four lookups in a fixed order: AssetTag, CatalogID, OldCatalogID,
     ''' then a fixtureRef built from the scan. The first match wins and ends the method. A match in
-    ''' another building is rejected (case-insensitive), and any exception ends the scan with no
+    ''' another building is rejected (case-insensitive), and any exception ends the scan with a
     ''' message.
     ''' </summary>
     Private Sub myBarcode2_ScanNotify()
@@ -256,7 +256,7 @@ Partial Public Class PostRemediationSampleEntry
             End Using
 
         Catch ex As Exception
-
+            MsgBox("Error! Scan could not be processed -" & Chr(13) & Chr(10) & ex.Message, MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical)
         End Try
     End Sub
 
