@@ -194,6 +194,9 @@ Partial Public Class CohortSampleEntry
 
     Private Sub SurveyDataGrid_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles SampleDataGrid.DoubleClick
         ' Column 0 of the grid holds the catalog ID.
+        If SampleDataGrid.CurrentRowIndex < 0 Then
+            Exit Sub
+        End If
         iTag.Text = SampleDataGrid(SampleDataGrid.CurrentRowIndex, 0)
         FixtureGet()
     End Sub

@@ -372,6 +372,9 @@ Partial Public Class CohortSurveyEntry
 
 
         ' Column 0 of the current row identifies the fixture to open.
+        If SurveyDataGrid.CurrentRowIndex < 0 Then
+            Exit Sub
+        End If
         Me.iTag.Text = SurveyDataGrid.Item(CType(SurveyDataGrid.CurrentRowIndex, Integer), 0)
         Call FixtureGet()
     End Sub

@@ -352,6 +352,9 @@ Partial Public Class FlushSurveyEntry
     End Sub
 
     Private Sub SurveyDataGrid_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SurveyDataGrid.DoubleClick
+        If SurveyDataGrid.CurrentRowIndex < 0 Then
+            Exit Sub
+        End If
         iTag.Text = SurveyDataGrid(SurveyDataGrid.CurrentRowIndex, 0)
         FixtureGet()
     End Sub

@@ -286,6 +286,9 @@ Partial Public Class PostRemediationSurveyEntry
     Private Sub SurveyDataGrid_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SurveyDataGrid.DoubleClick
         ' Column 0 of the grid holds the key that is passed to SelectFixture and used as the
         ' catalog ID.
+        If SurveyDataGrid.CurrentRowIndex < 0 Then
+            Exit Sub
+        End If
         iTag.Text = SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)
         FixtureGet()
     End Sub

@@ -290,6 +290,9 @@ Partial Public Class WalkThroughSurveyEntry
 
     Private Sub SurveyDataGrid_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SurveyDataGrid.DoubleClick
         ' Column 0 holds the tag used to open the fixture.
+        If SurveyDataGrid.CurrentRowIndex < 0 Then
+            Exit Sub
+        End If
         iTag.Text = SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)
         FixtureGet()
     End Sub
