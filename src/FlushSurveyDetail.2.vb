@@ -295,11 +295,11 @@ FailedTest:
             dirty = True
             LogOffButton.Text = "Cancel"
         End If
-        ' And binds tighter than Or. An AssetTag of 6 to 9 characters therefore enables the
+        ' And binds tighter than Or. An AssetTag of 5 to 9 characters therefore enables the
         ' buttons without the dirty and format checks. A blank tag needs every field filled, dirty
         ' set, and a valid NewCatID. CheckForSpecialCharacters still runs every time and recolours
         ' the fields.
-        If (((Len(AssetTag.Text) > 5) And (Len(AssetTag.Text) <= 9)) Or
+        If (((Len(AssetTag.Text) >= 5) And (Len(AssetTag.Text) <= 9)) Or
             ((LTrim(RTrim(AssetTag.Text)) = "") And (Len(Floor.Text) = 2) And (Floor.Text <> "00") And (Len(FixtureNumber.Text) <> 0) And (Val(FixtureNumber.Text) <> 0) _
             And (Len(LTrim(RTrim(FunctionalSpace.Text))) <> 0) And (Len(LTrim(RTrim(ClosetRoom.Text))) <> 0) And (Len(LTrim(RTrim(FixtureType.Text))) <> 0)) And (dirty = True _
             And CheckForSpecialCharacters(NewCatID.Text) = True)) Then
