@@ -543,9 +543,10 @@ Partial Public Class Flush
     Private Sub signatureOKButton_Click(sender As System.Object, e As System.EventArgs) Handles signatureOKButton.Click
         ' Builds a 14-digit local timestamp: four-digit year, then two-digit month, day, 24-hour
         ' hour, minute and second.
-        Dim signatureTime As String = Year(Now()) & Microsoft.VisualBasic.Right("0" & Month(Now()), 2) & _
-                Microsoft.VisualBasic.Right("0" & DateAndTime.Day(Now()), 2) & Microsoft.VisualBasic.Right("0" & Hour(Now()), 2) & _
-                Microsoft.VisualBasic.Right("0" & Minute(Now()), 2) & Microsoft.VisualBasic.Right("0" & Second(Now()), 2)
+        Dim SigNow As Date = Now
+        Dim signatureTime As String = Year(SigNow) & Microsoft.VisualBasic.Right("0" & Month(SigNow), 2) & _
+                Microsoft.VisualBasic.Right("0" & DateAndTime.Day(SigNow), 2) & Microsoft.VisualBasic.Right("0" & Hour(SigNow), 2) & _
+                Microsoft.VisualBasic.Right("0" & Minute(SigNow), 2) & Microsoft.VisualBasic.Right("0" & Second(SigNow), 2)
         ' When the signature is invalid, the panel and its buttons stay up so the consultant can
         ' sign again.
         If Not ConsultantSignature.IsValid Then

@@ -616,8 +616,9 @@ Public Class PostRemediation
     Private Sub signatureOKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles signatureOKButton.Click
         ' Each part is zero-padded to two digits, so month 9 becomes "09" and second 5 becomes
         ' "05". This gives a fixed 14-digit stamp after the year.
-        Dim uniqueIDToday As String = Year(Now()) & Strings.Right("0" & Month(Now()), 2) & Strings.Right("0" & DateAndTime.Day(Now()), 2) & _
-                                      Strings.Right("0" & Hour(Now()), 2) & Strings.Right("0" & Minute(Now()), 2) & Strings.Right("0" & Second(Now()), 2)
+        Dim SigNow As Date = Now
+        Dim uniqueIDToday As String = Year(SigNow) & Strings.Right("0" & Month(SigNow), 2) & Strings.Right("0" & DateAndTime.Day(SigNow), 2) & _
+                                      Strings.Right("0" & Hour(SigNow), 2) & Strings.Right("0" & Minute(SigNow), 2) & Strings.Right("0" & Second(SigNow), 2)
         ' An invalid signature leaves the panel open, so the consultant can sign again or cancel.
         If Not ConsultantSignature.IsValid Then
             MsgBox("Signature Not Valid!")

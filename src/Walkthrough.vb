@@ -574,12 +574,13 @@ Public Class Walkthrough
         ' This builds a 14-character stamp: a four-digit year, then two digits each for month,
         ' day, hour, minute and second. A value of 5 becomes "05", so the stamp keeps a fixed
         ' width and sorts in time order.
-        MonthString = Year(Now) & _
-                        Strings.Right("0" & CStr(Month(Now)), 2) & _
-                        Strings.Right("0" & CStr(DateAndTime.Day(Now)), 2) & _
-                        Strings.Right("0" & CStr(Hour(Now)), 2) & _
-                        Strings.Right("0" & CStr(Minute(Now)), 2) & _
-                        Strings.Right("0" & CStr(Second(Now)), 2)
+        Dim SigNow As Date = Now
+        MonthString = Year(SigNow) & _
+                        Strings.Right("0" & CStr(Month(SigNow)), 2) & _
+                        Strings.Right("0" & CStr(DateAndTime.Day(SigNow)), 2) & _
+                        Strings.Right("0" & CStr(Hour(SigNow)), 2) & _
+                        Strings.Right("0" & CStr(Minute(SigNow)), 2) & _
+                        Strings.Right("0" & CStr(Second(SigNow)), 2)
 
         ' Returns with the signature panel still open and the main buttons still disabled, so the
         ' user can sign again or cancel.
