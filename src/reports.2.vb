@@ -81,7 +81,8 @@ Partial Friend Class reports
         'Get Current Date and Time for Naming of Queued files
         'YYYYMMDDHHMMSS
 
-        Dim CurrentDTG As String = Year(Now) & Strings.Right("0" & Month(Now), 2) & Strings.Right("0" & DateAndTime.Day(Now), 2) & Strings.Right("0" & Hour(Now), 2) & Strings.Right("0" & Minute(Now), 2) & Strings.Right("0" & Second(Now), 2)
+        Dim ReportNow As Date = Now
+        Dim CurrentDTG As String = Year(ReportNow) & Strings.Right("0" & Month(ReportNow), 2) & Strings.Right("0" & DateAndTime.Day(ReportNow), 2) & Strings.Right("0" & Hour(ReportNow), 2) & Strings.Right("0" & Minute(ReportNow), 2) & Strings.Right("0" & Second(ReportNow), 2)
 
         ' Both counters are kept as strings and converted with Val wherever arithmetic is needed.
         ' Starting at "1" means a building with no fixtures still gets one page with every slot

@@ -125,12 +125,13 @@ Partial Friend Class reports
         '********************************************************************************************************
         '                          DATE STRING
         '********************************************************************************************************
-        Yr = Year(Now)
-        MM = Strings.Right("0" & Month(Now), 2)
-        DD = Strings.Right("0" & DateAndTime.Day(Now), 2)
-        HH = Strings.Right("0" & Hour(Now), 2)
-        Min = Strings.Right("0" & Minute(Now), 2)
-        Sec = Strings.Right("0" & Second(Now), 2)
+        Dim ReportNow As Date = Now
+        Yr = Year(ReportNow)
+        MM = Strings.Right("0" & Month(ReportNow), 2)
+        DD = Strings.Right("0" & DateAndTime.Day(ReportNow), 2)
+        HH = Strings.Right("0" & Hour(ReportNow), 2)
+        Min = Strings.Right("0" & Minute(ReportNow), 2)
+        Sec = Strings.Right("0" & Second(ReportNow), 2)
         ' The stamp is year, month, day, hour, minute and second run together. Each part except
         ' the year is zero-padded to two digits, so month 3 becomes "03" and the result is 14
         ' digits. It makes file names unique only down to the second.

@@ -40,7 +40,8 @@ Partial Class reports
 
         ' Timestamp used in every file name of this run: four-digit year, then month, day, hour,
         ' minute and second, each zero-padded to two digits. For example, month 3 becomes "03".
-        Dim MyDate As String = Year(Now()) & Strings.Right("0" & Month(Now()), 2) & Strings.Right("0" & DateAndTime.Day(Now()), 2) & Strings.Right("0" & Hour(Now()), 2) & Strings.Right("0" & Minute(Now()), 2) & Strings.Right("0" & Second(Now()), 2)
+        Dim ReportNow As Date = Now
+        Dim MyDate As String = Year(ReportNow) & Strings.Right("0" & Month(ReportNow), 2) & Strings.Right("0" & DateAndTime.Day(ReportNow), 2) & Strings.Right("0" & Hour(ReportNow), 2) & Strings.Right("0" & Minute(ReportNow), 2) & Strings.Right("0" & Second(ReportNow), 2)
         ' Page counters are held as strings. Arithmetic goes through Val, and the result is stored
         ' back as text for the file names and the page header.
         Dim basePageX As String = 1
