@@ -399,10 +399,11 @@ Public Class HomeTests
         Assert.True(File.Exists("/My Documents/background1.jpg"))
     End Sub
 
-    ''' <summary>M015 has no samples and no placeholder row until its Survey screen adds one: the VER report still lists every fixture.</summary>
+    ''' <summary>M015 has no samples and no placeholder row until its Survey screen adds one: the VER report still lists every fixture, and the placeholder adds no page.</summary>
     <Fact>
     Public Sub SurveyReportAfterTheSurveyScreensPlaceholderRowListsEveryFixture()
         Fresh()
+        Query("INSERT INTO FixtureList (BuildingID, FixtureRef, Floor, FunctionSpace, ClosetRoom, FixtureType, CatalogID, SpaceUseCode, FixtureNumber, OldCatalogID, AssetTag) VALUES ('M015', 'M015007', '03', 'Nurse Office', '301', 'Nurse Sink', 'M01503NO000301.2N-007', 'NO', '2', '', '')")
         Settings.SetValue("CurrentBLDG", "M015")
         LogIn("Cohort2024 Initial Survey", Scripts(
             GetType(MainForm), Sub(f)
@@ -419,7 +420,8 @@ Public Class HomeTests
                                   End Sub,
             GetType(WalkThroughSurveyEntry), Sub(f) DirectCast(f, WalkThroughSurveyEntry).LogOffButton.PerformClick()))
         Assert.Equal({"Verification queued to server"}, Messages)
-        Assert.Equal(7, File.ReadAllLines("/My Documents/" & Docs("VER_M015*.CSV").Single()).Length)
+        Assert.Equal(8, File.ReadAllLines("/My Documents/" & Docs("VER_M015*.CSV").Single()).Length)
+        Assert.Single(Docs("VER_M015_page_01_of_01_*.html"))
     End Sub
 
     <Fact>

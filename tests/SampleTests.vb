@@ -100,6 +100,7 @@ Public Class SampleTests
     Public Sub J41_CohortSamplingGridFillsAndTheRadiosAndFiltersNarrowIt()
         Installed()
         Query("UPDATE FixtureList SET OutOfOrder = 'Y' WHERE FixtureRef = 'K001002'")
+        Query("UPDATE FixtureList SET ReplacedFrom = 'K00101KT000120.1I-002' WHERE FixtureRef = 'K001003'")
         AddSample("K001001", "initial", "S0000001", "001")
         Dim counts As New List(Of Integer)
         FromStart(False, Sub(f)
@@ -118,10 +119,13 @@ Public Class SampleTests
                              counts.Add(e.SampleListGridBindingSource.Count)   ' UnSampled, in scope
                              e.ViewAll.Checked = True
                              e.AllScope.Checked = True
+                             e.ReplacedFrom.CheckState = CheckState.Checked
+                             counts.Add(e.SampleListGridBindingSource.Count)   ' All, all, replaced from
+                             e.ReplacedFrom.CheckState = CheckState.Unchecked
                              e.Floor.SelectedIndex = e.Floor.FindStringExact("02")
                              counts.Add(e.SampleListGridBindingSource.Count)   ' All, all, floor 02
                          End Sub)
-        Assert.Equal({4, 5, 1, 1, 4, 3, 2}, counts)
+        Assert.Equal({4, 5, 1, 1, 4, 3, 1, 2}, counts)
     End Sub
 
     <Fact>

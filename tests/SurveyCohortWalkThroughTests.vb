@@ -363,6 +363,8 @@ Public Class SurveyCohortWalkThroughTests
     <Fact>
     Public Sub CohortEditRebuildsTheCatalogIDAndSaveIsOnlyOfferedForAValidOne()
         Start()
+        ' A 5-character tag is one the tag rules accept, so it does not hold Save back.
+        Db("UPDATE FixtureList SET AssetTag = 'TAG05' WHERE FixtureRef = 'M015004'")
         Dim ids As New List(Of String)
         WithEntry(Of CohortSurveyEntry)(
             Sub(f)
