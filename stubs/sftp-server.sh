@@ -78,7 +78,7 @@ sqlite3 -bail "$TMPDB" <"$HERE/sample-data.sql"
 # The office's database is a working one: it already holds the SampleInventoryFromField table and
 # the FixtureList columns that Login_Load (FixFixtureList) adds on the device, and that Log In and
 # the home screens read as soon as it is installed, before the program starts again.
-grep -o "Alter Table fixtureList ADD [^;]*;" "$SRC/Login.5.vb" | sqlite3 -bail "$TMPDB"
+grep -o "Alter Table fixtureList ADD [^;]*;" "$SRC/Login.FixFixtureList.vb" | sqlite3 -bail "$TMPDB"
 sqlite3 -bail "$TMPDB" <<'SQL'
 CREATE TABLE SampleInventoryFromField (WELDALIASampleID nvarchar(25) COLLATE NOCASE NOT NULL, FixtureRef nchar(7) COLLATE NOCASE NOT NULL,
     SampleDate nvarchar(25) COLLATE NOCASE, CONSULTANT nvarchar(25) COLLATE NOCASE, EnteredBy nvarchar(25) COLLATE NOCASE,
