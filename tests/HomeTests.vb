@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports RennoLor
 
-''' <summary>J20-J26: MainForm, the four home screens and the signed reports.</summary>
+''' <summary>MainForm, the four home screens and the signed reports.</summary>
 <Collection("ui")>
 Public Class HomeTests
 
@@ -83,7 +83,6 @@ Public Class HomeTests
         Return Directory.GetFiles("/My Documents", pattern).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray()
     End Function
 
-    ' ---- J20, J26 ----
 
     <Fact>
     Public Sub MainFormOpensEachEnabledHomeScreenAndBackReturnsToLogin()
@@ -144,7 +143,6 @@ Public Class HomeTests
         Assert.Equal({True, True}, enabledAfter)
     End Sub
 
-    ' ---- J21 ----
 
     <Fact>
     Public Sub ClockSetBackWritesATimeViolationAndQueuesIt()
@@ -177,7 +175,6 @@ Public Class HomeTests
         Assert.StartsWith(Now.ToString("yyyyMMddHH"), Settings.GetString("OneMinuteTick"))
     End Sub
 
-    ' ---- J22 ----
 
     <Fact>
     Public Sub HomeScreenShowsTheBuildingHeaderAndNextSampleNumber()
@@ -229,7 +226,6 @@ Public Class HomeTests
         Assert.Empty(Messages)
     End Sub
 
-    ' ---- J23, J24 ----
 
     <Fact>
     Public Sub SurveyAndSamplesRepairTheSchemaAndOpenTheirEntryScreens()
@@ -336,7 +332,6 @@ Public Class HomeTests
         Assert.Equal({True, False, False, True}, state)
     End Sub
 
-    ' ---- J25 ----
 
     <Fact>
     Public Sub CohortCOCSignedSavesTheSignatureAndWritesPagedReportAndCsv()

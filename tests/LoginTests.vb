@@ -1,7 +1,7 @@
 Imports RennoLor
 
 ''' <summary>
-''' J3-J8 on the Login screen: queue monitor, inspection type, log in, Upload and Update over SFTP
+''' The Login screen: queue monitor, inspection type, log in, Upload and Update over SFTP
 ''' (against the local server that stubs/sftp-server.sh runs on 127.0.0.1:2222), Exit.
 ''' </summary>
 <Collection("ui")>

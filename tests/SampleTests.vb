@@ -1,7 +1,7 @@
 Imports System.Threading
 Imports RennoLor
 
-''' <summary>J41-J49: the sample entry and sample detail screens, Cohort and PostRemediation.</summary>
+''' <summary>The sample entry and sample detail screens, Cohort and PostRemediation.</summary>
 <Collection("ui")>
 Public Class SampleTests
 
@@ -97,7 +97,7 @@ Public Class SampleTests
     End Sub
 
     <Fact>
-    Public Sub J41_CohortSamplingGridFillsAndTheRadiosAndFiltersNarrowIt()
+    Public Sub CohortSamplingGridFillsAndTheRadiosAndFiltersNarrowIt()
         Installed()
         Query("UPDATE FixtureList SET OutOfOrder = 'Y' WHERE FixtureRef = 'K001002'")
         Query("UPDATE FixtureList SET ReplacedFrom = 'K00101KT000120.1I-002' WHERE FixtureRef = 'K001003'")
@@ -129,7 +129,7 @@ Public Class SampleTests
     End Sub
 
     <Fact>
-    Public Sub J41_PostRemediationSamplingGridFillsAndSampledNarrowsIt()
+    Public Sub PostRemediationSamplingGridFillsAndSampledNarrowsIt()
         Installed()
         AddSample("K001001", "initial", "S0000001", "001")
         Dim counts As New List(Of Integer)
@@ -145,7 +145,7 @@ Public Class SampleTests
     End Sub
 
     <Fact>
-    Public Sub J42_ScanOfATaggedFixtureOpensItWithItsSamplesAndAnUntaggedOneIsRefused()
+    Public Sub ScanOfATaggedFixtureOpensItWithItsSamplesAndAnUntaggedOneIsRefused()
         Installed()
         AddSample("K001001", "initial", "S0000001", "001")
         Dim shown As String = Nothing
@@ -164,7 +164,7 @@ Public Class SampleTests
     End Sub
 
     <Fact>
-    Public Sub J42_SelectOpensTheChosenGridRowInPostRemediationSampleDetail()
+    Public Sub SelectOpensTheChosenGridRowInPostRemediationSampleDetail()
         Installed()
         Dim shown As String = Nothing
         FromStart(True, Sub(f)
@@ -177,7 +177,7 @@ Public Class SampleTests
     End Sub
 
     <Fact>
-    Public Sub J43_NewOpensTheSurveyDetailForTheNextOutletDeleteDropsADeviceAddedOneBackLeaves()
+    Public Sub NewOpensTheSurveyDetailForTheNextOutletDeleteDropsADeviceAddedOneBackLeaves()
         Installed()
         Query("UPDATE FixtureList SET NewRecord = 'Y' WHERE FixtureRef = 'K001005'")
         Dim newOutlet As String = Nothing
@@ -213,7 +213,7 @@ Public Class SampleTests
     End Sub
 
     <Fact>
-    Public Sub J44_InitialSampleByScanIsWrittenAndQueuedAndItsIdIsRefusedForAnotherFixture()
+    Public Sub InitialSampleByScanIsWrittenAndQueuedAndItsIdIsRefusedForAnotherFixture()
         Installed()
         FromStart(False, Sub(f)
                              Barcode.Barcode.Scan("TAG0001")
@@ -240,7 +240,7 @@ Public Class SampleTests
     End Sub
 
     <Fact>
-    Public Sub J45_ThirtySecondSampleAfterItsCountdownIsWrittenAndQueuedSql()
+    Public Sub ThirtySecondSampleAfterItsCountdownIsWrittenAndQueuedSql()
         Installed()
         Dim prompts As New List(Of String)
         FromStart(True, Sub(f) Barcode.Barcode.Scan("TAG0001"),
@@ -257,7 +257,7 @@ Public Class SampleTests
     End Sub
 
     <Fact>
-    Public Sub J46_ClearingTheSamplesDeletesThemLocallyAndQueuesTheDeletes()
+    Public Sub ClearingTheSamplesDeletesThemLocallyAndQueuesTheDeletes()
         Installed()
         AddSample("K001001", "initial", "S0000001", "001")
         AddSample("K001001", "30 second", "S0000002", "002")
@@ -277,7 +277,7 @@ Public Class SampleTests
     End Sub
 
     <Fact>
-    Public Sub J47_ScanOfTheNextFixturesTagMovesTheDetailToIt()
+    Public Sub ScanOfTheNextFixturesTagMovesTheDetailToIt()
         Installed()
         AddSample("K001001", "initial", "S0000001", "001")
         Dim shown As String = Nothing
@@ -291,7 +291,7 @@ Public Class SampleTests
     End Sub
 
     <Fact>
-    Public Sub J48_StatusChangeIsSavedLocallyAndQueuedOrCancelled()
+    Public Sub StatusChangeIsSavedLocallyAndQueuedOrCancelled()
         Installed()
         Dim saveVisible As Boolean
         Dim cancelled As DialogResult
@@ -329,7 +329,7 @@ Public Class SampleTests
     End Sub
 
     <Fact>
-    Public Sub J49_FixtureDetailOpensTheSurveyDetailWithoutSamplesAndComesBack()
+    Public Sub FixtureDetailOpensTheSurveyDetailWithoutSamplesAndComesBack()
         Installed()
         Dim samplesShown As Boolean = True
         Dim surveyed As String = Nothing

@@ -76,13 +76,13 @@ Public MustInherit Class SetupScreenSteps
     End Sub
 End Class
 
-''' <summary>J9-J14: the Setup screen (ConfigurationForm) from Login.</summary>
+''' <summary>The Setup screen (ConfigurationForm) from Login.</summary>
 <Collection("ui")>
 Public Class SetupTests
     Inherits SetupScreenSteps
 
     <Fact>
-    Public Sub J9_SetupPasswordUnlocksTheAdminAreaAndAWrongOneIsRefused()
+    Public Sub SetupPasswordUnlocksTheAdminAreaAndAWrongOneIsRefused()
         Fresh()
         Dim refused, unlocked As Boolean
         Setup(Config(Sub(c)
@@ -116,7 +116,7 @@ Public Class SetupTests
     End Sub
 
     <Fact>
-    Public Sub J10_NewSetupPasswordIsStoredAndUnlocksAfterARestart()
+    Public Sub NewSetupPasswordIsStoredAndUnlocksAfterARestart()
         Fresh()
         Setup(Config(Sub(c)
                          Unlock(c, "0000")
@@ -139,7 +139,7 @@ Public Class SetupTests
     End Sub
 
     <Fact>
-    Public Sub J10_MismatchedEntriesOrAWrongControlPhraseLeaveThePasswordAlone()
+    Public Sub MismatchedEntriesOrAWrongControlPhraseLeaveThePasswordAlone()
         Fresh()
         Setup(Config(Sub(c)
                          Unlock(c, "0000")
@@ -162,7 +162,7 @@ Public Class SetupTests
     End Sub
 
     <Fact>
-    Public Sub J11_SftpSettingsAndUnitIdAreKept()
+    Public Sub SftpSettingsAndUnitIdAreKept()
         Fresh()
         Dim shown As Boolean
         Setup(Config(Sub(c)
@@ -185,7 +185,7 @@ Public Class SetupTests
     End Sub
 
     <Fact>
-    Public Sub J12_APresetLoadsOnlyWhenConfirmedThenSavesAndCloses()
+    Public Sub APresetLoadsOnlyWhenConfirmedThenSavesAndCloses()
         Fresh()
         SettingsFTP.SetValueFTP("newFTPServer", "127.0.0.1")
         SettingsFTP.SetValueFTP("newFTPPwd", "secret")
@@ -205,7 +205,7 @@ Public Class SetupTests
     End Sub
 
     <Fact>
-    Public Sub J13_PurgeBackupEmptiesTheDolphinTables()
+    Public Sub PurgeBackupEmptiesTheDolphinTables()
         Fresh()
         Dim tables As String() = {"DolphinXferBagMovementTimeStamp", "DolphinXferPick_Up", "DolphinXferStopStatus"}
         Setup(Config(Sub(c)
@@ -224,7 +224,7 @@ Public Class SetupTests
 
     ' Cancel closes only on Yes; as the code has it, closing saves the fields all the same.
     <Fact>
-    Public Sub J14_CancelClosesOnlyOnYes()
+    Public Sub CancelClosesOnlyOnYes()
         Fresh()
         Dim openAfterNo As Boolean
         Setup(Config(Sub(c)
@@ -242,13 +242,13 @@ Public Class SetupTests
     End Sub
 End Class
 
-''' <summary>J15-J19: Select School (Setup > Change School) and its New Tag screen.</summary>
+''' <summary>Select School (Setup > Change School) and its New Tag screen.</summary>
 <Collection("ui")>
 Public Class SelectSchoolTests
     Inherits SetupScreenSteps
 
     <Fact>
-    Public Sub J15_ChoosingABuildingShowsItsFieldsSavesItAndCopiesItsLatestSignIn()
+    Public Sub ChoosingABuildingShowsItsFieldsSavesItAndCopiesItsLatestSignIn()
         Fresh()
         Query("UPDATE ActiveBuildings SET ""FLOOR AREA WELDALIA"" = '52000', t_e_a_m = 'T3', lastname = 'Doe', firstname = 'Jan', BuildingAssetTag = 'B015' WHERE BLDG = 'M015'")
         Query("INSERT INTO LogInOutTracking (BuildingID, DTG, LastLoginDTG, LastLogoutDTG, LoginSignatureJPG, LogoutSignatureJPG, LogInName, LogOutName) VALUES " &
@@ -291,7 +291,7 @@ Public Class SelectSchoolTests
     End Sub
 
     <Fact>
-    Public Sub J16_ProjectAndWorkOrderAreSavedAsTyped()
+    Public Sub ProjectAndWorkOrderAreSavedAsTyped()
         Fresh()
         Setup(ToSchool(),
               School(Sub(s)
@@ -306,7 +306,7 @@ Public Class SelectSchoolTests
     End Sub
 
     <Fact>
-    Public Sub J17_SampleIdModeAndSkip200AreSavedOnBack()
+    Public Sub SampleIdModeAndSkip200AreSavedOnBack()
         Fresh()
         Dim before As String = Nothing
         Setup(ToSchool(),
@@ -324,7 +324,7 @@ Public Class SelectSchoolTests
     End Sub
 
     <Fact>
-    Public Sub J18_ClearDisplayedSamplesDeletesOnlyThisBuildingsSamplesLocallyAfterTwoConfirmations()
+    Public Sub ClearDisplayedSamplesDeletesOnlyThisBuildingsSamplesLocallyAfterTwoConfirmations()
         Fresh()
         Dim afterCancel As String = Nothing
         Setup(Config(Sub(c)
@@ -350,7 +350,7 @@ Public Class SelectSchoolTests
     End Sub
 
     <Fact>
-    Public Sub J19_NewTagScanWritesAndQueuesTheTagAndCancelLeavesIt()
+    Public Sub NewTagScanWritesAndQueuesTheTagAndCancelLeavesIt()
         Fresh()
         Dim afterCancel As String = Nothing, afterScan As String = Nothing
         Setup(ToSchool(),

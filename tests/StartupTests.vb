@@ -1,6 +1,6 @@
 Imports RennoLor
 
-''' <summary>J1, J2 and the settings store: the program's start up to the Login screen.</summary>
+''' <summary>The settings store and the program's start up to the Login screen.</summary>
 <Collection("ui")>
 Public Class StartupTests
 

@@ -1,7 +1,7 @@
 Imports RennoLor
 
 ''' <summary>
-''' J27-J40 for the Cohort and WalkThrough kinds: the survey entry (fixture grid) and the survey
+''' The Cohort and WalkThrough kinds: the survey entry (fixture grid) and the survey
 ''' detail (one fixture), on the sample database with M015 as the current building, after Login's
 ''' start-up migration, each entry opened as its home screen opens it.
 ''' </summary>
@@ -120,7 +120,6 @@ Public Class SurveyCohortWalkThroughTests
         Query(sql)
     End Sub
 
-    ' ---- J27, J32 ----
 
     <Fact>
     Public Sub CohortSurveyOpensFromTheHomeScreenWithTheBuildingsFixturesAndBackCloses()
@@ -204,7 +203,6 @@ Public Class SurveyCohortWalkThroughTests
         Assert.Equal({"002", "001 003 004 005 006", "001 002 003 004 005 006"}, seen)
     End Sub
 
-    ' ---- J28 ----
 
     ''' <summary>The four lookups of a scan, in order, each opening its fixture in the detail.</summary>
     Private Sub ScanFindsEachKindOfCode(Of TEntry As {Form, New}, TDetail As Form)()
@@ -262,7 +260,6 @@ Public Class SurveyCohortWalkThroughTests
         Assert.Equal({"Wrong Building! You have Building M015 Selected!", "Unknown Barcode -" & vbCrLf & "ZZ9"}, Messages)
     End Sub
 
-    ' ---- J29 ----
 
     <Fact>
     Public Sub CohortSelectOpensTheRowsFixtureInTheDetail()
@@ -298,7 +295,6 @@ Public Class SurveyCohortWalkThroughTests
         Assert.Equal("M015003|M01501KT000112.1K-003|Kitchen|Kitchen Sink|1", got)
     End Sub
 
-    ' ---- J30, J31 ----
 
     <Fact>
     Public Sub WalkThroughNewTakesTheNextRefSkipping200OnceAndOpensANewRecord()
@@ -358,7 +354,6 @@ Public Class SurveyCohortWalkThroughTests
         Assert.Contains("SQL,delete from WorkOrderDetailCohort2023  WHERE fixtureref = 'M015007';", q)
     End Sub
 
-    ' ---- J33, J36, J40 ----
 
     <Fact>
     Public Sub CohortEditRebuildsTheCatalogIDAndSaveIsOnlyOfferedForAValidOne()
@@ -385,7 +380,6 @@ Public Class SurveyCohortWalkThroughTests
                       "M01503GYLIBRY112C-004 True", "M01503GYLIBRY112B-004 True", "M01500GYLIBRY112B-004 False"}, ids)
     End Sub
 
-    ' ---- J34 ----
 
     <Fact>
     Public Sub CohortStatusFlagsExcludeEachOtherAndSaveWithTheirReason()
@@ -412,7 +406,6 @@ Public Class SurveyCohortWalkThroughTests
         Assert.Contains(QueuedLines(), Function(l) l.StartsWith("SQL,insert into SampleInventory") AndAlso l.Contains("VALUES('M015002', 'M01501CF000110.1B-002', 'No', 'Yes', 'No', 'Yes', 'Inaccessible', 'No Room Key','ACTIVE', 'Re-Labeling', 'WalkThr', 'Test Technician', 'WALKTHROUGH-COHORT2023', "))
     End Sub
 
-    ' ---- J35 ----
 
     ''' <summary>Types tag into the detail's AssetTag box, as a user does, and presses Execute.</summary>
     Private Shared Sub TypeTag(ByVal tagBox As TextBox, ByVal execute As Button, ByVal tag As String)
@@ -449,7 +442,6 @@ Public Class SurveyCohortWalkThroughTests
         Assert.Equal({"NEWTAG"}, Query("SELECT AssetTag FROM FixtureList WHERE FixtureRef = 'M015001'"))
     End Sub
 
-    ' ---- J35 by scan, J36 ----
 
     <Fact>
     Public Sub CohortScannedTagAndNewNumberAreSavedLocallyAndQueued()
@@ -494,7 +486,6 @@ Public Class SurveyCohortWalkThroughTests
         Assert.Contains(q, Function(l) l.StartsWith("SQL,insert into SampleInventory") AndAlso l.Contains("'WALKTHROUGH-COHORT2023'"))
     End Sub
 
-    ' ---- J37 ----
 
     ''' <summary>Replace on fixture 003, the new outlet typed in and saved.</summary>
     Private Sub ReplaceMakesANewOutletAndTheOldOneDNE(Of TEntry As {Form, New}, TDetail As Form)(ByVal replace As Func(Of TDetail, Button))
@@ -529,7 +520,6 @@ Public Class SurveyCohortWalkThroughTests
         ReplaceMakesANewOutletAndTheOldOneDNE(Of WalkThroughSurveyEntry, WalkThroughSurveyDetail)(Function(d) d.ReplaceButton)
     End Sub
 
-    ' ---- J39 ----
 
     <Fact>
     Public Sub CohortSamplesOpensTheSampleDetailOfThisFixtureButNotWhileUnsaved()
@@ -557,7 +547,6 @@ Public Class SurveyCohortWalkThroughTests
         Assert.Equal({"M015002 M01501CF000110.1B-002", "after edit False"}, got)
     End Sub
 
-    ' ---- J40 ----
 
     <Fact>
     Public Sub WalkThroughCancelWithUnsavedChangesAsksFirst()

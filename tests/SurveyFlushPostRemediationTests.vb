@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports RennoLor
 
 ''' <summary>
-''' J27-J40 for the Flush and PostRemediation kinds: the survey entry grid (FlushSurveyEntry,
+''' The Flush and PostRemediation kinds: the survey entry grid (FlushSurveyEntry,
 ''' PostRemediationSurveyEntry) and the survey detail of one fixture (FlushSurveyDetail,
 ''' PostRemediationSurveyDetail), on the sample database with M015 as the current building.
 ''' </summary>
@@ -121,10 +121,10 @@ Public Class SurveyFlushPostRemediationTests
         RunUi(body, answer)
         If uiError IsNot Nothing Then Throw New Exception("in a dialog: " & uiError.ToString(), uiError)
     End Sub
-    ' ---- J27-J32: the survey entry ----
+    ' ---- the survey entry ----
 
     <Fact>
-    Public Sub J27_FlushGridFillsAndEachFilterAndItsXNarrowIt()
+    Public Sub FlushGridFillsAndEachFilterAndItsXNarrowIt()
         Prepare("UPDATE FixtureList SET OldCatalogID = 'M01501HW000099.1B-002', AssetTag = 'TAG0003', ReplacedBy = 'M01501HW000101.1B-007' WHERE FixtureRef = 'M015003'")
         Run(Sub()
                 Dim e = Open(Of FlushSurveyEntry)()
@@ -158,7 +158,7 @@ Public Class SurveyFlushPostRemediationTests
     End Sub
 
     <Fact>
-    Public Sub J27_FlushVerifiedRadiosSplitTheGridByWalkThrough()
+    Public Sub FlushVerifiedRadiosSplitTheGridByWalkThrough()
         Prepare("UPDATE FixtureList SET WalkThrough = 'Y' WHERE FixtureRef = 'M015002'")
         Run(Sub()
                 Dim e = Open(Of FlushSurveyEntry)()
@@ -172,7 +172,7 @@ Public Class SurveyFlushPostRemediationTests
     End Sub
 
     <Fact>
-    Public Sub J27_PostRemediationTaggedRadiosSplitTheGridByAssetTag()
+    Public Sub PostRemediationTaggedRadiosSplitTheGridByAssetTag()
         Prepare("UPDATE FixtureList SET AssetTag = 'TAG0002' WHERE FixtureRef = 'M015002'")
         Run(Sub()
                 Dim e = Open(Of PostRemediationSurveyEntry)()
@@ -189,7 +189,7 @@ Public Class SurveyFlushPostRemediationTests
             End Sub)
     End Sub
 
-    ''' <summary>J28: each of the four codes opens its fixture; another building's and an unknown code are refused.</summary>
+    ''' <summary>Each of the four codes opens its fixture; another building's and an unknown code are refused.</summary>
     Private Sub ScanFindsTheFixture(Of TEntry As {Form, New}, TDetail As Form)()
         Prepare("UPDATE FixtureList SET OldCatalogID = 'M01501HW000099.1B-002' WHERE FixtureRef = 'M015002';" &
                 "UPDATE FixtureList SET AssetTag = 'TAG0003' WHERE FixtureRef = 'M015003'")
@@ -210,17 +210,17 @@ Public Class SurveyFlushPostRemediationTests
     End Sub
 
     <Fact>
-    Public Sub J28_FlushScanOfEachKindOfCodeOpensItsFixture()
+    Public Sub FlushScanOfEachKindOfCodeOpensItsFixture()
         ScanFindsTheFixture(Of FlushSurveyEntry, FlushSurveyDetail)()
     End Sub
 
     <Fact>
-    Public Sub J28_PostRemediationScanOfEachKindOfCodeOpensItsFixture()
+    Public Sub PostRemediationScanOfEachKindOfCodeOpensItsFixture()
         ScanFindsTheFixture(Of PostRemediationSurveyEntry, PostRemediationSurveyDetail)()
     End Sub
 
     <Fact>
-    Public Sub J29_FlushSelectAndDoubleClickOpenTheRowWithItsFlushTimes()
+    Public Sub FlushSelectAndDoubleClickOpenTheRowWithItsFlushTimes()
         Prepare("UPDATE FixtureList SET PreFlushStartDTG = '2024-05-01 08:00:00', PreFlushEndDTG = '2024-05-01 08:10:00' WHERE FixtureRef = 'M015002'")
         Dim seen As New List(Of String)
         Run(Sub()
@@ -239,7 +239,7 @@ Public Class SurveyFlushPostRemediationTests
     End Sub
 
     <Fact>
-    Public Sub J29_PostRemediationSelectAndDoubleClickOpenTheRow()
+    Public Sub PostRemediationSelectAndDoubleClickOpenTheRow()
         Prepare()
         Dim seen As New List(Of String)
         Run(Sub()
@@ -257,7 +257,7 @@ Public Class SurveyFlushPostRemediationTests
         Assert.Empty(Messages)
     End Sub
 
-    ''' <summary>J30: New asks first, then opens the detail as a new record with the next fixture ref (+200 once after Skip-200).</summary>
+    ''' <summary>New asks first, then opens the detail as a new record with the next fixture ref (+200 once after Skip-200).</summary>
     Private Sub NewOpensTheNextRef(Of TEntry As {Form, New}, TDetail As Form)()
         Prepare()
         Settings.SetValue("Skip200", "Y")
@@ -276,16 +276,16 @@ Public Class SurveyFlushPostRemediationTests
     End Sub
 
     <Fact>
-    Public Sub J30_FlushNewOpensTheNextFixtureRef()
+    Public Sub FlushNewOpensTheNextFixtureRef()
         NewOpensTheNextRef(Of FlushSurveyEntry, FlushSurveyDetail)()
     End Sub
 
     <Fact>
-    Public Sub J30_PostRemediationNewOpensTheNextFixtureRef()
+    Public Sub PostRemediationNewOpensTheNextFixtureRef()
         NewOpensTheNextRef(Of PostRemediationSurveyEntry, PostRemediationSurveyDetail)()
     End Sub
 
-    ''' <summary>J31: Delete shows only on a device-added outlet; it deletes the row and queues three deletes.</summary>
+    ''' <summary>Delete shows only on a device-added outlet; it deletes the row and queues three deletes.</summary>
     Private Sub DeleteRemovesADeviceAddedOutlet(Of TEntry As {Form, New})()
         Prepare("UPDATE FixtureList SET NewRecord = 'Y' WHERE FixtureRef = 'M015006'")
         Run(Sub()
@@ -308,18 +308,18 @@ Public Class SurveyFlushPostRemediationTests
     End Sub
 
     <Fact>
-    Public Sub J31_FlushDeleteRemovesOnlyADeviceAddedOutlet()
+    Public Sub FlushDeleteRemovesOnlyADeviceAddedOutlet()
         DeleteRemovesADeviceAddedOutlet(Of FlushSurveyEntry)()
     End Sub
 
     <Fact>
-    Public Sub J31_PostRemediationDeleteRemovesOnlyADeviceAddedOutlet()
+    Public Sub PostRemediationDeleteRemovesOnlyADeviceAddedOutlet()
         DeleteRemovesADeviceAddedOutlet(Of PostRemediationSurveyEntry)()
     End Sub
 
-    ''' <summary>J32: a home screen's Survey shows the grid of the current building; Back returns to the home screen.</summary>
+    ''' <summary>A home screen's Survey shows the grid of the current building; Back returns to the home screen.</summary>
     <Fact>
-    Public Sub J32_SurveyFromTheHomeScreenAndBackReturnsToIt()
+    Public Sub SurveyFromTheHomeScreenAndBackReturnsToIt()
         Prepare()
         Dim grids As New List(Of String)
         Dim entry As Action(Of Form) = Sub(f)
@@ -342,7 +342,7 @@ Public Class SurveyFlushPostRemediationTests
         Assert.Equal({"FlushSurveyEntry:" & String.Join(",", All6()), "PostRemediationSurveyEntry:" & String.Join(",", All6())}, grids)
         Assert.Equal({True, True}, back)
     End Sub
-    ' ---- J33-J40: the survey detail ----
+    ' ---- the survey detail ----
 
     ''' <summary>Opens the fixture of the given grid row with Select, as a user does, and hands its detail to act.</summary>
     Private Sub InDetail(Of TEntry As {Form, New}, TDetail As Form)(ByVal row As Integer, ByVal act As Action(Of TDetail), Optional ByVal no As Func(Of String, Boolean) = Nothing)
@@ -353,7 +353,7 @@ Public Class SurveyFlushPostRemediationTests
             End Sub, Acting(Of TDetail)(act, no))
     End Sub
 
-    ''' <summary>J33: editing the location rebuilds the Catalog ID; Save follows its validity.</summary>
+    ''' <summary>Editing the location rebuilds the Catalog ID; Save follows its validity.</summary>
     Private Sub EditRebuildsTheCatalogID(Of TEntry As {Form, New}, TDetail As Form)()
         Prepare()
         Dim seen As New List(Of String)
@@ -374,12 +374,12 @@ Public Class SurveyFlushPostRemediationTests
     End Sub
 
     <Fact>
-    Public Sub J33_FlushEditingTheLocationRebuildsTheCatalogID()
+    Public Sub FlushEditingTheLocationRebuildsTheCatalogID()
         EditRebuildsTheCatalogID(Of FlushSurveyEntry, FlushSurveyDetail)()
     End Sub
 
     <Fact>
-    Public Sub J33_PostRemediationEditingTheLocationRebuildsTheCatalogID()
+    Public Sub PostRemediationEditingTheLocationRebuildsTheCatalogID()
         EditRebuildsTheCatalogID(Of PostRemediationSurveyEntry, PostRemediationSurveyDetail)()
     End Sub
 
@@ -407,9 +407,9 @@ Public Class SurveyFlushPostRemediationTests
         Assert.Equal({"M01501KTA1256712I-001 True", "M01503KT00001212I-001 False", "M01503KT000012.70-001 False"}, seen)
     End Sub
 
-    ''' <summary>J34: one status at a time, each with its reason, saved locally and reported in the queued audit row.</summary>
+    ''' <summary>One status at a time, each with its reason, saved locally and reported in the queued audit row.</summary>
     <Fact>
-    Public Sub J34_StatusFlagsAreOneAtATimeWithTheirReasons()
+    Public Sub StatusFlagsAreOneAtATimeWithTheirReasons()
         Prepare()
         Dim seen As New List(Of String)
         InDetail(Of FlushSurveyEntry, FlushSurveyDetail)(0, Sub(d)
@@ -429,9 +429,9 @@ Public Class SurveyFlushPostRemediationTests
         Assert.Contains(QueuedLines(), Function(l) l.StartsWith("SQL,UPDATE WorkOrderDetailCohort2024 SET DECOMMISSIONED = 'N', IssueType = 'Inaccessible'"))
     End Sub
 
-    ''' <summary>J35 and its rules: by hand a tag must be 5-8 characters, not another fixture's, not a sample ID; blank removes it.</summary>
+    ''' <summary>Tag rules: by hand a tag must be 5-8 characters, not another fixture's, not a sample ID; blank removes it.</summary>
     <Fact>
-    Public Sub J35_TagByHandFollowsTheTagRulesAndBlankRemovesIt()
+    Public Sub TagByHandFollowsTheTagRulesAndBlankRemovesIt()
         Prepare("UPDATE FixtureList SET AssetTag = 'TAG0003' WHERE FixtureRef = 'M015003';" &
                 "INSERT INTO SampleInventoryFromField (WELDALIASampleID, FixtureRef, SampleType) VALUES ('S123456', 'M015004', 'initial')")
         Dim seen As New List(Of String)
@@ -461,7 +461,7 @@ Public Class SurveyFlushPostRemediationTests
         Assert.Contains("SQL,UPDATE FixtureList SET AssetTag = '', FixtureNumber = '1', ModifiedBy = 'tech1' WHERE buildingID = 'M015' AND FixtureRef = 'M015001';", QueuedLines())
     End Sub
 
-    ''' <summary>J35 by scan: the detail's scanner puts a good tag on the fixture and refuses a bad one.</summary>
+    ''' <summary>Tag by scan: the detail's scanner puts a good tag on the fixture and refuses a bad one.</summary>
     Private Sub ScanAssignsTheTag(Of TEntry As {Form, New}, TDetail As Form)()
         Prepare("UPDATE FixtureList SET AssetTag = 'TAG0003' WHERE FixtureRef = 'M015003'")
         Dim seen As New List(Of String)
@@ -478,18 +478,18 @@ Public Class SurveyFlushPostRemediationTests
     End Sub
 
     <Fact>
-    Public Sub J35_FlushScanAssignsTheTag()
+    Public Sub FlushScanAssignsTheTag()
         ScanAssignsTheTag(Of FlushSurveyEntry, FlushSurveyDetail)()
     End Sub
 
     <Fact>
-    Public Sub J35_PostRemediationScanAssignsTheTag()
+    Public Sub PostRemediationScanAssignsTheTag()
         ScanAssignsTheTag(Of PostRemediationSurveyEntry, PostRemediationSurveyDetail)()
     End Sub
 
-    ''' <summary>J36: Save writes FixtureList locally (Flush marks it walked through) and queues FixtureList, SampleInventory and work-order statements.</summary>
+    ''' <summary>Save writes FixtureList locally (Flush marks it walked through) and queues FixtureList, SampleInventory and work-order statements.</summary>
     <Fact>
-    Public Sub J36_FlushSaveWritesLocallyAndQueuesItsStatements()
+    Public Sub FlushSaveWritesLocallyAndQueuesItsStatements()
         Prepare()
         Dim seen As New List(Of String)
         InDetail(Of FlushSurveyEntry, FlushSurveyDetail)(0, Sub(d)
@@ -509,7 +509,7 @@ Public Class SurveyFlushPostRemediationTests
     End Sub
 
     <Fact>
-    Public Sub J36_PostRemediationSaveCloseSavesAndReturnsToTheGrid()
+    Public Sub PostRemediationSaveCloseSavesAndReturnsToTheGrid()
         Prepare()
         Dim cats As New List(Of String)
         Run(Sub()
@@ -555,9 +555,9 @@ Public Class SurveyFlushPostRemediationTests
         Assert.Contains("'GetID', 'INITIAL-NOT-SAMPLED'", q(1))
     End Sub
 
-    ''' <summary>J37 (PostRemediation): Replace turns the form into a new outlet replacing this one; saving marks the old one DNE with ReplacedBy.</summary>
+    ''' <summary>PostRemediation: Replace turns the form into a new outlet replacing this one; saving marks the old one DNE with ReplacedBy.</summary>
     <Fact>
-    Public Sub J37_PostRemediationReplaceMakesANewOutletAndMarksTheOldOneDNE()
+    Public Sub PostRemediationReplaceMakesANewOutletAndMarksTheOldOneDNE()
         Prepare()
         Dim seen As New List(Of String)
         InDetail(Of PostRemediationSurveyEntry, PostRemediationSurveyDetail)(0, Sub(d)
@@ -574,9 +574,9 @@ Public Class SurveyFlushPostRemediationTests
         Assert.Contains(QueuedLines(), Function(l) l.Contains("VALUES('M015001', '" & Id1 & "', 'Yes', 'Yes', 'No', 'Does Not Exist', 'REPLACED'"))
     End Sub
 
-    ''' <summary>J37 (Flush, which has no Replace button): a new outlet whose Replaced From is picked replaces that one.</summary>
+    ''' <summary>Flush, which has no Replace button: a new outlet whose Replaced From is picked replaces that one.</summary>
     <Fact>
-    Public Sub J37_FlushNewOutletReplacedFromMarksTheOldOneDNE()
+    Public Sub FlushNewOutletReplacedFromMarksTheOldOneDNE()
         Prepare()
         Run(Sub()
                 Dim e = Open(Of FlushSurveyEntry)()
@@ -601,9 +601,9 @@ Public Class SurveyFlushPostRemediationTests
         Assert.Contains(QueuedLines(), Function(l) l.StartsWith("SQL,insert into SampleInventory") AndAlso l.Contains("'M015001', '" & Id1 & "', 'No', 'Yes', 'No', 'Yes', 'Does Not Exist'"))
     End Sub
 
-    ''' <summary>J38: Start Flush, the 10-minute bar (End only when full), End Flush, Clr Flush.</summary>
+    ''' <summary>Start Flush, the 10-minute bar (End only when full), End Flush, Clr Flush.</summary>
     <Fact>
-    Public Sub J38_TimedPreFlushStartsEndsWhenTheBarIsFullAndClears()
+    Public Sub TimedPreFlushStartsEndsWhenTheBarIsFullAndClears()
         Prepare("UPDATE FixtureList SET AssetTag = 'TAG0001' WHERE FixtureRef = 'M015001'")
         Dim seen As New List(Of String)
         Dim state = Function(d As FlushSurveyDetail) String.Join("|", Row("M015001", "PreFlushScan"), d.StartEndFlushButton.Text, d.StartEndFlushButton.Enabled, d.ClearFlushButton.Enabled)
@@ -635,9 +635,9 @@ Public Class SurveyFlushPostRemediationTests
         Assert.Equal({line, line, line}, QueuedLines())
     End Sub
 
-    ''' <summary>J39: Samples opens this fixture's sample detail with its samples.</summary>
+    ''' <summary>Samples opens this fixture's sample detail with its samples.</summary>
     <Fact>
-    Public Sub J39_PostRemediationSamplesOpensThisFixturesSampleDetail()
+    Public Sub PostRemediationSamplesOpensThisFixturesSampleDetail()
         Prepare("INSERT INTO SampleInventoryFromField (WELDALIASampleID, FixtureRef, SampleType, SampleSequenceNumber) VALUES ('S100001', 'M015001', 'initial', 4)")
         Dim seen As New List(Of String)
         Dim acts As New Dictionary(Of Type, Action(Of Form))
@@ -659,9 +659,9 @@ Public Class SurveyFlushPostRemediationTests
         Assert.Equal({"True", "M015001|" & Id1 & "|S100001|4"}, seen)
     End Sub
 
-    ''' <summary>J40: Back with unsaved changes asks first; No stays, Yes leaves without saving.</summary>
+    ''' <summary>Back with unsaved changes asks first; No stays, Yes leaves without saving.</summary>
     <Fact>
-    Public Sub J40_BackWithUnsavedChangesAsksFirst()
+    Public Sub BackWithUnsavedChangesAsksFirst()
         Prepare()
         Dim seen As New List(Of String)
         Dim asked As Integer = 0
