@@ -108,10 +108,10 @@ Partial Public Class CohortSurveyDetail
                                             Using myDBAccess As New SQLCEDatabase()
 
                                                 ' Instantiate and initialize the SQL command object.
-                                                Dim werida As SqlCeCommand = myDBAccess.GetSqlCommand(mySQL)
-                                                werida.Parameters.Add(New SqlCeParameter("@outletTypeCode", Mid(catalogID, 17, 1)))
+                                                Dim lookupCommand As SqlCeCommand = myDBAccess.GetSqlCommand(mySQL)
+                                                lookupCommand.Parameters.Add(New SqlCeParameter("@outletTypeCode", Mid(catalogID, 17, 1)))
                                                 ' Execute the query and obtain the results in a SqlDataReader object.
-                                                Dim queryResults3 As SqlCeDataReader = myDBAccess.ExecuteReader(werida)
+                                                Dim queryResults3 As SqlCeDataReader = myDBAccess.ExecuteReader(lookupCommand)
                                                 Using queryResults3
                                                     ' Process the SQL Server query results.
                                                     If queryResults3.Read() Then
@@ -140,10 +140,10 @@ Partial Public Class CohortSurveyDetail
                                                 Using myDBAccess As New SQLCEDatabase()
 
                                                     ' Instantiate and initialize the SQL command object.
-                                                    Dim werida As SqlCeCommand = myDBAccess.GetSqlCommand(mySQL)
-                                                    werida.Parameters.Add(New SqlCeParameter("@spaceCode", Mid(catalogID, 7, 2)))
+                                                    Dim lookupCommand As SqlCeCommand = myDBAccess.GetSqlCommand(mySQL)
+                                                    lookupCommand.Parameters.Add(New SqlCeParameter("@spaceCode", Mid(catalogID, 7, 2)))
                                                     ' Execute the query and obtain the results in a SqlDataReader object.
-                                                    Dim queryResults3 As SqlCeDataReader = myDBAccess.ExecuteReader(werida)
+                                                    Dim queryResults3 As SqlCeDataReader = myDBAccess.ExecuteReader(lookupCommand)
                                                     Using queryResults3
                                                         ' Process the SQL Server query results.
                                                         If queryResults3.Read() Then
@@ -264,10 +264,10 @@ Partial Public Class CohortSurveyDetail
 
 
                 ' Instantiate and initialize the SQL command object.
-                Dim werida As SqlCeCommand = myDBAccess3.GetSqlCommand(mySQL)
-                werida.Parameters.Add(New SqlCeParameter("@outletType", LTrim(RTrim(FixtureType.Text))))
+                Dim lookupCommand As SqlCeCommand = myDBAccess3.GetSqlCommand(mySQL)
+                lookupCommand.Parameters.Add(New SqlCeParameter("@outletType", LTrim(RTrim(FixtureType.Text))))
                 ' Execute the query and obtain the results in a SqlDataReader object.
-                Dim queryResults3 As SqlCeDataReader = myDBAccess3.ExecuteReader(werida)
+                Dim queryResults3 As SqlCeDataReader = myDBAccess3.ExecuteReader(lookupCommand)
                 Using queryResults3
                     ' Process the SQL Server query results.
                     If queryResults3.Read() Then

@@ -109,72 +109,72 @@ Partial Public Class CohortSurveyEntry
                         ' Right("000" & n, 3) pads the number to exactly three digits. For
                         ' example, 7 gives "007". Only the last three digits are kept.
                         fixtureNum = LTrim(RTrim(Me.CurrentBLDG.Text)) + Microsoft.VisualBasic.Right("000" + CType(fixtureNumAsInteger + 1, String), 3)
-                        Using PassCodeForm As CohortSurveyDetail = New CohortSurveyDetail
+                        Using FixtureEntry As CohortSurveyDetail = New CohortSurveyDetail
                             ' The scanner is off for as long as the detail dialog is open and is
                             ' switched back on after it closes.
                             barcodeReaderOff()
-                            PassCodeForm.Owner = Me
-                            PassCodeForm.UserName.Text = Me.UserName.Text
-                            PassCodeForm.Version.Text = Me.Version.Text
-                            PassCodeForm.CurrentBLDG.Text = Me.CurrentBLDG.Text
-                            PassCodeForm.BUILDINGNAME.Text = Me.BUILDINGNAME.Text
-                            PassCodeForm.NewRecord.Text = "Y"
+                            FixtureEntry.Owner = Me
+                            FixtureEntry.UserName.Text = Me.UserName.Text
+                            FixtureEntry.Version.Text = Me.Version.Text
+                            FixtureEntry.CurrentBLDG.Text = Me.CurrentBLDG.Text
+                            FixtureEntry.BUILDINGNAME.Text = Me.BUILDINGNAME.Text
+                            FixtureEntry.NewRecord.Text = "Y"
 
                             ' Each field is cleared in its own Try, so one failing assignment does
                             ' not stop the others.
                             Try
-                                PassCodeForm.Floor.Text = ""
+                                FixtureEntry.Floor.Text = ""
                             Catch ex As Exception
 
                             End Try
 
                             Try
-                                PassCodeForm.FixtureNumber.Text = ""
+                                FixtureEntry.FixtureNumber.Text = ""
                             Catch ex1 As Exception
 
                             End Try
 
                             Try
-                                PassCodeForm.FunctionalSpace.Text = ""
-                                PassCodeForm.FunctionalSpace.SelectedValue = ""
+                                FixtureEntry.FunctionalSpace.Text = ""
+                                FixtureEntry.FunctionalSpace.SelectedValue = ""
                             Catch ex1 As Exception
 
                             End Try
 
                             Try
-                                PassCodeForm.ClosetRoom.Text = ""
+                                FixtureEntry.ClosetRoom.Text = ""
                             Catch ex1 As Exception
 
                             End Try
 
                             Try
-                                PassCodeForm.FixtureType.Text = ""
-                                PassCodeForm.FixtureType.SelectedValue = ""
+                                FixtureEntry.FixtureType.Text = ""
+                                FixtureEntry.FixtureType.SelectedValue = ""
                             Catch ex1 As Exception
 
                             End Try
 
                             Try
-                                PassCodeForm.OldCatID.Text = ""
+                                FixtureEntry.OldCatID.Text = ""
                             Catch ex1 As Exception
 
                             End Try
 
                             Try
-                                PassCodeForm.AssetTag.Text = ""
+                                FixtureEntry.AssetTag.Text = ""
                             Catch ex2 As Exception
 
                             End Try
 
                             Try
-                                PassCodeForm.fixtureRef.Text = fixtureNum
+                                FixtureEntry.fixtureRef.Text = fixtureNum
                             Catch ex2 As Exception
 
                             End Try
 
-                            PassCodeForm.iTag.Text = ""
-                            PassCodeForm.InspectionType.Text = Me.InspectionType.Text
-                            If (PassCodeForm.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+                            FixtureEntry.iTag.Text = ""
+                            FixtureEntry.InspectionType.Text = Me.InspectionType.Text
+                            If (FixtureEntry.ShowDialog() = Windows.Forms.DialogResult.OK) Then
                                 ' Raised around the refresh so the change events it triggers do
                                 ' not call validateButtons.
                                 doubleClickRunning = True
@@ -182,8 +182,8 @@ Partial Public Class CohortSurveyEntry
                                 doubleClickRunning = False
 
                             End If
-                            PassCodeForm.Close()
-                            PassCodeForm.Dispose()
+                            FixtureEntry.Close()
+                            FixtureEntry.Dispose()
                             barcodeReaderOn()
                         End Using
                     End If

@@ -38,69 +38,69 @@ Partial Public Class PostRemediationSampleEntry
                         RefToBeUsed = LTrim(RTrim(CurrentBLDG.Text)) _
                                     & Strings.Right("000" & (CurrentRevision + 1), 3)
 
-                        Dim tmpPreReMaintnance As New PostRemediationSurveyDetail
+                        Dim FixtureEntry As New PostRemediationSurveyDetail
                         Try
                             Call barcodeReaderOff()
-                            tmpPreReMaintnance.Owner = Me
-                            tmpPreReMaintnance.UserName.Text = UserName.Text
-                            tmpPreReMaintnance.Version.Text = Version.Text
-                            tmpPreReMaintnance.CurrentBLDG.Text = CurrentBLDG.Text
-                            tmpPreReMaintnance.BUILDINGNAME.Text = BUILDINGNAME.Text
-                            tmpPreReMaintnance.NewRecord.Text = "Y"
+                            FixtureEntry.Owner = Me
+                            FixtureEntry.UserName.Text = UserName.Text
+                            FixtureEntry.Version.Text = Version.Text
+                            FixtureEntry.CurrentBLDG.Text = CurrentBLDG.Text
+                            FixtureEntry.BUILDINGNAME.Text = BUILDINGNAME.Text
+                            FixtureEntry.NewRecord.Text = "Y"
 
 
                             ' Each field is set in its own Try so one failing assignment does not
                             ' stop the rest, including the fixture ref.
                             Try
-                                tmpPreReMaintnance.Floor.Text = ""
+                                FixtureEntry.Floor.Text = ""
                             Catch ex As Exception
                             End Try
                             Try
-                                tmpPreReMaintnance.FixtureNumber.Text = ""
+                                FixtureEntry.FixtureNumber.Text = ""
                             Catch ex As Exception
                             End Try
                             Try
-                                tmpPreReMaintnance.FunctionalSpace.Text = ""
-                                tmpPreReMaintnance.FunctionalSpace.SelectedValue = ""
+                                FixtureEntry.FunctionalSpace.Text = ""
+                                FixtureEntry.FunctionalSpace.SelectedValue = ""
                             Catch ex As Exception
                             End Try
                             Try
-                                tmpPreReMaintnance.ClosetRoom.Text = ""
+                                FixtureEntry.ClosetRoom.Text = ""
                             Catch ex As Exception
                             End Try
                             Try
-                                tmpPreReMaintnance.FixtureType.Text = ""
-                                tmpPreReMaintnance.FixtureType.SelectedValue = ""
+                                FixtureEntry.FixtureType.Text = ""
+                                FixtureEntry.FixtureType.SelectedValue = ""
                             Catch ex As Exception
                             End Try
                             Try
-                                tmpPreReMaintnance.OldCatID.Text = ""
+                                FixtureEntry.OldCatID.Text = ""
                             Catch ex As Exception
                             End Try
                             Try
-                                tmpPreReMaintnance.AssetTag.Text = ""
+                                FixtureEntry.AssetTag.Text = ""
                             Catch ex As Exception
                             End Try
                             Try
-                                tmpPreReMaintnance.fixtureRef.Text = RefToBeUsed
+                                FixtureEntry.fixtureRef.Text = RefToBeUsed
                             Catch ex As Exception
                             End Try
-                            tmpPreReMaintnance.iTag.Text = ""
-                            tmpPreReMaintnance.InspectionType.Text = InspectionType.Text
+                            FixtureEntry.iTag.Text = ""
+                            FixtureEntry.InspectionType.Text = InspectionType.Text
 
-                            If tmpPreReMaintnance.ShowDialog = Windows.Forms.DialogResult.OK Then
+                            If FixtureEntry.ShowDialog = Windows.Forms.DialogResult.OK Then
                                 ' The flag stops CatID_SelectedIndexChanged from clearing the
                                 ' filters while the grid is rebuilt.
                                 doubleClickRunning = True
                                 Call RefreshAfterUpdate()
                                 doubleClickRunning = False
                             End If
-                            tmpPreReMaintnance.Close()
-                            tmpPreReMaintnance.Dispose()
+                            FixtureEntry.Close()
+                            FixtureEntry.Dispose()
                             Call barcodeReaderOn()
                         Finally
-                            If Not tmpPreReMaintnance Is Nothing Then
-                                DirectCast(tmpPreReMaintnance, IDisposable).Dispose()
+                            If Not FixtureEntry Is Nothing Then
+                                DirectCast(FixtureEntry, IDisposable).Dispose()
                             End If
                         End Try
 

@@ -567,7 +567,7 @@ Public Class Walkthrough
 
 
     Private Sub signatureOKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles signatureOKButton.Click
-        Dim MonthString As String
+        Dim signatureTime As String
         Dim BMPFilename As String
         Dim rpt As reports
 
@@ -575,7 +575,7 @@ Public Class Walkthrough
         ' day, hour, minute and second. A value of 5 becomes "05", so the stamp keeps a fixed
         ' width and sorts in time order.
         Dim SigNow As Date = Now
-        MonthString = Year(SigNow) & _
+        signatureTime = Year(SigNow) & _
                         Strings.Right("0" & CStr(Month(SigNow)), 2) & _
                         Strings.Right("0" & CStr(DateAndTime.Day(SigNow)), 2) & _
                         Strings.Right("0" & CStr(Hour(SigNow)), 2) & _
@@ -592,7 +592,7 @@ Public Class Walkthrough
 
         ' The file name is the building number followed by the stamp. Two signatures for the same
         ' building within one second get the same name.
-        BMPFilename = CurrentBLDG.Text & MonthString
+        BMPFilename = CurrentBLDG.Text & signatureTime
 
         ' Save the image
         ConsultantSignature.SaveImage("\My Documents\" & BMPFilename, HandHeldProducts.Embedded.SignatureUserControl.SignatureControl.ImgFormat.Bmp, 100)
