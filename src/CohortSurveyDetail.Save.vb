@@ -195,7 +195,7 @@ Partial Public Class CohortSurveyDetail
 
                     End If
                 Catch ex As Exception
-                    MsgBox("Fixture could not be saved: " & ex.Message, 16)
+                    MsgBox("Fixture could not be saved: " & ex.Message, MsgBoxStyle.Critical)
                     dirty = True
                     Exit Sub
                 Finally
@@ -405,7 +405,7 @@ Partial Public Class CohortSurveyDetail
                     End If
 
                 Catch ex As Exception
-                    MsgBox("Fixture could not be saved: " & ex.Message, 16)
+                    MsgBox("Fixture could not be saved: " & ex.Message, MsgBoxStyle.Critical)
                     dirty = True
                     Exit Sub
                 Finally
@@ -619,7 +619,7 @@ Partial Public Class CohortSurveyDetail
                     SaveLine(lineOUT)
 
                 Catch ex As Exception
-                    MsgBox("Replaced-By could not be saved: " & ex.Message, 16)
+                    MsgBox("Replaced-By could not be saved: " & ex.Message, MsgBoxStyle.Critical)
                     dirty = True
                     SaveButton.Enabled = True
                 Finally
@@ -649,7 +649,7 @@ Partial Public Class CohortSurveyDetail
                         SaveLine(lineOUT)
 
                     Catch ex As Exception
-                        MsgBox("Replaced-By link could not be saved: " & ex.Message, 16)
+                        MsgBox("Replaced-By link could not be saved: " & ex.Message, MsgBoxStyle.Critical)
                         dirty = True
                         SaveButton.Enabled = True
                     Finally
@@ -669,7 +669,7 @@ Partial Public Class CohortSurveyDetail
                     SaveLine(lineOUT)
 
                 Catch ex As Exception
-                    MsgBox("Replaced-From could not be saved: " & ex.Message, 16)
+                    MsgBox("Replaced-From could not be saved: " & ex.Message, MsgBoxStyle.Critical)
                     dirty = True
                     SaveButton.Enabled = True
                 Finally
@@ -695,7 +695,7 @@ Partial Public Class CohortSurveyDetail
 
 
                     Catch ex As Exception
-                        MsgBox("Replaced-From link could not be saved: " & ex.Message, 16)
+                        MsgBox("Replaced-From link could not be saved: " & ex.Message, MsgBoxStyle.Critical)
                         dirty = True
                         SaveButton.Enabled = True
                     Finally
@@ -733,7 +733,7 @@ Partial Public Class CohortSurveyDetail
                     SaveLine(lineOUT)
 
                 Catch ex As Exception
-                    MsgBox("Replaced fixture could not be updated: " & ex.Message, 16)
+                    MsgBox("Replaced fixture could not be updated: " & ex.Message, MsgBoxStyle.Critical)
                     inReplace = True
                     dirty = True
                     SaveButton.Enabled = True
@@ -768,7 +768,7 @@ Partial Public Class CohortSurveyDetail
                     SaveLine(lineOUT)
 
                 Catch ex As Exception
-                    MsgBox("Replaced fixture record could not be saved: " & ex.Message, 16)
+                    MsgBox("Replaced fixture record could not be saved: " & ex.Message, MsgBoxStyle.Critical)
                     inReplace = True
                     dirty = True
                     SaveButton.Enabled = True

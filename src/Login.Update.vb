@@ -711,7 +711,7 @@ Partial Public Class Login
                                 End If
 
                             Catch ex As Exception
-                                MsgBox("Upload error " & vbCrLf & ex.Message, 48)
+                                MsgBox("Upload error " & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
                                 AllButtonsOn()
                                 Return
                             End Try

@@ -102,7 +102,7 @@ Partial Public Class PostRemediationSurveyDetail
                         saveline(KeepText)
                     End If
                 Catch ex As Exception
-                    MsgBox("The fixture could not be saved: " & ex.Message, 16)
+                    MsgBox("The fixture could not be saved: " & ex.Message, MsgBoxStyle.Critical)
                     dirty = True
                     Exit Sub
                 End Try
@@ -173,7 +173,7 @@ Partial Public Class PostRemediationSurveyDetail
                         saveline(KeepText)
                     End If
                 Catch ex As Exception
-                    MsgBox("The fixture could not be saved: " & ex.Message, 16)
+                    MsgBox("The fixture could not be saved: " & ex.Message, MsgBoxStyle.Critical)
                     dirty = True
                     Exit Sub
                 End Try
@@ -346,7 +346,7 @@ Partial Public Class PostRemediationSurveyDetail
                     saveline(KeepText)
 
                 Catch ex As Exception
-                    MsgBox("The Replaced-By link could not be saved: " & ex.Message, 16)
+                    MsgBox("The Replaced-By link could not be saved: " & ex.Message, MsgBoxStyle.Critical)
                     replacedByFailed = True
                     dirty = True
                     SaveButton.Enabled = True
@@ -376,7 +376,7 @@ Partial Public Class PostRemediationSurveyDetail
                         saveline(KeepText)
 
                     Catch ex As Exception
-                        MsgBox("The Replaced-By link could not be saved: " & ex.Message, 16)
+                        MsgBox("The Replaced-By link could not be saved: " & ex.Message, MsgBoxStyle.Critical)
                         replacedByFailed = True
                         dirty = True
                         SaveButton.Enabled = True
@@ -405,7 +405,7 @@ Partial Public Class PostRemediationSurveyDetail
                     saveline(KeepText)
 
                 Catch ex As Exception
-                    MsgBox("The Replaced-From link could not be saved: " & ex.Message, 16)
+                    MsgBox("The Replaced-From link could not be saved: " & ex.Message, MsgBoxStyle.Critical)
                     replacedFromFailed = True
                     dirty = True
                     SaveButton.Enabled = True
@@ -429,7 +429,7 @@ Partial Public Class PostRemediationSurveyDetail
                         saveline(KeepText)
 
                     Catch ex As Exception
-                        MsgBox("The Replaced-From link could not be saved: " & ex.Message, 16)
+                        MsgBox("The Replaced-From link could not be saved: " & ex.Message, MsgBoxStyle.Critical)
                         replacedFromFailed = True
                         dirty = True
                         SaveButton.Enabled = True
@@ -467,7 +467,7 @@ Partial Public Class PostRemediationSurveyDetail
                     KeepText = "SQL," & OldFInsert
                     saveline(KeepText)
                 Catch ex As Exception
-                    MsgBox("The replaced fixture could not be updated: " & ex.Message, 16)
+                    MsgBox("The replaced fixture could not be updated: " & ex.Message, MsgBoxStyle.Critical)
                     inReplace = True
                     dirty = True
                     SaveButton.Enabled = True
@@ -486,7 +486,7 @@ Partial Public Class PostRemediationSurveyDetail
                     KeepText = "SQL," & OldFInsert
                     saveline(KeepText)
                 Catch ex As Exception
-                    MsgBox("The replaced fixture could not be updated: " & ex.Message, 16)
+                    MsgBox("The replaced fixture could not be updated: " & ex.Message, MsgBoxStyle.Critical)
                     inReplace = True
                     dirty = True
                     SaveButton.Enabled = True
