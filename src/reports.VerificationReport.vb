@@ -239,15 +239,9 @@ Partial Friend Class reports
                 ' First slot. When the reader is already exhausted, the Else branch blanks the
                 ' slot and the page is still written.
                 If ReadFixtureRow(rsGridQuery) = True Then
-                    ' Skip rows whose CatalogID is empty so the slot takes the next row that has
-                    ' one. A single slot can therefore consume several rows. The rows skipped here
-                    ' never appear on any page or in any slot.
-                    While rsGridQuery("CatalogID") = ""
-                        If rsGridQuery.Read() <> True Then
-                            Exit While
-                        End If
-                    End While
-
+                    ' ReadFixtureRow skips rows whose CatalogID is NULL or empty, so the slot takes
+                    ' the next row that has one. A single slot can therefore consume several rows.
+                    ' The rows skipped here never appear on any page or in any slot.
 
                     ' The slot names Cohort, Flush, Walkthrough, PostRemediation and Fixture5 to
                     ' Fixture7 only mark position. They hold the first to seventh non-empty rows
@@ -313,11 +307,6 @@ Partial Friend Class reports
                 ' time rules as the first.
                 If ReadFixtureRow(rsGridQuery) = True Then
 
-                    While (rsGridQuery("CatalogID") = "")
-                        If (rsGridQuery.Read <> True) Then
-                            Exit While
-                        End If
-                    End While
                     FlushCatalogID = IIf(IsDBNull(rsGridQuery("CatalogID")) = True, "", rsGridQuery("CatalogID"))
                     FlushTag = IIf(IsDBNull(rsGridQuery("AssetTag")) = True, "", rsGridQuery("AssetTag"))
                     FlushFloor = IIf(IsDBNull(rsGridQuery("Floor")) = True, "", rsGridQuery("Floor"))
@@ -362,11 +351,6 @@ Partial Friend Class reports
                 ' Third slot, same rules as the first.
                 If ReadFixtureRow(rsGridQuery) = True Then
 
-                    While (rsGridQuery("CatalogID") = "")
-                        If (rsGridQuery.Read <> True) Then
-                            Exit While
-                        End If
-                    End While
 
                     WalkthroughCatalogID = IIf(IsDBNull(rsGridQuery("CatalogID")) = True, "", rsGridQuery("CatalogID"))
                     WalkthroughTag = IIf(IsDBNull(rsGridQuery("AssetTag")) = True, "", rsGridQuery("AssetTag"))
@@ -410,11 +394,6 @@ Partial Friend Class reports
                 ' Fourth slot, same rules as the first.
                 If ReadFixtureRow(rsGridQuery) = True Then
 
-                    While (rsGridQuery("CatalogID") = "")
-                        If (rsGridQuery.Read <> True) Then
-                            Exit While
-                        End If
-                    End While
                     PostRemediationCatalogID = IIf(IsDBNull(rsGridQuery("CatalogID")) = True, "", rsGridQuery("CatalogID"))
                     PostRemediationTag = IIf(IsDBNull(rsGridQuery("AssetTag")) = True, "", rsGridQuery("AssetTag"))
                     PostremediationFloor = IIf(IsDBNull(rsGridQuery("Floor")) = True, "", rsGridQuery("Floor"))
@@ -458,11 +437,6 @@ Partial Friend Class reports
                 ' Fifth slot, same rules as the first.
                 If ReadFixtureRow(rsGridQuery) = True Then
 
-                    While (rsGridQuery("CatalogID") = "")
-                        If (rsGridQuery.Read <> True) Then
-                            Exit While
-                        End If
-                    End While
                     Fixture5CatalogID = IIf(IsDBNull(rsGridQuery("CatalogID")) = True, "", rsGridQuery("CatalogID"))
                     Fixture5Tag = IIf(IsDBNull(rsGridQuery("AssetTag")) = True, "", rsGridQuery("AssetTag"))
                     Fixture5Floor = IIf(IsDBNull(rsGridQuery("Floor")) = True, "", rsGridQuery("Floor"))
@@ -506,11 +480,6 @@ Partial Friend Class reports
                 ' Sixth slot, same rules as the first.
                 If ReadFixtureRow(rsGridQuery) = True Then
 
-                    While (rsGridQuery("CatalogID") = "")
-                        If (rsGridQuery.Read <> True) Then
-                            Exit While
-                        End If
-                    End While
                     Fixture6CatalogID = IIf(IsDBNull(rsGridQuery("CatalogID")) = True, "", rsGridQuery("CatalogID"))
                     Fixture6Tag = IIf(IsDBNull(rsGridQuery("AssetTag")) = True, "", rsGridQuery("AssetTag"))
                     Fixture6Floor = IIf(IsDBNull(rsGridQuery("Floor")) = True, "", rsGridQuery("Floor"))
@@ -559,11 +528,6 @@ Partial Friend Class reports
                 ' Seventh and last slot on a page.
                 If ReadFixtureRow(rsGridQuery) = True Then
 
-                    While (rsGridQuery("CatalogID") = "")
-                        If (rsGridQuery.Read <> True) Then
-                            Exit While
-                        End If
-                    End While
                     Fixture7CatalogID = IIf(IsDBNull(rsGridQuery("CatalogID")) = True, "", rsGridQuery("CatalogID"))
                     Fixture7Tag = IIf(IsDBNull(rsGridQuery("AssetTag")) = True, "", rsGridQuery("AssetTag"))
                     Fixture7Floor = IIf(IsDBNull(rsGridQuery("Floor")) = True, "", rsGridQuery("Floor"))

@@ -241,15 +241,6 @@ Partial Class reports
                 If ReadFixtureRow(Reader) Then
                     ' Rows whose CatalogID is NULL or an empty string are passed over, so the slot
                     ' takes the next row that has one. If no such row is left, the slot is blanked.
-                    While (Reader.Item("CatalogID") = "")
-
-                        If Reader.Read Then
-                            Continue While
-                        Else
-                            Exit While
-                        End If
-
-                    End While
 
                     currCatID1 = If(IsDBNull(Reader.Item("CatalogID")), "", Reader.Item("CatalogID"))
 
@@ -309,15 +300,6 @@ Partial Class reports
                 ' Slots two to seven repeat the slot one steps field for field. A change to how
                 ' one slot reads or formats a row has to be made in all seven.
                 If ReadFixtureRow(Reader) Then
-                    While (Reader.Item("CatalogID") = "")
-
-                        If Reader.Read Then
-                            Continue While
-                        Else
-                            Exit While
-                        End If
-
-                    End While
 
                     currCatID2 = If(IsDBNull(Reader.Item("CatalogID")), "", Reader.Item("CatalogID"))
 
@@ -366,15 +348,6 @@ Partial Class reports
                     currTime2 = ""
                 End If
                 If ReadFixtureRow(Reader) Then
-                    While (Reader.Item("CatalogID") = "")
-
-                        If Reader.Read Then
-                            Continue While
-                        Else
-                            Exit While
-                        End If
-
-                    End While
 
                     currCatID3 = If(IsDBNull(Reader.Item("CatalogID")), "", Reader.Item("CatalogID"))
 
@@ -421,15 +394,6 @@ Partial Class reports
                     currTime3 = ""
                 End If
                 If ReadFixtureRow(Reader) Then
-                    While (Reader.Item("CatalogID") = "")
-
-                        If Reader.Read Then
-                            Continue While
-                        Else
-                            Exit While
-                        End If
-
-                    End While
 
                     currCatID4 = If(IsDBNull(Reader.Item("CatalogID")), "", Reader.Item("CatalogID"))
 
@@ -475,15 +439,6 @@ Partial Class reports
                     currTime4 = ""
                 End If
                 If ReadFixtureRow(Reader) Then
-                    While (Reader.Item("CatalogID") = "")
-
-                        If Reader.Read Then
-                            Continue While
-                        Else
-                            Exit While
-                        End If
-
-                    End While
 
                     currCatID5 = If(IsDBNull(Reader.Item("CatalogID")), "", Reader.Item("CatalogID"))
 
@@ -533,15 +488,6 @@ Partial Class reports
                     currTime5 = ""
                 End If
                 If ReadFixtureRow(Reader) Then
-                    While (Reader.Item("CatalogID") = "")
-
-                        If Reader.Read Then
-                            Continue While
-                        Else
-                            Exit While
-                        End If
-
-                    End While
 
                     currCatID6 = If(IsDBNull(Reader.Item("CatalogID")), "", Reader.Item("CatalogID"))
 
@@ -592,15 +538,6 @@ Partial Class reports
                 ' leaves it True, and the loop then relies on the page-number check below to stop.
                 incrementPage = True
                 If ReadFixtureRow(Reader) Then
-                    While (Reader.Item("CatalogID") = "")
-
-                        If Reader.Read Then
-                            Continue While
-                        Else
-                            Exit While
-                        End If
-
-                    End While
 
                     currCatID7 = If(IsDBNull(Reader.Item("CatalogID")), "", Reader.Item("CatalogID"))
 
