@@ -194,7 +194,8 @@ Partial Public Class CohortSampleEntry
 
     Private Sub SurveyDataGrid_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles SampleDataGrid.DoubleClick
         ' Column 0 of the grid holds the catalog ID.
-        If SampleDataGrid.CurrentRowIndex < 0 Then
+        ' An empty grid has no row to open: its current index is -1, or 0 with a blank cell.
+        If SampleDataGrid.CurrentRowIndex < 0 OrElse IsDBNull(SampleDataGrid.Item(SampleDataGrid.CurrentRowIndex, 0)) Then
             Exit Sub
         End If
         iTag.Text = SampleDataGrid(SampleDataGrid.CurrentRowIndex, 0)

@@ -372,7 +372,8 @@ Partial Public Class CohortSurveyEntry
 
 
         ' Column 0 of the current row identifies the fixture to open.
-        If SurveyDataGrid.CurrentRowIndex < 0 Then
+        ' An empty grid has no row to open: its current index is -1, or 0 with a blank cell.
+        If SurveyDataGrid.CurrentRowIndex < 0 OrElse IsDBNull(SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)) Then
             Exit Sub
         End If
         Me.iTag.Text = SurveyDataGrid.Item(CType(SurveyDataGrid.CurrentRowIndex, Integer), 0)
@@ -537,6 +538,9 @@ Partial Public Class CohortSurveyEntry
     ''' </summary>
     Private Sub SelectButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectButton.Click
 
+        If SurveyDataGrid.CurrentRowIndex < 0 OrElse IsDBNull(SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)) Then
+            Exit Sub
+        End If
         Me.iTag.Text = SurveyDataGrid.Item(CType(SurveyDataGrid.CurrentRowIndex, Integer), 0)
         Call FixtureGet()
 

@@ -352,7 +352,8 @@ Partial Public Class FlushSurveyEntry
     End Sub
 
     Private Sub SurveyDataGrid_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SurveyDataGrid.DoubleClick
-        If SurveyDataGrid.CurrentRowIndex < 0 Then
+        ' An empty grid has no row to open: its current index is -1, or 0 with a blank cell.
+        If SurveyDataGrid.CurrentRowIndex < 0 OrElse IsDBNull(SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)) Then
             Exit Sub
         End If
         iTag.Text = SurveyDataGrid(SurveyDataGrid.CurrentRowIndex, 0)
@@ -532,6 +533,9 @@ Partial Public Class FlushSurveyEntry
     End Sub
 
     Private Sub SelectButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectButton.Click
+        If SurveyDataGrid.CurrentRowIndex < 0 OrElse IsDBNull(SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)) Then
+            Exit Sub
+        End If
         iTag.Text = SurveyDataGrid(SurveyDataGrid.CurrentRowIndex, 0)
         FixtureGet()
     End Sub

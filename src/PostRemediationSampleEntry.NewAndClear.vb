@@ -231,7 +231,8 @@ Partial Public Class PostRemediationSampleEntry
 
     Private Sub SurveyDataGrid_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SampleDataGrid.DoubleClick
         ' Column 0 of the grid holds the CatalogID.
-        If SampleDataGrid.CurrentRowIndex < 0 Then
+        ' An empty grid has no row to open: its current index is -1, or 0 with a blank cell.
+        If SampleDataGrid.CurrentRowIndex < 0 OrElse IsDBNull(SampleDataGrid.Item(SampleDataGrid.CurrentRowIndex, 0)) Then
             Exit Sub
         End If
         iTag.Text = SampleDataGrid.Item(SampleDataGrid.CurrentRowIndex, 0)

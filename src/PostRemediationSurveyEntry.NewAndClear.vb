@@ -286,7 +286,8 @@ Partial Public Class PostRemediationSurveyEntry
     Private Sub SurveyDataGrid_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SurveyDataGrid.DoubleClick
         ' Column 0 of the grid holds the key that is passed to SelectFixture and used as the
         ' catalog ID.
-        If SurveyDataGrid.CurrentRowIndex < 0 Then
+        ' An empty grid has no row to open: its current index is -1, or 0 with a blank cell.
+        If SurveyDataGrid.CurrentRowIndex < 0 OrElse IsDBNull(SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)) Then
             Exit Sub
         End If
         iTag.Text = SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)
@@ -417,6 +418,9 @@ Partial Public Class PostRemediationSurveyEntry
 
 
     Private Sub SelectButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectButton.Click
+        If SurveyDataGrid.CurrentRowIndex < 0 OrElse IsDBNull(SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)) Then
+            Exit Sub
+        End If
         iTag.Text = SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)
         FixtureGet()
     End Sub

@@ -290,7 +290,8 @@ Partial Public Class WalkThroughSurveyEntry
 
     Private Sub SurveyDataGrid_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SurveyDataGrid.DoubleClick
         ' Column 0 holds the tag used to open the fixture.
-        If SurveyDataGrid.CurrentRowIndex < 0 Then
+        ' An empty grid has no row to open: its current index is -1, or 0 with a blank cell.
+        If SurveyDataGrid.CurrentRowIndex < 0 OrElse IsDBNull(SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)) Then
             Exit Sub
         End If
         iTag.Text = SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)
@@ -443,6 +444,9 @@ Partial Public Class WalkThroughSurveyEntry
     End Sub
 
     Private Sub SelectButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectButton.Click
+        If SurveyDataGrid.CurrentRowIndex < 0 OrElse IsDBNull(SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)) Then
+            Exit Sub
+        End If
         iTag.Text = SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)
         FixtureGet()
     End Sub

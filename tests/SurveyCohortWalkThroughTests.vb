@@ -267,6 +267,9 @@ Public Class SurveyCohortWalkThroughTests
         Dim got As String = Nothing
         WithEntry(Of CohortSurveyEntry)(
             Sub(f)
+                f.TaggedOnly.Checked = True   ' no M015 fixture is tagged: the grid is empty
+                f.SelectButton.PerformClick()
+                f.ViewAll.Checked = True
                 GoToRow(f, "005")
                 f.SelectButton.PerformClick()
             End Sub,

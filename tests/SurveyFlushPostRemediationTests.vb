@@ -225,6 +225,9 @@ Public Class SurveyFlushPostRemediationTests
         Dim seen As New List(Of String)
         Run(Sub()
                 Dim e = Open(Of FlushSurveyEntry)()
+                e.TaggedOnly.Checked = True   ' none walked through: the grid is empty
+                e.SelectButton.PerformClick()
+                e.ViewAll.Checked = True
                 e.SurveyDataGrid.CurrentRowIndex = 1
                 e.SelectButton.PerformClick()
                 e.SurveyDataGrid.CurrentRowIndex = 4
