@@ -510,6 +510,10 @@ Public Class CohortSampleDetail
                     Catch ex As Exception
                     End Try
                     iTag.Text = CatalogID
+                    ' As after the detail dialog's reload, the form returns to the clean state,
+                    ' which takes the old* snapshot from this fixture's flags.
+                    statusDirty = False
+                    setEntryStatus()
                     RefreshList()
                     NextTag.Text = ""
                 Else
@@ -928,6 +932,7 @@ Public Class CohortSampleDetail
         If OutofOrder.Checked Then
             issueType = "Out Of Order"
             issueNote = OOOReason.Text
+            reLabeled = "Yes"
         ElseIf DoesNotExist.Checked Then
             issueType = "Does Not Exist"
             issueNote = ""

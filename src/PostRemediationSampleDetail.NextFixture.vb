@@ -288,6 +288,10 @@ Partial Public Class PostRemediationSampleDetail
                     ' iTag is set only after a successful load. NextTag is cleared after
                     ' RefreshList, so the next scan starts from an empty field.
                     iTag.Text = CatalogID
+                    ' As after the detail dialog's reload, the form returns to the clean state,
+                    ' which records this fixture's flags as the old ones.
+                    Me.statusDirty = False
+                    setEntryStatus()
                     RefreshList()
                     NextTag.Text = ""
                 Else

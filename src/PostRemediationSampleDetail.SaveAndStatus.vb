@@ -41,6 +41,7 @@ Partial Public Class PostRemediationSampleDetail
         If OutofOrder.Checked = True Then
             issueType = "Out Of Order"
             issueReason = OOOReason.Text
+            isInaccessible = "Yes"
         ElseIf DoesNotExist.Checked = True Then
             issueType = "Does Not Exist"
             issueReason = ""

@@ -280,14 +280,19 @@ Public Class SampleTests
     Public Sub ScanOfTheNextFixturesTagMovesTheDetailToIt()
         Installed()
         AddSample("K001001", "initial", "S0000001", "001")
+        Query("UPDATE FixtureList SET OutOfOrder = 'Y' WHERE FixtureRef = 'K001001'")
         Dim shown As String = Nothing
         FromStart(False, Sub(f) Barcode.Barcode.Scan("TAG0001"),
                   Sub(d)
                       Barcode.Barcode.Scan("TAG0002")
                       Pump()
                       shown = Ctl(Of TextBox)(d, "fixtureRef").Text & " [" & Ctl(Of TextBox)(d, "SampleInitial").Text & "] next " & Ctl(Of TextBox)(d, "nextSampleNumber").Text
+                      ' A status change is measured against K001002's own flags, not K001001's.
+                      CType(d, CohortSampleDetail).Inaccessible.CheckState = CheckState.Checked
+                      CType(d, CohortSampleDetail).SaveButton.PerformClick()
                   End Sub)
         Assert.Equal("K001002 [] next 002", shown)
+        Assert.DoesNotContain(QueuedSql(), Function(l) l.Contains("SET  issueType"))
     End Sub
 
     <Fact>
@@ -318,7 +323,7 @@ Public Class SampleTests
         Assert.Equal({"K001001 Y " & "No Water after valve T/O", "K001002 N "}, Query("SELECT FixtureRef || ' ' || OutofOrder || ' ' || ifnull(OOOReason, '') FROM FixtureList WHERE FixtureRef IN ('K001001', 'K001002') ORDER BY FixtureRef"))
         Dim queued As List(Of String) = QueuedSql()
         Assert.Equal(6, queued.Count)
-        Assert.StartsWith("SQL,insert into SampleInventory (FixtureRef, CatalogID, OnOriginalInventory, FixtureLabeled, SampleCollected, Issue, IssueType, IssueNotes,  Decommissioned, consultant,  SampleType, EnteredBy, CLASSIFCATION, sampleDate)VALUES('K001001', 'K00101GY000150.1B-001', 'No', 'Yes', 'No', '', 'Out Of Order', 'No Water after valve T/O','ACTIVE', 'Re-Labeling', 'WalkThr', 'tech1', 'WALKTHROUGH-COHORT2023', '", queued(0))
+        Assert.StartsWith("SQL,insert into SampleInventory (FixtureRef, CatalogID, OnOriginalInventory, FixtureLabeled, SampleCollected, Issue, IssueType, IssueNotes,  Decommissioned, consultant,  SampleType, EnteredBy, CLASSIFCATION, sampleDate)VALUES('K001001', 'K00101GY000150.1B-001', 'No', 'Yes', 'No', 'Yes', 'Out Of Order', 'No Water after valve T/O','ACTIVE', 'Re-Labeling', 'WalkThr', 'tech1', 'WALKTHROUGH-COHORT2023', '", queued(0))
         Assert.StartsWith("SQL,UPDATE WorkOrderDetailCohort2023 SET DECOMMISSIONED = 'N', IssueType = 'Out Of Order', dateCompletion = '", queued(1))
         Assert.Equal("SQL,UPDATE sampleInventory SET  issueType = 'Out-of-Order' WHERE FixtureRef = 'K001001' AND Superceded = 'N';", queued(2))
         Assert.Equal("SQL,insert into WorkOrderDetailCohort2023 (buildingID, FixtureRef, CatalogID, IssueType, Decommissioned, EnteredBy)VALUES('K001', 'K001001', 'K00101GY000150.1B-001', 'Out-of-Order', 'N', 'tech1');", queued(3))
@@ -405,9 +410,12 @@ Public Class SampleTests
                       Dim detail As PostRemediationSampleDetail = CType(d, PostRemediationSampleDetail)
                       detail.OutofOrder.CheckState = CheckState.Unchecked
                       detail.SaveButton.PerformClick()
+                      detail.OutofOrder.CheckState = CheckState.Checked
+                      detail.SaveButton.PerformClick()
                   End Sub)
-        Assert.Equal({"N"}, Query("SELECT OutofOrder FROM FixtureList WHERE FixtureRef = 'K001001'"))
+        Assert.Equal({"Y"}, Query("SELECT OutofOrder FROM FixtureList WHERE FixtureRef = 'K001001'"))
         Assert.Contains("SQL,UPDATE sampleInventory SET  issueType = 'No Issue' WHERE FixtureRef = 'K001001' AND Superceded = 'N';", QueuedSql())
         Assert.Contains("SQL,update WorkOrderDetailCohort2024 SET IssueType = 'No Issue', Decommissioned = 'N', EnteredBy = 'tech1' WHERE fixtureRef = 'K001001';", QueuedSql())
+        Assert.Contains(QueuedSql(), Function(l) l.Contains("'No', 'Yes', 'No', 'Yes', 'Out Of Order', 'No Issue'"))
     End Sub
 End Class
