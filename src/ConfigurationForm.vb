@@ -75,7 +75,7 @@ Public Class ConfigurationForm
         SaveSettings()
 
         Dim hWndTaskbar As Integer = CType(FindWindow("HHTaskbar", ""), Integer)
-        ShowWindow(CType(hWndTaskbar, IntPtr), CType(SWP_HIDEWINDOW, ShowWindowCommands))
+        ShowWindow(CType(hWndTaskbar, IntPtr), ShowWindowCommands.Hide)
         EnableWindow(CType(hWndTaskbar, IntPtr), False)
     End Sub
     Private Sub SaveSettings()
@@ -147,7 +147,7 @@ Public Class ConfigurationForm
             ' Get the window handle of the window we want to show.
             Dim hWndTaskbar As Integer = CType(FindWindow("HHTaskbar", ""), Integer)
             ' Show the window.
-            ShowWindow(CType(hWndTaskbar, IntPtr), CType(SWP_SHOWWINDOW, ShowWindowCommands))
+            ShowWindow(CType(hWndTaskbar, IntPtr), ShowWindowCommands.Show)
             ' Enable the window.
             EnableWindow(CType(hWndTaskbar, IntPtr), True)
             Me.ftpBlankLabel.Visible = False
@@ -427,6 +427,8 @@ Public Class ConfigurationForm
         Dim vbIresult As Integer
         vbIresult = MsgBox("Exit without Saving - are you sure?", MsgBoxStyle.Question + vbYesNo, "Northwind Handhelds")
         If vbIresult = 6 Then
+            ' The fields go back to the stored values, so the save on closing keeps them.
+            LoadSettings()
             Me.DialogResult = DialogResult.OK
         End If
 

@@ -265,7 +265,7 @@ Partial Public Class Login
     Private Sub Login_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Dim x As Integer 'Integer type has 32 bit length so can contain the return of FindWindow
         x = FindWindow("HHTaskbar", "")
-        ShowWindow(x, SWP_HIDEWINDOW)
+        ShowWindow(x, ShowWindowCommands.Hide)
         EnableWindow(x, False)
     End Sub
     ''' <summary>
@@ -275,7 +275,7 @@ Partial Public Class Login
     Private Sub Login_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
         Dim x As Integer 'Integer type has 32 bit length so can contain the return of FindWindow
         x = FindWindow("HHTaskbar", "")
-        ShowWindow(x, SWP_SHOWWINDOW)
+        ShowWindow(x, ShowWindowCommands.Show)
         EnableWindow(x, True)
     End Sub
 #End Region

@@ -222,10 +222,11 @@ Public Class SetupTests
         Next
     End Sub
 
-    ' Cancel closes only on Yes; as the code has it, closing saves the fields all the same.
+    ' Cancel closes only on Yes, and then keeps the stored fields.
     <Fact>
     Public Sub CancelClosesOnlyOnYes()
         Fresh()
+        Dim unit As String = Settings.GetString("UnitID")
         Dim openAfterNo As Boolean
         Setup(Config(Sub(c)
                          Unlock(c, "0000")
@@ -238,7 +239,8 @@ Public Class SetupTests
               Answer("Exit without Saving", "No"),
               Answer("Exit without Saving", "Yes"))
         Assert.True(openAfterNo)
-        Assert.Equal("0042", Settings.GetString("UnitID"))
+        ResetSettings()
+        Assert.Equal(unit, Settings.GetString("UnitID"))
     End Sub
 End Class
 
