@@ -97,20 +97,21 @@ Partial Friend Class reports
         'Get number of pages for the building
         Try
             Using Db As New SQLCEDatabase()
-                ' COUNT of a column skips NULLs and the WHERE clause skips empty ones, matching
-                ' the rows the slot reading below passes over.
-                MyString = "Select count(FixtureList.CatalogID) as countSamples From FixtureList WHERE FixtureList.BuildingID = @BuildingID AND FixtureList.CatalogID <> '';"
+                ' The count runs over the same join as the report query below, so a fixture with
+                ' several sample rows counts once per row. COUNT of a column skips NULLs and the
+                ' WHERE clause skips empty ones, matching the rows the slot reading passes over.
+                MyString = "Select count(FixtureList.CatalogID) as countSamples From SampleInventoryFromField RIGHT OUTER JOIN FixtureList ON SampleInventoryFromField.FixtureRef = FixtureList.FixtureRef WHERE FixtureList.BuildingID = @BuildingID AND FixtureList.CatalogID <> '';"
                 Dim someCmd As System.Data.SqlServerCe.SqlCeCommand = Db.GetSqlCommand(MyString)
                 ' The building ID is trimmed here and in every later use, so padding in
                 ' CurrentBLDG does not affect the matching or the file names.
                 someCmd.Parameters.AddWithValue("@BuildingID", LTrim(RTrim(CurrentBLDG)))
                 Dim someReader As System.Data.SqlServerCe.SqlCeDataReader = Db.ExecuteReader(someCmd)
                 If someReader.Read Then
-                    ' Val converts the count. With 0 to 7 fixtures the loop below does not run,
-                    ' and the count stays at one page.
+                    ' Val converts the count. With 0 to 7 rows the loop below does not run, and
+                    ' the count stays at one page.
                     Dim icounter As Integer = Val((someReader("countSamples")))
-                    ' Adds one page for every seven fixtures beyond the first seven, which is a
-                    ' ceiling division by 7. With 15 fixtures the counter goes 15 → 8 → 1, two
+                    ' Adds one page for every seven rows beyond the first seven, which is a
+                    ' ceiling division by 7. With 15 rows the counter goes 15 → 8 → 1, two
                     ' passes, so 3 pages. With 14 it goes 14 → 7, one pass, so 2 pages. With 7 or
                     ' fewer it stays at 1.
                     Do While (icounter > 7)
@@ -246,14 +247,13 @@ Partial Friend Class reports
         "OldCatalogID, Decommissioned, DoesNotExist, OutOfOrder, NewRecord, Inaccessible, OOOReason, InaccessibleReason, issue, FixtureList.EnteredBy, EnteredDTGFixtureList, WalkThrough, WalkthroughDTG, " &
         " PreFlushScan, PreFlushStartDTG, PreFlushEndDTG, SampleType From SampleInventoryFromField RIGHT  OUTER JOIN FixtureList ON SampleInventoryFromField.FixtureRef = FixtureList.FixtureRef WHERE BuildingID = @BuildingID ORDER BY SampleSequenceNumber, SampleInventoryFromField.FixtureRef;"
 
-        ' An exception anywhere in this block ends it without a message. The image copy and the
-        ' queued message after it still run.
+        ' An exception anywhere in this block ends the run with its message, before the image
+        ' copy and the queued message.
         Try
             Using Db As New SQLCEDatabase()
                 Dim qCmd As System.Data.SqlServerCe.SqlCeCommand = Db.GetSqlCommand(MyString)
-                ' This is the same trimmed ID the page count used. That count covers FixtureList
-                ' rows only, while a fixture with several matching sample rows appears here once
-                ' per sample row.
+                ' This is the same trimmed ID the page count used, and that count covers the
+                ' same joined rows, one per sample row of a fixture.
                 qCmd.Parameters.AddWithValue("@BuildingID", BLDGName)
                 Dim qReader As System.Data.SqlServerCe.SqlCeDataReader = Db.ExecuteReader(qCmd)
                 Dim hfile As String
@@ -1075,11 +1075,12 @@ Partial Friend Class reports
                     htmlFile.WriteLine("<div style=""position:absolute;left:755.00px;top:149.50px"" class=""cls_004""><span class=""cls_004"">(ppb)</span></div> ")
 
                     ' A CSV row is written only when the trimmed CatalogID is non-blank. A blank
-                    ' slot still gets its HTML row, drawn with empty text.
+                    ' slot still gets its HTML row, drawn with empty text. The page shows the text
+                    ' fields as stored; in the CSV their commas become hyphens.
                     If LTrim(RTrim(CatalogID)) <> "" Then
 
-                        OutFile.WriteLine(CatalogID & "," & COAssetTag & "," & COFloor & "," & COFunctionSpace & "," & COClosetRoom _
-                                          & "," & COFixtureType & "," & SampleSequNo & "," & WELDALIASampleID _
+                        OutFile.WriteLine(CatalogID & "," & Replace(COAssetTag, ",", "-") & "," & COFloor & "," & Replace(COFunctionSpace, ",", "-") & "," & Replace(COClosetRoom, ",", "-") _
+                                          & "," & Replace(COFixtureType, ",", "-") & "," & SampleSequNo & "," & Replace(WELDALIASampleID, ",", "-") _
                                           & "," & TimeOfCollection & "," & OldCatalogID & "," & DecomFixture _
                                           & "," & DNEFixture & "," & OOOFixture & "," & NewFixture _
                                           & "," & InaccessFixture & "," & OOOReasons & "," & InaccessReasons & "," & Issues & "," & ByEnteredBy _
@@ -1108,8 +1109,8 @@ Partial Friend Class reports
                     ' 26-column order as slot 1.
                     If LTrim(RTrim(CatalogID1)) <> "" Then
 
-                        OutFile.WriteLine(CatalogID1 & "," & COAssetTag1 & "," & COFloor1 & "," & COFunctionSpace1 & "," & COClosetRoom1 _
-                                          & "," & COFixtureType1 & "," & SampleSequNo1 & "," & WELDALIASampleID1 _
+                        OutFile.WriteLine(CatalogID1 & "," & Replace(COAssetTag1, ",", "-") & "," & COFloor1 & "," & Replace(COFunctionSpace1, ",", "-") & "," & Replace(COClosetRoom1, ",", "-") _
+                                          & "," & Replace(COFixtureType1, ",", "-") & "," & SampleSequNo1 & "," & Replace(WELDALIASampleID1, ",", "-") _
                                           & "," & TimeOfCollection1 & "," & OldCatalogID1 & "," & DecomFixture1 _
                                           & "," & DNEFixture1 & "," & OOOFixture1 & "," & NewFixture1 _
                                           & "," & InaccessFixture1 & "," & OOOReasons1 & "," & InaccessReasons1 & "," & Issues1 & "," & ByEnteredBy1 _
@@ -1133,8 +1134,8 @@ Partial Friend Class reports
                     ' Slot 3 reaches the CSV only with a non-blank CatalogID2.
                     If LTrim(RTrim(CatalogID2)) <> "" Then
 
-                        OutFile.WriteLine(CatalogID2 & "," & COAssetTag2 & "," & COFloor2 & "," & COFunctionSpace2 & "," & COClosetRoom2 _
-                                          & "," & COFixtureType2 & "," & SampleSequNo2 & "," & WELDALIASampleID2 _
+                        OutFile.WriteLine(CatalogID2 & "," & Replace(COAssetTag2, ",", "-") & "," & COFloor2 & "," & Replace(COFunctionSpace2, ",", "-") & "," & Replace(COClosetRoom2, ",", "-") _
+                                          & "," & Replace(COFixtureType2, ",", "-") & "," & SampleSequNo2 & "," & Replace(WELDALIASampleID2, ",", "-") _
                                           & "," & TimeOfCollection2 & "," & OldCatalogID2 & "," & DecomFixture2 _
                                           & "," & DNEFixture2 & "," & OOOFixture2 & "," & NewFixture2 _
                                           & "," & InaccessFixture2 & "," & OOOReasons2 & "," & InaccessReasons2 & "," & Issues2 & "," & ByEnteredBy2 _
@@ -1158,8 +1159,8 @@ Partial Friend Class reports
                     ' Slot 4 reaches the CSV only with a non-blank CatalogID3.
                     If LTrim(RTrim(CatalogID3)) <> "" Then
 
-                        OutFile.WriteLine(CatalogID3 & "," & COAssetTag3 & "," & COFloor3 & "," & COFunctionSpace3 & "," & COClosetRoom3 _
-                                          & "," & COFixtureType3 & "," & SampleSequNo3 & "," & WELDALIASampleID3 _
+                        OutFile.WriteLine(CatalogID3 & "," & Replace(COAssetTag3, ",", "-") & "," & COFloor3 & "," & Replace(COFunctionSpace3, ",", "-") & "," & Replace(COClosetRoom3, ",", "-") _
+                                          & "," & Replace(COFixtureType3, ",", "-") & "," & SampleSequNo3 & "," & Replace(WELDALIASampleID3, ",", "-") _
                                           & "," & TimeOfCollection3 & "," & OldCatalogID3 & "," & DecomFixture3 _
                                           & "," & DNEFixture3 & "," & OOOFixture3 & "," & NewFixture3 _
                                           & "," & InaccessFixture3 & "," & OOOReasons3 & "," & InaccessReasons3 & "," & Issues3 & "," & ByEnteredBy3 _
@@ -1183,8 +1184,8 @@ Partial Friend Class reports
                     ' Slot 5 reaches the CSV only with a non-blank CatalogID4.
                     If LTrim(RTrim(CatalogID4)) <> "" Then
 
-                        OutFile.WriteLine(CatalogID4 & "," & COAssetTag4 & "," & COFloor4 & "," & COFunctionSpace4 & "," & COClosetRoom4 _
-                                          & "," & COFixtureType4 & "," & SampleSequNo4 & "," & WELDALIASampleID4 _
+                        OutFile.WriteLine(CatalogID4 & "," & Replace(COAssetTag4, ",", "-") & "," & COFloor4 & "," & Replace(COFunctionSpace4, ",", "-") & "," & Replace(COClosetRoom4, ",", "-") _
+                                          & "," & Replace(COFixtureType4, ",", "-") & "," & SampleSequNo4 & "," & Replace(WELDALIASampleID4, ",", "-") _
                                           & "," & TimeOfCollection4 & "," & OldCatalogID4 & "," & DecomFixture4 _
                                           & "," & DNEFixture4 & "," & OOOFixture4 & "," & NewFixture4 _
                                           & "," & InaccessFixture4 & "," & OOOReasons4 & "," & InaccessReasons4 & "," & Issues4 & "," & ByEnteredBy4 _
@@ -1208,8 +1209,8 @@ Partial Friend Class reports
                     ' Slot 6 reaches the CSV only with a non-blank CatalogID5.
                     If LTrim(RTrim(CatalogID5)) <> "" Then
 
-                        OutFile.WriteLine(CatalogID5 & "," & COAssetTag5 & "," & COFloor5 & "," & COFunctionSpace5 & "," & COClosetRoom5 _
-                                          & "," & COFixtureType5 & "," & SampleSequNo5 & "," & WELDALIASampleID5 _
+                        OutFile.WriteLine(CatalogID5 & "," & Replace(COAssetTag5, ",", "-") & "," & COFloor5 & "," & Replace(COFunctionSpace5, ",", "-") & "," & Replace(COClosetRoom5, ",", "-") _
+                                          & "," & Replace(COFixtureType5, ",", "-") & "," & SampleSequNo5 & "," & Replace(WELDALIASampleID5, ",", "-") _
                                           & "," & TimeOfCollection5 & "," & OldCatalogID5 & "," & DecomFixture5 _
                                           & "," & DNEFixture5 & "," & OOOFixture5 & "," & NewFixture5 _
                                           & "," & InaccessFixture5 & "," & OOOReasons5 & "," & InaccessReasons5 & "," & Issues5 & "," & ByEnteredBy5 _
@@ -1233,8 +1234,8 @@ Partial Friend Class reports
                     ' Slot 7 reaches the CSV only with a non-blank CatalogID6.
                     If LTrim(RTrim(CatalogID6)) <> "" Then
 
-                        OutFile.WriteLine(CatalogID6 & "," & COAssetTag6 & "," & COFloor6 & "," & COFunctionSpace6 & "," & COClosetRoom6 _
-                                          & "," & COFixtureType6 & "," & SampleSequNo6 & "," & WELDALIASampleID6 _
+                        OutFile.WriteLine(CatalogID6 & "," & Replace(COAssetTag6, ",", "-") & "," & COFloor6 & "," & Replace(COFunctionSpace6, ",", "-") & "," & Replace(COClosetRoom6, ",", "-") _
+                                          & "," & Replace(COFixtureType6, ",", "-") & "," & SampleSequNo6 & "," & Replace(WELDALIASampleID6, ",", "-") _
                                           & "," & TimeOfCollection6 & "," & OldCatalogID6 & "," & DecomFixture6 _
                                           & "," & DNEFixture6 & "," & OOOFixture6 & "," & NewFixture6 _
                                           & "," & InaccessFixture6 & "," & OOOReasons6 & "," & InaccessReasons6 & "," & Issues6 & "," & ByEnteredBy6 _
@@ -1302,9 +1303,9 @@ Partial Friend Class reports
                     ' pageNum is a String. Val turns it into a number, and the sum is stored back
                     ' as text, so "2" becomes "3".
                     pageNum = Val(pageNum) + 1
-                    ' This caps the run at the page count taken up front, even when the reader
-                    ' still has rows. With 14 fixtures, page 2 fills slot 7, so prpagebreak stays
-                    ' True, and this test stops the loop because page 3 is greater than 2.
+                    ' This stops the run at the page count taken up front. With 14 rows, page 2
+                    ' fills slot 7, so prpagebreak stays True, and this test stops the loop
+                    ' because page 3 is greater than 2.
                     If (Val(pageNum) > Val(numOFPages)) Then
                         Exit Do
                     End If
@@ -1316,6 +1317,8 @@ Partial Friend Class reports
 
             End Using
         Catch ex As Exception
+            MsgBox("Error -- Button1Click" & vbCrLf & ex.Message)
+            Exit Sub
         End Try
 
         'copy background image
@@ -1333,8 +1336,7 @@ Partial Friend Class reports
         ' Pending window messages are processed first, so the screen is repainted before the modal
         ' message box blocks.
         System.Windows.Forms.Application.DoEvents()
-        ' This message is shown whenever the copy step above completes, whatever happened inside
-        ' the page loop.
+        ' This message is shown once the pages are written and the copy step above completes.
         MsgBox("Verification queued to server")
 
     End Sub

@@ -727,7 +727,7 @@ Partial Friend Class reports
                 fr.WriteLine("<div style=""position:absolute;left:454.00px;top:214.50px"" class=""cls_011""><span class=""cls_011""></span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:528.00px;top:214.50px"" class=""cls_011""><span class=""cls_012"">Time Out</span></div> ")
 
-                fr.WriteLine("<div style=""position:absolute;left:678.00px;top:211.00px"" class=""cls_022""><span class=""cls_012"">" & [Global].Settings.GetString("LastLoginDTG") & "</span></div> ")
+                fr.WriteLine("<div style=""position:absolute;left:678.00px;top:211.00px"" class=""cls_022""><span class=""cls_012"">" & [Global].Settings.GetString("LastLogoutDTG") & "</span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:13.50px;top:223.00px"" class=""cls_014""><span class=""cls_014""></span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:43.50px;top:223.00px"" class=""cls_014""><span class=""cls_014""></span></div> ")
                 fr.WriteLine("<div style=""position:absolute;left:627.00px;top:222.00px"" class=""cls_008""><span class=""cls_008""></span></div> ")

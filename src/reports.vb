@@ -715,11 +715,11 @@ Partial Class reports
 
                 ' A CSV line is written only when the trimmed CatalogID is not blank, so blank
                 ' slots on the last page add no lines. Fields are joined without quoting, so
-                ' columns line up with the header only while no value contains a comma.
+                ' commas in the text fields become hyphens to keep the columns under the header.
                 If LTrim(RTrim(currCatID1)) <> "" Then
-                    filewriter.WriteLine(currCatID1 & "," & CurrTag1 & "," & CurrFloor1 & "," & currFunc1 & _
-                                         "," & currClosest1 & "," & CurrType1 & "," & CurrSampleNo1 & _
-                                         "," & currNote1 & "," & currSampleType1 & "," & currTime1)
+                    filewriter.WriteLine(currCatID1 & "," & Replace(CurrTag1, ",", "-") & "," & CurrFloor1 & "," & Replace(currFunc1, ",", "-") & _
+                                         "," & Replace(currClosest1, ",", "-") & "," & Replace(CurrType1, ",", "-") & "," & CurrSampleNo1 & _
+                                         "," & Replace(currNote1, ",", "-") & "," & currSampleType1 & "," & currTime1)
 
 
                 End If
@@ -742,9 +742,9 @@ Partial Class reports
                 writer.WriteLine("<div style=""position:absolute;left:745.00px;top:179.50px"" class=""cls_008""><span class=""cls_008"">" & currSampleType1 & "</span></div> ")
 
                 If LTrim(RTrim(currCatID2)) <> "" Then
-                    filewriter.WriteLine(currCatID2 & "," & CurrTag2 & "," & CurrFloor2 & "," & currFunc2 & _
-                                                             "," & currClosest2 & "," & CurrType2 & "," & CurrSampleNo2 & _
-                                                             "," & currNote2 & "," & currSampleType2 & "," & currTime2)
+                    filewriter.WriteLine(currCatID2 & "," & Replace(CurrTag2, ",", "-") & "," & CurrFloor2 & "," & Replace(currFunc2, ",", "-") & _
+                                                             "," & Replace(currClosest2, ",", "-") & "," & Replace(CurrType2, ",", "-") & "," & CurrSampleNo2 & _
+                                                             "," & Replace(currNote2, ",", "-") & "," & currSampleType2 & "," & currTime2)
 
 
                 End If
@@ -765,9 +765,9 @@ Partial Class reports
                 writer.WriteLine("<div style=""position:absolute;left:745.00px;top:222.00px"" class=""cls_008""><span class=""cls_008"">" & currSampleType2 & "</span></div> ")
 
                 If LTrim(RTrim(currCatID3)) <> "" Then
-                    filewriter.WriteLine(currCatID3 & "," & CurrTag3 & "," & CurrFloor3 & "," & currFunc3 & _
-                                                             "," & currClosest3 & "," & CurrType3 & "," & CurrSampleNo3 & _
-                                                             "," & currNote3 & "," & currSampleType3 & "," & currTime3)
+                    filewriter.WriteLine(currCatID3 & "," & Replace(CurrTag3, ",", "-") & "," & CurrFloor3 & "," & Replace(currFunc3, ",", "-") & _
+                                                             "," & Replace(currClosest3, ",", "-") & "," & Replace(CurrType3, ",", "-") & "," & CurrSampleNo3 & _
+                                                             "," & Replace(currNote3, ",", "-") & "," & currSampleType3 & "," & currTime3)
 
 
                 End If
@@ -788,9 +788,9 @@ Partial Class reports
 
 
                 If LTrim(RTrim(currCatID4)) <> "" Then
-                    filewriter.WriteLine(currCatID4 & "," & CurrTag4 & "," & CurrFloor4 & "," & currFunc4 & _
-                                         "," & currClosest4 & "," & CurrType4 & "," & CurrSampleNo4 & _
-                                         "," & currNote4 & "," & currSampleType4 & "," & currTime4)
+                    filewriter.WriteLine(currCatID4 & "," & Replace(CurrTag4, ",", "-") & "," & CurrFloor4 & "," & Replace(currFunc4, ",", "-") & _
+                                         "," & Replace(currClosest4, ",", "-") & "," & Replace(CurrType4, ",", "-") & "," & CurrSampleNo4 & _
+                                         "," & Replace(currNote4, ",", "-") & "," & currSampleType4 & "," & currTime4)
 
 
                 End If
@@ -810,9 +810,9 @@ Partial Class reports
                 writer.WriteLine("<div style=""position:absolute;left:745.00px;top:304.50px"" class=""cls_008""><span class=""cls_008"">" & currSampleType4 & "</span></div> ")
 
                 If LTrim(RTrim(currCatID5)) <> "" Then
-                    filewriter.WriteLine(currCatID5 & "," & CurrTag5 & "," & CurrFloor5 & "," & currFunc5 & _
-                                         "," & currClosest5 & "," & CurrType5 & "," & CurrSampleNo5 & _
-                                         "," & currNote5 & "," & currSampleType5 & "," & currTime5)
+                    filewriter.WriteLine(currCatID5 & "," & Replace(CurrTag5, ",", "-") & "," & CurrFloor5 & "," & Replace(currFunc5, ",", "-") & _
+                                         "," & Replace(currClosest5, ",", "-") & "," & Replace(CurrType5, ",", "-") & "," & CurrSampleNo5 & _
+                                         "," & Replace(currNote5, ",", "-") & "," & currSampleType5 & "," & currTime5)
 
 
                 End If
@@ -833,9 +833,9 @@ Partial Class reports
                 writer.WriteLine("<div style=""position:absolute;left:745.00px;top:346.50px"" class=""cls_008""><span class=""cls_008"">" & currSampleType5 & "</span></div> ")
 
                 If LTrim(RTrim(currCatID6)) <> "" Then
-                    filewriter.WriteLine(currCatID6 & "," & CurrTag6 & "," & CurrFloor6 & "," & currFunc6 & _
-                                         "," & currClosest6 & "," & CurrType6 & "," & CurrSampleNo6 & _
-                                         "," & currNote6 & "," & currSampleType6 & "," & currTime6)
+                    filewriter.WriteLine(currCatID6 & "," & Replace(CurrTag6, ",", "-") & "," & CurrFloor6 & "," & Replace(currFunc6, ",", "-") & _
+                                         "," & Replace(currClosest6, ",", "-") & "," & Replace(CurrType6, ",", "-") & "," & CurrSampleNo6 & _
+                                         "," & Replace(currNote6, ",", "-") & "," & currSampleType6 & "," & currTime6)
 
 
                 End If
@@ -855,9 +855,9 @@ Partial Class reports
                 writer.WriteLine("<div style=""position:absolute;left:745.00px;top:388.50px"" class=""cls_008""><span class=""cls_008"">" & currSampleType6 & "</span></div> ")
 
                 If LTrim(RTrim(currCatID7)) <> "" Then
-                    filewriter.WriteLine(currCatID7 & "," & CurrTag7 & "," & CurrFloor7 & "," & currFunc7 & _
-                                         "," & currClosest7 & "," & CurrType7 & "," & CurrSampleNo7 & _
-                                         "," & currNote7 & "," & currSampleType7 & "," & currTime7)
+                    filewriter.WriteLine(currCatID7 & "," & Replace(CurrTag7, ",", "-") & "," & CurrFloor7 & "," & Replace(currFunc7, ",", "-") & _
+                                         "," & Replace(currClosest7, ",", "-") & "," & Replace(CurrType7, ",", "-") & "," & CurrSampleNo7 & _
+                                         "," & Replace(currNote7, ",", "-") & "," & currSampleType7 & "," & currTime7)
 
 
                 End If

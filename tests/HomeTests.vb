@@ -455,6 +455,7 @@ Public Class HomeTests
     Public Sub CocPagesHoldSevenSamplesAndTheCsvOneRowEach(ByVal samples As Integer, ByVal pages As Integer)
         Fresh()
         LogIn("Re-labeling", Scripts(GetType(MainForm), Sub(f) DirectCast(f, MainForm).LogOffButton.PerformClick()))
+        Query("UPDATE FixtureList SET ClosetRoom = '110, east' WHERE FixtureRef = 'M015002'")
         For i As Integer = 1 To samples
             AddSample("S" & i, "M01500" & (1 + i Mod 6), i.ToString())
         Next
@@ -464,7 +465,23 @@ Public Class HomeTests
         Dim rows As String() = File.ReadAllLines("/My Documents/" & Docs("COC_M015*.CSV").Single())
         Assert.Equal("CatalogID,Tag,Floor,FunctionalSpace,ClosestRoom,Type,SampleSequenceNumber,SampleNumber,SampleType,TimeOfCollection", rows(0))
         Assert.Equal(samples, rows.Length - 1)
-        Assert.StartsWith("M01501CF000110.1B-002,,01,Cafeteria,110,Bubbler,01,S1,Initial,", rows(1))
+        Assert.StartsWith("M01501CF000110.1B-002,,01,Cafeteria,110- east,Bubbler,01,S1,Initial,", rows(1))
+        Assert.All(rows, Sub(r) Assert.Equal(10, r.Split(","c).Length))
+    End Sub
+
+    ''' <summary>Two fixtures with two samples each give 8 report rows: two pages, every row in the CSV, each in 26 columns.</summary>
+    <Fact>
+    Public Sub SurveyReportPagesCountEverySampleRowAndTheCsvKeepsItsColumns()
+        Fresh()
+        LogIn("Re-labeling", Scripts(GetType(MainForm), Sub(f) DirectCast(f, MainForm).LogOffButton.PerformClick()))
+        Query("UPDATE FixtureList SET ClosetRoom = '110, east' WHERE FixtureRef = 'M015002'")
+        AddSample("S1", "M015001", "1") : AddSample("S2", "M015001", "2")
+        AddSample("S3", "M015002", "3") : AddSample("S4", "M015002", "4")
+        RunUi(Sub() Call New reports().SurveyExecute("sig", "M015", "tech1", "P.S. 15", "01", "333 East 4 Street", "NY", "M", "10009", "Sequential SampleIDs", "WalkThrough"))
+        Assert.Equal(2, Docs("VER_M015_page_*_of_02_*.html").Length)
+        Dim rows As String() = File.ReadAllLines("/My Documents/" & Docs("VER_M015*.CSV").Single())
+        Assert.Equal(9, rows.Length)
+        Assert.All(rows, Sub(r) Assert.Equal(26, r.Split(","c).Length))
     End Sub
 
 End Class
