@@ -728,6 +728,9 @@ Partial Public Class Login
 
                     End Try
                     Settings.SetValue("RequestCommsEntry", "N")
+                ElseIf AreFilesInSendOrder = 7 Then
+                    ' No: the queue count is taken now instead of at the next timer tick.
+                    checkQueue()
                 End If
                 GetCurrentSurvey()
 

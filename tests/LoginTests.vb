@@ -21,8 +21,8 @@ Public Class LoginTests
         Next
     End Sub
 
-    ''' <summary>Runs body with a shown Login; answers Yes to Update's question and closes MainForm with Back.</summary>
-    Private Shared Sub OnLogin(ByVal body As Action(Of Login), Optional ByVal onMain As Action(Of MainForm) = Nothing)
+    ''' <summary>Runs body with a shown Login; answers Update's question (Yes unless told) and closes MainForm with Back.</summary>
+    Private Shared Sub OnLogin(ByVal body As Action(Of Login), Optional ByVal onMain As Action(Of MainForm) = Nothing, Optional ByVal update As String = "Yes")
         Dim answered As New HashSet(Of Form)
         RunUi(Sub()
                   ' The splash screen, Login's caller, stores currentVersion as it is created;
@@ -41,7 +41,7 @@ Public Class LoginTests
                       Return True
                   End If
                   If text IsNot Nothing AndAlso text.StartsWith("Do you want to download") Then
-                      Click(f, "Yes")
+                      Click(f, update)
                       Return True
                   End If
                   answered.Remove(f)
@@ -54,7 +54,7 @@ Public Class LoginTests
     End Function
 
     <Fact>
-    Public Sub QueueMonitorCountsWaitingFilesEveryTenSeconds()
+    Public Sub QueueMonitorCountsWaitingFilesEveryTenSecondsOrWhenUpdateIsAnsweredNo()
         Fresh()
         OnLogin(Sub(lg)
                     Assert.True(lg.QueueCheckTimer.Enabled)
@@ -73,7 +73,10 @@ Public Class LoginTests
                     Assert.Equal("0", lg.ItemsInQueue.Text)
                     Assert.Equal(System.Drawing.Color.Green, lg.ItemsInQueue.BackColor)
                     Assert.Equal({"N"}, Query("SELECT UploadRequest FROM RadioSemaphore", backup:=True))
-                End Sub)
+                    File.WriteAllText("/My Documents/COC_K001_page_01_of_01_2.html", "x")
+                    lg.UpdateButton.PerformClick()
+                    Assert.Equal("1", lg.ItemsInQueue.Text)
+                End Sub, update:="No")
     End Sub
 
     <Fact>
