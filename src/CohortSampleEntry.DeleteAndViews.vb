@@ -217,12 +217,7 @@ Partial Public Class CohortSampleEntry
     End Sub
 
     Private Sub SelectButton_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectButton.Click
-        If SampleDataGrid.CurrentRowIndex < 0 OrElse IsDBNull(SampleDataGrid.Item(SampleDataGrid.CurrentRowIndex, 0)) Then
-            Exit Sub
-        End If
-        ' Puts the selected row's CatalogID into iTag before FixtureGet is called.
-        iTag.Text = CStr(SampleDataGrid.Item(SampleDataGrid.CurrentRowIndex, 0))
-        FixtureGet()
+        SurveyDataGrid_DoubleClick(sender, e)
     End Sub
 
     Private Sub Barcode_Login_OnRead(ByVal sender As Object, ByVal readerData As Symbol.Barcode.ReaderData) Handles Barcode_Login.OnRead

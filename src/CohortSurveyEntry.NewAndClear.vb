@@ -537,13 +537,7 @@ Partial Public Class CohortSurveyEntry
     ''' Does the same as a double-click on the grid.
     ''' </summary>
     Private Sub SelectButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectButton.Click
-
-        If SurveyDataGrid.CurrentRowIndex < 0 OrElse IsDBNull(SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)) Then
-            Exit Sub
-        End If
-        Me.iTag.Text = SurveyDataGrid.Item(CType(SurveyDataGrid.CurrentRowIndex, Integer), 0)
-        Call FixtureGet()
-
+        SurveyDataGrid_DoubleClick(sender, e)
     End Sub
 
     Private Sub Barcode_Login_OnRead(ByVal sender As Object, ByVal readerData As Symbol.Barcode.ReaderData) Handles Barcode_Login.OnRead

@@ -533,11 +533,7 @@ Partial Public Class FlushSurveyEntry
     End Sub
 
     Private Sub SelectButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectButton.Click
-        If SurveyDataGrid.CurrentRowIndex < 0 OrElse IsDBNull(SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)) Then
-            Exit Sub
-        End If
-        iTag.Text = SurveyDataGrid(SurveyDataGrid.CurrentRowIndex, 0)
-        FixtureGet()
+        SurveyDataGrid_DoubleClick(sender, e)
     End Sub
 
     Private Sub Barcode_Login_OnRead(ByVal sender As Object, ByVal readerData As Symbol.Barcode.ReaderData) Handles Barcode_Login.OnRead

@@ -111,11 +111,7 @@ Partial Public Class PostRemediationSampleEntry
     End Sub
 
     Private Sub SelectButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectButton.Click
-        If SampleDataGrid.CurrentRowIndex < 0 OrElse IsDBNull(SampleDataGrid.Item(SampleDataGrid.CurrentRowIndex, 0)) Then
-            Exit Sub
-        End If
-        iTag.Text = CStr(SampleDataGrid(SampleDataGrid.CurrentRowIndex, 0))
-        FixtureGet()
+        SurveyDataGrid_DoubleClick(sender, e)
     End Sub
 
     Private Sub Barcode_Login_OnRead(ByVal sender As Object, ByVal readerData As Symbol.Barcode.ReaderData) Handles Barcode_Login.OnRead

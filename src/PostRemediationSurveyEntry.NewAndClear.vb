@@ -418,11 +418,7 @@ Partial Public Class PostRemediationSurveyEntry
 
 
     Private Sub SelectButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectButton.Click
-        If SurveyDataGrid.CurrentRowIndex < 0 OrElse IsDBNull(SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)) Then
-            Exit Sub
-        End If
-        iTag.Text = SurveyDataGrid.Item(SurveyDataGrid.CurrentRowIndex, 0)
-        FixtureGet()
+        SurveyDataGrid_DoubleClick(sender, e)
     End Sub
 
 End Class
